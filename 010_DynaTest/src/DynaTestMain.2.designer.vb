@@ -1,0 +1,56 @@
+Partial Class DynaTestMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents StatusStripMain As System.Windows.Forms.StatusStrip
+    Friend WithEvents MenuStripMain As System.Windows.Forms.MenuStrip
+    Friend WithEvents ToolStripMain As System.Windows.Forms.ToolStrip
+    Friend WithEvents btnNewTest As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnSaveTest As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnPrint As System.Windows.Forms.ToolStripButton
+    Friend WithEvents toolStripSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents toolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents btnHelp As System.Windows.Forms.ToolStripButton
+    Friend WithEvents mnuFile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuNew As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents toolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuSave As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents toolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuPrint As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPrintPreview As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPrintDynoSperator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuExit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEdit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCompare As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSearchTest As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSearchCustomer As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuTools As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHelp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHelpRegistration As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHelpRef As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents toolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuHelpAbout As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuPageSet As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuImport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents btnFindTest As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnSearchCustomer As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnCompareTest As System.Windows.Forms.ToolStripButton
+    Friend WithEvents mnuControl As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuStart As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuStop As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuAuto As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuConst As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuDirect As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPower As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuData As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripButton5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuSearchTractorModel As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSearchCustomerTractor As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator13 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents btnNavFirst As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnNavPrev As System.Windows.Forms.ToolStripButton
+End Class

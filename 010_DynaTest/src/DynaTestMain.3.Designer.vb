@@ -1,0 +1,57 @@
+Partial Class DynaTestMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolStripSeparator14 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents txtTestCount As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents ToolStripSeparator15 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents btnNavNext As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnNavLast As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnSearchCustomerTractor As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnSearchTractorModel As System.Windows.Forms.ToolStripButton
+    Friend WithEvents panStatus As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents panState As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents mnuConnectOnStartup As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TractorsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TractorModelsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator22 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CustomersToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator23 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuTractorMake As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuDBAdmin As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents panLeft As System.Windows.Forms.Panel
+    Friend WithEvents tabDetails As System.Windows.Forms.TabControl
+    Friend WithEvents tbpTest As System.Windows.Forms.TabPage
+    Friend WithEvents txtComments As System.Windows.Forms.TextBox
+    Friend WithEvents tbpTractor As System.Windows.Forms.TabPage
+    Friend WithEvents txtNotes As System.Windows.Forms.TextBox
+    Friend WithEvents panTractorTop As System.Windows.Forms.Panel
+    Friend WithEvents cboMake As System.Windows.Forms.ComboBox
+    Friend WithEvents lblCubicUnit As System.Windows.Forms.Label
+    Friend WithEvents lblNotes As System.Windows.Forms.Label
+    Friend WithEvents txtCubicCapacity As System.Windows.Forms.TextBox
+    Friend WithEvents lblCubicCapacity As System.Windows.Forms.Label
+    Friend WithEvents txtEngineCylinders As System.Windows.Forms.TextBox
+    Friend WithEvents lblEngineCylinders As System.Windows.Forms.Label
+    Friend WithEvents txtEngineType As System.Windows.Forms.TextBox
+    Friend WithEvents lblEngineType As System.Windows.Forms.Label
+    Friend WithEvents lblStartTimeTractor As System.Windows.Forms.Label
+    Friend WithEvents txtModel As System.Windows.Forms.TextBox
+    Friend WithEvents lblTractorYearTractor As System.Windows.Forms.Label
+    Friend WithEvents txtTractorYear As System.Windows.Forms.TextBox
+    Friend WithEvents lblSerialNoTractor As System.Windows.Forms.Label
+    Friend WithEvents txtSerialNo As System.Windows.Forms.TextBox
+    Friend WithEvents lblRegistrationTractor As System.Windows.Forms.Label
+    Friend WithEvents txtRegistration As System.Windows.Forms.TextBox
+    Friend WithEvents lblMakeTractor As System.Windows.Forms.Label
+    Friend WithEvents lblTestIDTractorData As System.Windows.Forms.Label
+    Friend WithEvents lblTestIDTractor As System.Windows.Forms.Label
+    Friend WithEvents lblEngineRatedSpeed As System.Windows.Forms.Label
+    Friend WithEvents txtEngineRatedSpeed As System.Windows.Forms.TextBox
+    Friend WithEvents lblPTORatedSpeed As System.Windows.Forms.Label
+    Friend WithEvents txtPTORatedSpeed As System.Windows.Forms.TextBox
+    Friend WithEvents lblEngineRatedRPM As System.Windows.Forms.Label
+    Friend WithEvents lblPTORatedRPM As System.Windows.Forms.Label
+    Friend WithEvents lblModelTractor As System.Windows.Forms.Label
+    Friend WithEvents tbpCustomer As System.Windows.Forms.TabPage
+    Friend WithEvents lblContactFaxNo As System.Windows.Forms.Label
+End Class
