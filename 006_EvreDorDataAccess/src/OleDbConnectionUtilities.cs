@@ -1,4 +1,4 @@
-namespace EvreDor.DataAccess
+namespace DynaTest.DataAccess
 {
 	/// <summary>
 	/// Builds the Jet OLE DB connection strings shared by every repository method, which open a new

@@ -1,7 +1,7 @@
 using System.Collections.Generic;
-using EvreDor.DataAccessObjects;
+using DynaTest.DataAccessObjects;
 
-namespace EvreDor.DataAccess
+namespace DynaTest.DataAccess
 {
     /// <summary>
     /// Raised by a repository after its cached data has been discarded, so views can reload.

@@ -1,6 +1,6 @@
 using System;
 
-namespace EvreDor.DataAccess
+namespace DynaTest.DataAccess
 {
 	/// <summary>
 	/// Carries no data. Handlers learn only that the cached customer list was dropped and must be

@@ -1,7 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.ComponentModel;
-using EvreDor.DataAccessObjects;
+using DynaTest.DataAccessObjects;
 
 namespace CalleVik.DomainObjects
 {	

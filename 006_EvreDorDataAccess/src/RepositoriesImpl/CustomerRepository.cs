@@ -2,11 +2,11 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using System.Text;
-using EvreDor.DataAccessObjects;
+using DynaTest.DataAccessObjects;
 using System.Data.OleDb;
 using System.Data;
 
-namespace EvreDor.DataAccess.RepositoriesImpl
+namespace DynaTest.DataAccess.RepositoriesImpl
 {
 	/// <summary>
 	/// Customer store over the aCustomer table. It keeps a lazily loaded list of all customers and

@@ -1,8 +1,8 @@
 using System.Collections.Generic;
 using System.Data.OleDb;
-using EvreDor.DataAccessObjects;
+using DynaTest.DataAccessObjects;
 
-namespace EvreDor.DataAccess.RepositoriesImpl
+namespace DynaTest.DataAccess.RepositoriesImpl
 {
 	/// <summary>
 	/// Keeps the customer tractor list in memory, loading it from the database on first use and

@@ -1,9 +1,9 @@
 using System;
 using System.Collections.Generic;
 using System.Data.OleDb;
-using EvreDor.DataAccessObjects;
+using DynaTest.DataAccessObjects;
 
-namespace EvreDor.DataAccess.RepositoriesImpl
+namespace DynaTest.DataAccess.RepositoriesImpl
 {
     /// <summary>
     /// Keeps the manufacturer list in memory, loading it lazily and dropping it when the database

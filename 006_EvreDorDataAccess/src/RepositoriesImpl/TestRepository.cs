@@ -2,9 +2,9 @@ using System.Collections.Generic;
 using System.Data;
 using System.Data.OleDb;
 using System.Linq;
-using EvreDor.DataAccessObjects;
+using DynaTest.DataAccessObjects;
 
-namespace EvreDor.DataAccess.RepositoriesImpl
+namespace DynaTest.DataAccess.RepositoriesImpl
 {
     public class TestRepository : ITestRepository
     {

@@ -3,11 +3,11 @@ using System.Collections.Generic;
 using System.Data;
 using System.Linq;
 using System.Text;
-using EvreDor.DataAccessObjects;
+using DynaTest.DataAccessObjects;
 using System.Data.OleDb;
 
 
-namespace EvreDor.DataAccess.RepositoriesImpl
+namespace DynaTest.DataAccess.RepositoriesImpl
 {
     /// <summary>
     /// Keeps one cached list of tractors for the current database location and drops it when that
