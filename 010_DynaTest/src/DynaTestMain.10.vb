@@ -19,7 +19,6 @@ Imports DynaTest.ViewModels
 Imports DynaTest.Models.Commands
 
 Imports Equin.ApplicationFramework
-Imports Equin.ApplicationFramework.BindingListView
 
 #End Region ' Imports
 

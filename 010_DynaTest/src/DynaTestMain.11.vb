@@ -503,7 +503,7 @@ Partial Public Class DynaTestMain
                     'contents of clsDBTestList will be a subset of `Test List` table - not just the 1st row
                     'Use the frmSearchGrid TestSearchSet and DisplayCols clsGrid.ColumnInfo(s) in frmList2
                     '   to display in the 2nd listview frmList2
-                    frmList2 = New frmList2(CommonVBLib.OleDatabase.Mode.SEARCH,
+                    frmList2 = New frmList2(OleDatabase.Mode.Search,
                                             mclsTestInfoMain.DBLocation,
                                             frmSearch.DisplayCols,
                                             frmSearch.RowCount,
@@ -624,9 +624,9 @@ Partial Public Class DynaTestMain
     Private Sub DynaDialLimitExceeded(ByVal sender As Object, ByVal e As DynaDial.DynaDialEventArgs)
         TryCast(sender, DynaDial).GetDialMode()
 
-        ' Each limit event raises the power/torque scale by one step. It stays at Scale6 once that
+        ' Each limit event raises the power/torque scale by one step. It stays at Six once that
         ' is reached.
-        If ScalePowerTorque < DynaControl.PowerTorqueScale.Scale6 Then
+        If ScalePowerTorque < DynaControl.PowerTorqueScale.Six Then
             ScalePowerTorque += 1
         End If
     End Sub

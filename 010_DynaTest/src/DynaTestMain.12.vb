@@ -366,7 +366,7 @@ Partial Public Class DynaTestMain
                 ' In each control mode, the value the operator sets is not overwritten. Only the
                 ' other two readings are refreshed; for example, in SPEED mode only field and
                 ' power are updated.
-                Case DynoState.TestStatus.InProgress, DynoState.TestStatus.CheckingClutch ' Display control fields??
+                Case DynoState.TestStatus.InProgress, DynoState.TestStatus.SpeedProgramInProgress ' Display control fields??
                     Select Case mclsDynoState.UserMode
                         Case DynoState.CtrlMode.SPEED
                             txtControlField.Text = cdData.fFieldExcitation.ToString("N", mnfiOneDp)
@@ -431,12 +431,12 @@ Partial Public Class DynaTestMain
                     AccessControls(ScreenStatus.Completed)
 
                     ' Automatic repeat needs all of these: a completed auto test that came from
-                    ' InProgress, the RepeatAutoTest setting, and the GearBox auto test type. The
+                    ' InProgress, the RepeatAutoTest setting, and the Auto test type. The
                     ' wait timer then drives AutoRepeat_Tick.
                     If ptTestState = DynoState.TestStatus.CompletedAuto AndAlso
                             ptTestLastState = DynoState.TestStatus.InProgress AndAlso
                             My.Settings.RepeatAutoTest AndAlso
-                            mclsDynoState.AutoTestTypeSelected = DynoState.AutoTestType.GearBox Then
+                            mclsDynoState.AutoTestTypeSelected = DynoState.AutoTestType.Auto Then
                         gclsLog.LogMessage("AutoRepeat:Start")
                         m_autoRepeatWait.Start()
                     End If

@@ -323,7 +323,7 @@ Partial Public Class DynaTestMain
             ' Set after the TractorTestModeChanged handlers are attached, so a change made here
             ' reaches them. The first of those handlers writes the mode back to My.Settings. IIf
             ' returns Object, so the CType is needed under Option Strict On.
-            _viewModel.TractorTestModeDesired.TractorTestMode = CType(IIf(My.Settings.TractorModeEngine, TractorTestMode.Engine, TractorTestMode.PTO), TractorTestMode)
+            _viewModel.TractorTestModeDesired.TractorTestMode = CType(IIf(My.Settings.TractorModeEngine, TractorTestMode.TractorEngine, TractorTestMode.TractorPTO), TractorTestMode)
 
             ' Queried after the handlers are attached, so any CanExecuteCommandChanged raised here
             ' updates the menus.

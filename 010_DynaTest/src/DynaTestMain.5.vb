@@ -324,7 +324,7 @@ Partial Public Class DynaTestMain
             End If
 
             'set up screen with list of tests to export
-            dlgFileList = New frmList2(CalleVik.OleDatabase.Mode.Search, mclsTestInfoMain.DBLocation, Nothing, iCount, dsTest, ManufacturerMode, True, currentTestId)
+            dlgFileList = New frmList2(OleDatabase.Mode.Search, mclsTestInfoMain.DBLocation, Nothing, iCount, dsTest, ManufacturerMode, True, currentTestId)
             If dlgFileList.ShowDialog = Windows.Forms.DialogResult.OK Then
                 ExportUI(dlgFileList.TestIDList)
             End If

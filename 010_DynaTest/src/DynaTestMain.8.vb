@@ -438,9 +438,9 @@ Partial Public Class DynaTestMain
                 CType(DynoMain.gclsLog, LogFile).LogMessage("Graph not created yet", False, True)
             End If
         Catch exp As Exception
-            ' On a failure the scale steps up one level until OptMax. Only then is the warning
+            ' On a failure the scale steps up one level until Eight. Only then is the warning
             ' shown.
-            If ScalePowerTorque < DynaControl.PowerTorqueScale.OptMax Then
+            If ScalePowerTorque < DynaControl.PowerTorqueScale.Eight Then
                 ScalePowerTorque += 1
             Else
                 DisplayMessage(PopupType.AppWarning, False, mresStrings.GetString("wGraphYScales"), exp)
