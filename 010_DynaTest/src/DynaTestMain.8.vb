@@ -341,7 +341,7 @@ Partial Public Class DynaTestMain
                     ' A box the user is editing is not overwritten; its Validated handler runs
                     ' instead, so the pending entry is checked and kept.
                     If Not txtFuelDensity.Focused() Then
-                        txtFuelDensity.Text = CStr(mclsTestInfoMain(enumTestDetail.FuelDensity))
+                        txtFuelDensity.Text = CStr(mclsTestInfoMain(Unit))
                     Else
                         'The user has changed the entry value, validate it and then set this new value in the UI
                         txtFuelDensity_Validated(txtFuelDensity, New EventArgs)
