@@ -68,7 +68,7 @@ Namespace BusinessLogic
                 If String.IsNullOrEmpty(sDBLocation) Then
                     sDBLocation = Path.Combine(DataFolder(), mcsDBName)
                 ElseIf Not File.Exists(sDBLocation) Then
-                    gclsLog.Message(MsgBoxStyle.Information, String.Format(gclsLog.GetString("eDBMissing"), sDBLocation), "tWarn", True)
+                    gclsLog.Message(MsgBoxStyle.Information, gclsLog.GetString("eDBMissing") & Environment.NewLine & sDBLocation, "tWarn", True)
                 End If
 
                 If Not File.Exists(sDBLocation) Then
@@ -76,20 +76,19 @@ Namespace BusinessLogic
                         .ConnectionString = My.Settings.SigmaDynaTestBlankConnectionString}
                     Dim sBlank As String = Path.Combine(Application.StartupPath, CStr(csbBlank("Data Source")))
                     If Not File.Exists(sBlank) Then
-                        gclsLog.Message(MsgBoxStyle.Critical, String.Format(gclsLog.GetString("eBlankDBMissing"), sBlank), "tError", True)
+                        gclsLog.Message(MsgBoxStyle.Critical, gclsLog.GetString("eBlankDBMissing") & Environment.NewLine & sBlank, "tError", True)
                         Return String.Empty
                     End If
                     Directory.CreateDirectory(Path.GetDirectoryName(Path.GetFullPath(sDBLocation)))
                     File.Copy(sBlank, sDBLocation)
                 End If
 
+                ' The check upgrades an older database one step at a time; what still does not
+                ' match could not be read (0.0) or not be upgraded.
                 Dim clsVersion As New clsVersionCheck(sDBLocation)
                 If Not clsVersion.Match Then
-                    gclsLog.Message(MsgBoxStyle.Critical, gclsLog.GetString("eDBVersion1") & Environment.NewLine &
-                                    String.Format(gclsLog.GetString("eDBVersion2"), clsVersion.MajorDB, clsVersion.MinorDB) & Environment.NewLine &
-                                    String.Format(gclsLog.GetString("eDBVersion3"), clsVersion.MajorApp, clsVersion.MinorApp) & Environment.NewLine &
-                                    String.Format(gclsLog.GetString("eDBVersion4"), sDBLocation) & Environment.NewLine &
-                                    gclsLog.GetString("eDBVersion5"), "tError", True)
+                    gclsLog.Message(MsgBoxStyle.Critical, gclsLog.GetString(If(clsVersion.MajorDB = 0, "eDBVersion1", "eDBVersion3")) & Environment.NewLine &
+                                    sDBLocation & " (" & clsVersion.MajorDB & "." & clsVersion.MinorDB & ")", "tError", True)
                     Return String.Empty
                 End If
 
@@ -98,7 +97,7 @@ Namespace BusinessLogic
                     My.Settings.Save()
                 End If
             Catch ex As Exception
-                ApplicationErrorDisplay(ex, MsgBoxStyle.Critical, String.Format(gclsLog.GetString("eDBMissing"), sDBLocation), gclsLog.GetString("tError"), True)
+                ApplicationErrorDisplay(ex, MsgBoxStyle.Critical, gclsLog.GetString("eDBMissing") & Environment.NewLine & sDBLocation, gclsLog.GetString("tError"), True)
                 Return String.Empty
             End Try
 
