@@ -592,7 +592,9 @@ Partial Public Class DynaTestMain
 
         For Each txtField As TextBox In {txtEngineRatedSpeed, txtPTORatedSpeed, txtAltitude, txtBarometricPressure, txtRelativeHumidity,
                                          txtTemperature, txtTractorYear, txtEngineCylinders, txtCubicCapacity, txtFuelTemperature}
-            If txtField.Visible AndAlso Not clsValidation.IsInRange(txtField, iMin, iMax) Then
+            If clsValidation.IsInRange(txtField, iMin, iMax) Then
+                meprDyno.SetError(txtField, Nothing)
+            Else
                 meprDyno.SetError(txtField, String.Format(mresStrings.GetString("eOutOfRange"), iMin, iMax))
                 bValid = False
             End If
