@@ -762,8 +762,8 @@ namespace Torrenix.CommBase
             {
                 muRxCount.iRxMess++;
                 clsCommsInfo.RxCount = muRxCount;
-                clsMessControl[iIdx].OnRx();
                 RxType = PacketType;
+                clsMessControl[iIdx].OnRx();
                 RxState = RxStates.RxStart;
             }
             catch (Exception exc)
