@@ -79,7 +79,8 @@ namespace Torrenix.CommBase
                 CommBaseSettings settings = CommSettings();
                 string device = DevicePath(settings.port);
                 // min 0 time 1: a read returns after 0.1 s without data, so the reader can stop.
-                if (!Stty(String.Format("-F {0} raw -echo min 0 time 1 cs8 -parenb -cstopb -crtscts {1}",
+                // clocal: the open does not wait for a carrier.
+                if (!Stty(String.Format("-F {0} raw -echo min 0 time 1 cs8 -parenb -cstopb -crtscts clocal {1}",
                     device, settings.baudRate)))
                     return false;
                 mfsRx = new FileStream(device, FileMode.Open, FileAccess.Read, FileShare.ReadWrite);
@@ -141,10 +142,8 @@ namespace Torrenix.CommBase
         {
             ProcessStartInfo psi = new ProcessStartInfo("stty", args);
             psi.UseShellExecute = false;
-            psi.RedirectStandardError = true;
             using (Process p = Process.Start(psi))
             {
-                p.StandardError.ReadToEnd();
                 return p.WaitForExit(5000) && p.ExitCode == 0;
             }
         }
