@@ -861,7 +861,7 @@ Public Class DynoState
             For Each objItem As Object In arlCommsErrorList
                 If TypeOf objItem Is CommDynoBase.RxError Then
                     Select Case CType(objItem, CommDynoBase.RxError)
-                        Case CommDynoBase.RxError.ComputeCheckSumFail
+                        Case CommDynoBase.RxError.BccCheckFail
                             m_rxBccCheckFail += 1
                         Case CommDynoBase.RxError.PacketTooLong
                             m_rxPacketTooLong += 1

@@ -329,7 +329,7 @@ Public Class clsInfoMake : Inherits OleDatabase
 
     End Function
 
-    Public Function Count() As Int32
+    Public Overloads Function Count() As Int32
         ' count(Make) counts only rows whose Make is not null.
         Return (MyBase.Count(mdbComSelCountMake))
     End Function

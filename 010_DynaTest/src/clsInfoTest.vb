@@ -1207,7 +1207,7 @@ Public Class clsInfoTest
         Return iReturnValue
     End Function
 
-    Public Function Count() As Integer
+    Public Overloads Function Count() As Integer
         Return Count(mdbComSelCountTest)
     End Function
 
