@@ -376,7 +376,7 @@ Partial Public Class DynaTestMain
             Dim boolRefreshedASavedTest As Boolean
             Dim testRows = dsTest.aTest.AsEnumerable()
             Dim pos As Integer = 0
-            For Each testRow As dataSetTest.aTestRow In testRows
+            For Each testRow As TestEntityDataSet.aTestRow In testRows
                 ' The loop does not stop at a match, so the position ends on the last row whose
                 ' TestID equals nav.
                 If DirectCast(testRow.Item("TestID"), Integer) = nav Then
@@ -522,7 +522,7 @@ Partial Public Class DynaTestMain
                         dsTest.Clear() 'Clear the previous lot
                         TestIdList = New List(Of Integer)
                         dsTest.Merge(frmList2.TestList)
-                        For Each row As dataSetTest.aTestRow In frmList2.TestList.aTest.Rows
+                        For Each row As TestEntityDataSet.aTestRow In frmList2.TestList.aTest.Rows
                             TestIdList.Add(row.TestID)
                         Next
                         'Set the search result list as the save list of Id's

@@ -191,7 +191,7 @@ Partial Public Class DynaTestMain
 
     Private Function RefreshTest(Optional ByVal sTestID As String = Nothing) As Boolean
         'Refresh the test shown on the screen from the database
-        Using dsTP As New dataSetTest
+        Using dsTP As New TestEntityDataSet
             Try
                 If mclsTestInfoMain.Search(dsTP, Nothing) > 0 Then
                     dsTest.Clear()

@@ -33,7 +33,7 @@ Partial Class DynaTestMain
     Friend WithEvents mnuScaleDownCtx As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents mnuClrTorqueCtx As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents dsTest As DynaTest.dataSetTest
+    Friend WithEvents dsTest As DynaTest.TestEntityDataSet
     Friend WithEvents panTestControlInner As System.Windows.Forms.Panel
     Friend WithEvents lblControlPowerkW As System.Windows.Forms.Label
     Friend WithEvents Label3 As System.Windows.Forms.Label

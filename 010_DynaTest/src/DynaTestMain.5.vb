@@ -308,7 +308,7 @@ Partial Public Class DynaTestMain
     Private Sub mnuExportMultiple_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExportMultiple.Click
         Dim dlgFileList As frmList2 = Nothing
         Dim iCount As Integer
-        Dim dsTest As New dataSetTest
+        Dim dsTest As New TestEntityDataSet
         Dim currentTestId As Integer
 
         Try
@@ -378,7 +378,7 @@ Partial Public Class DynaTestMain
 
                         If mclsTestInfoMain.Import(.FileName) Then
                             'create a new dataset to load imported files into...
-                            Dim dsTestTemp As New dataSetTest
+                            Dim dsTestTemp As New TestEntityDataSet
                             ' The cached dataset is replaced only when the search finds tests. An
                             ' empty result leaves the old rows.
                             If mclsTestInfoMain.Search(dsTestTemp, Nothing) > 0 Then

@@ -333,7 +333,7 @@ Partial Class DynaTestMain
         Me.ttFormButtons = New System.Windows.Forms.ToolTip(Me.components)
         Me.epTorqueReserve = New System.Windows.Forms.ErrorProvider(Me.components)
         Me.tmrAnimation = New System.Windows.Forms.Timer(Me.components)
-        Me.dsTest = New DynaTest.dataSetTest
+        Me.dsTest = New DynaTest.TestEntityDataSet
         Me.StatusStripMain.SuspendLayout()
         Me.MenuStripMain.SuspendLayout()
         Me.ToolStripMain.SuspendLayout()

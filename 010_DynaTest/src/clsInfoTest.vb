@@ -1147,7 +1147,7 @@ Public Class clsInfoTest
     ''' Fills dataSet with the tests matching uFilter, ordered by TestID, and returns the row count
     ''' from Fill.
     ''' </summary>
-    Public Function Search(ByVal dataSet As dataSetTest, ByVal uFilter() As OleDatabase.Filter) As Integer
+    Public Function Search(ByVal dataSet As TestEntityDataSet, ByVal uFilter() As OleDatabase.Filter) As Integer
         Dim iReturnValue As Integer
         Dim dbComAlter As OleDb.OleDbCommand
         Dim dbAdapter As OleDb.OleDbDataAdapter
@@ -2010,10 +2010,10 @@ Public Class clsInfoTest
     ''' Deletes the aTest rows marked deleted in dataSet, with their aTestData points, in one
     ''' transaction. Returns the number of aTest rows deleted.
     ''' </summary>
-    Public Function Delete(ByVal dataSet As dataSetTest) As Integer
+    Public Function Delete(ByVal dataSet As TestEntityDataSet) As Integer
         Dim dbTrans As OleDb.OleDbTransaction = Nothing
 
-        Dim dsDeletedRows As New dataSetTest
+        Dim dsDeletedRows As New TestEntityDataSet
         Dim iRecordsAffected As Integer
         ' Create a new data adapter.
         Dim dbAdapter As New OleDb.OleDbDataAdapter
@@ -2028,7 +2028,7 @@ Public Class clsInfoTest
             AdapterMapping(dbAdapter)
 
             ' allocate a new data set for the deleted rows
-            dsDeletedRows = DirectCast(dataSet.GetChanges(DataRowState.Deleted), dataSetTest)
+            dsDeletedRows = DirectCast(dataSet.GetChanges(DataRowState.Deleted), TestEntityDataSet)
             ' GetChanges returns Nothing when no rows are marked deleted, and then nothing is
             ' done.
             If Not dsDeletedRows Is Nothing Then
@@ -2382,7 +2382,7 @@ Public Class clsInfoTest
     ''' array, since the array itself is shared even when passed ByVal.
     ''' </summary>
     Public Shared Sub GridColumns(ByVal uCols() As clsGrid.ColumnInfo, ByVal fntDBGrid As Font, ByRef pdgStyleList As DataGridTableStyle, ByVal grfx As Graphics)
-        Dim dsTests As New dataSetTest
+        Dim dsTests As New TestEntityDataSet
 
         clsGrid.AddColumns("TestID", 60, fntDBGrid, pdgStyleList, grfx)
         ' Show start time if it exists

@@ -15,7 +15,7 @@ Public Class frmList2
     Private mdsCustList As aCustomer                        ' Customer list
     Private mdsCustTractorList As aCustomerTractor          ' Customer Tractor list
     Private mdsTractorList As aTractor                      ' Tractor  list
-    Private mdsTestList As dataSetTest                      ' Test  list
+    Private mdsTestList As TestEntityDataSet                      ' Test  list
     Private mclsCust As clsInfoCustomer                     ' Customer Data access Layer
     Private mclsReg As clsInfoTractor                       ' Customer Tractor Data access layer
     Private mclsMake As clsInfoTractorModel                 ' Tractor Model Data Access Layer
@@ -110,7 +110,7 @@ Public Class frmList2
     End Sub
 
     Public Sub New(ByVal uMode As OleDatabase.Mode, ByVal sDBLocation As String, ByVal uCols() As clsGrid.ColumnInfo, _
-    ByVal iRowCount As Integer, ByRef pdsTestList As dataSetTest, _
+    ByVal iRowCount As Integer, ByRef pdsTestList As TestEntityDataSet, _
     ByVal l_ManufacturerMode As Boolean, ByVal l_Export As Boolean, ByVal l_CurrentTest As Integer)
 
         ' This call is required by the Windows Form Designer.
@@ -246,7 +246,7 @@ Public Class frmList2
         End Get
     End Property
 
-    Public ReadOnly Property TestList() As dataSetTest
+    Public ReadOnly Property TestList() As TestEntityDataSet
         Get
             Try
                 Return mdsTestList
@@ -476,7 +476,7 @@ Public Class frmList2
 
 
     Private Sub ScreenSetup(ByVal uMode As OleDatabase.Mode, ByVal sDBLocation As String, ByVal uCols() As clsGrid.ColumnInfo, _
-    ByVal iRowCount As Integer, ByRef dsTestList As dataSetTest, ByVal l_ManufacturerMode As Boolean, ByVal l_Export As Boolean)
+    ByVal iRowCount As Integer, ByRef dsTestList As TestEntityDataSet, ByVal l_ManufacturerMode As Boolean, ByVal l_Export As Boolean)
         ' Set Data set
         DataSetDisplayed = DataSets.Test
         m_Editable = False
@@ -484,7 +484,7 @@ Public Class frmList2
         ScreenSetupCommon(uMode, sDBLocation, iRowCount)
 
         'Instantiate the Databases for this database
-        mdsTestList = New dataSetTest
+        mdsTestList = New TestEntityDataSet
         mdsTestList.DataSetName = "aTest"
         ' Tests have no text search. The 27-pixel search strip is hidden, and the grid is moved up
         ' and grown by 28 pixels to take its place.
@@ -739,7 +739,7 @@ Public Class frmList2
         Dim dsClData As aCustomer
         Dim dsCustomerTractor As aCustomerTractor
         Dim dsTractor As aTractor
-        Dim dsTestList As dataSetTest
+        Dim dsTestList As TestEntityDataSet
 
         Try
             ' Show every row in the database.  
@@ -748,7 +748,7 @@ Public Class frmList2
             dsClData = New aCustomer
             dsCustomerTractor = New aCustomerTractor
             dsTractor = New aTractor
-            dsTestList = New dataSetTest
+            dsTestList = New TestEntityDataSet
             ' Clearing the box fires txtSearch_TextChanged, which applies an empty filter and
             ' makes every row visible before the reload.
             txtSearch.Text = ""

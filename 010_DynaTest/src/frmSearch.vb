@@ -5,7 +5,7 @@ Imports CommonVB
 Imports System.ComponentModel
 Imports System.Drawing.Printing
 Imports CommonCS
-Imports DynaTest.dataSetTest
+Imports DynaTest.TestEntityDataSet
 
 #End Region ' Imports
 
@@ -23,7 +23,7 @@ Partial Public Class frmSearch
     Private miRowCount As Integer
     Private miTestID As Integer
 
-    Private mdsTestSearch As New dataSetTest
+    Private mdsTestSearch As New TestEntityDataSet
 
     Private mbMore As Boolean
     Private miMore As Integer = 2
@@ -141,7 +141,7 @@ Partial Public Class frmSearch
 
 #Region " Properties "
 
-    Public ReadOnly Property TestSearchSet() As dataSetTest
+    Public ReadOnly Property TestSearchSet() As TestEntityDataSet
         Get
             Return mdsTestSearch
         End Get
