@@ -186,7 +186,6 @@ Namespace Global.System.Data.OleDb
         Private mcnConnection As OleDbConnection
         Private mtrTransaction As OleDbTransaction
         Private ReadOnly mdbParameters As New OleDbParameterCollection
-        Private meUpdatedRowSource As UpdateRowSource = UpdateRowSource.Both
 
         Public Sub New()
         End Sub
@@ -233,7 +232,7 @@ Namespace Global.System.Data.OleDb
         End Function
 
         Protected Overrides Function ExecuteDbDataReader(ByVal behavior As CommandBehavior) As DbDataReader
-            Dim cmdSqlite As SqliteCommand = SqliteCommand()
+            Dim cmdSqlite As SqliteCommand = NewSqliteCommand()
             Try
                 Return New OleDbDataReader(cmdSqlite, cmdSqlite.ExecuteReader(behavior))
             Catch ex As SqliteException
@@ -243,7 +242,7 @@ Namespace Global.System.Data.OleDb
         End Function
 
         Public Overrides Function ExecuteNonQuery() As Integer
-            Using cmdSqlite As SqliteCommand = SqliteCommand()
+            Using cmdSqlite As SqliteCommand = NewSqliteCommand()
                 Try
                     Return cmdSqlite.ExecuteNonQuery()
                 Catch ex As SqliteException
@@ -262,7 +261,7 @@ Namespace Global.System.Data.OleDb
         ''' A SQLite command for one execution: the text in SQLite's dialect, each "?" bound by
         ''' position to the parameter at the same index; parameters past the last "?" are unused.
         ''' </summary>
-        Private Function SqliteCommand() As SqliteCommand
+        Private Function NewSqliteCommand() As SqliteCommand
             If mcnConnection Is Nothing OrElse mcnConnection.State <> ConnectionState.Open Then
                 Throw New InvalidOperationException("OleDbCommand needs an open Connection.")
             End If
@@ -289,14 +288,7 @@ Namespace Global.System.Data.OleDb
         Public Overrides Property CommandType As CommandType = CommandType.Text
         Public Overrides Property DesignTimeVisible As Boolean
 
-        Public Overrides Property UpdatedRowSource As UpdateRowSource
-            Get
-                Return meUpdatedRowSource
-            End Get
-            Set(ByVal Value As UpdateRowSource)
-                meUpdatedRowSource = Value
-            End Set
-        End Property
+        Public Overrides Property UpdatedRowSource As UpdateRowSource = UpdateRowSource.Both
 
         Protected Overrides Property DbConnection As DbConnection
             Get
