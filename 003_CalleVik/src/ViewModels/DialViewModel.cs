@@ -1,7 +1,5 @@
 using System;
 using System.Drawing;
-using CalleVik.ViewModels.Events;
-using CalleVik.ViewModels.Interfaces;
 
 namespace CalleVik.ViewModels
 {
@@ -53,7 +51,7 @@ namespace CalleVik.ViewModels
         /// The cache flags are cleared before the event is raised, so listeners that read tick
         /// properties get spacing for the new maxima.
         /// </summary>
-        private void ScaleSource_WhenChanged(object sender, Events.DisplayScaleViewModelScaleChangedEventArgs e)
+        private void ScaleSource_WhenChanged(object sender, DisplayScaleViewModelScaleChangedEventArgs e)
         {
             _outerTicksCalculated = false;
             _innerTicksCalculated = false;
@@ -61,7 +59,7 @@ namespace CalleVik.ViewModels
             OnScaleChanged();
         }
 
-        private void DataSource_WhenDataChanged(object sender, Events.DialViewModelTestDataDisplayObjectsAdapterDataChangedEventArgs e)
+        private void DataSource_WhenDataChanged(object sender, DialViewModelTestDataDisplayObjectsAdapterDataChangedEventArgs e)
         {
             // Both fields are set before the event, since the outer and inner current values read
             // them.

@@ -7,9 +7,10 @@ namespace CalleVik.ViewModels
     public delegate void GraphViewConfigurationChanged(object sender, GraphViewConfigurationChangedEventArgs e);
     public delegate void GraphViewModelTestDataDisplayObjectsAdapterDataChanged(object sender, GraphViewModelTestDataDisplayObjectsAdapterDataChangedEventArgs e);
     /// <summary>
-    /// Names the three orderings the adapter exposes, matching its three Values lists.
+    /// Names the three orderings the adapter exposes, matching its three Values lists, and the changes of its
+    /// data after which the graph drops its cached arrays.
     /// </summary>
-    public enum GraphViewModelTestDataDisplayObjectsAdapterTypeChanged { ValuesBySpeed, ValuesBySpeedInDerivedUnits, ValuesByTime };
+    public enum GraphViewModelTestDataDisplayObjectsAdapterTypeChanged { ValuesBySpeed, ValuesBySpeedInDerivedUnits, ValuesByTime, AddTestLabToDurationObjectCollection, CompareProgramTestData, TestProgramTestData };
     /// <summary>
     /// Raised when axis ranges change.
     /// </summary>

@@ -94,6 +94,7 @@ namespace CalleVik.ViewModels
                         OnDataChanged(GraphViewModelTestDataDisplayObjectsAdapterTypeChanged.ValuesByTime, false);
                     }
 
+                    OnDataChanged(GraphViewModelTestDataDisplayObjectsAdapterTypeChanged.AddTestLabToDurationObjectCollection, false);
                     break;
                 // Any change other than an add could remove or alter a group's best reading, so
                 // everything is thrown away and rebuilt on the next read. The true flag tells
@@ -111,6 +112,7 @@ namespace CalleVik.ViewModels
                     OnDataChanged(GraphViewModelTestDataDisplayObjectsAdapterTypeChanged.ValuesBySpeed, true);
                     OnDataChanged(GraphViewModelTestDataDisplayObjectsAdapterTypeChanged.ValuesBySpeedInDerivedUnits, true);
                     OnDataChanged(GraphViewModelTestDataDisplayObjectsAdapterTypeChanged.ValuesByTime, true);
+                    OnDataChanged(GraphViewModelTestDataDisplayObjectsAdapterTypeChanged.TestProgramTestData, true);
                     break;
                 default:
                     // ignore anything else...

@@ -1,11 +1,5 @@
-using System.ComponentModel.DataAnnotations;
-using CalleVik.ConfigData;
-using CalleVik.DAO;
 using CalleVik.DomainObjects;
-using CalleVik.DomainObjectCollections;
-using CalleVik.Settings;
 using DynaTest.DataAccess;
-using CalleVik.TestProgramControllers;
 
 namespace CalleVik.ViewModels
 {

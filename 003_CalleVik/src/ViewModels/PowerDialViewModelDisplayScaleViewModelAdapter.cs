@@ -1,7 +1,3 @@
-using DynaTest.DisplayScale;
-using DynaTest.SensorUnitConversion;
-using CalleVik.ViewModels.Interfaces;
-using CalleVik.ViewModels.Events;
 
 namespace CalleVik.ViewModels
 {

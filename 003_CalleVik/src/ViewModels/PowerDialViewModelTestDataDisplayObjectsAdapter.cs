@@ -1,5 +1,4 @@
 using System;
-using CalleVik.PresentationObjects;
 
 namespace CalleVik.ViewModels
 {

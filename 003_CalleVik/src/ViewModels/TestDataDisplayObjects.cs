@@ -14,7 +14,7 @@ namespace CalleVik.ViewModels
         #region ERROR
 
         public TestDataDisplayObjects()
-            : this(null)
+            : this((IList<TestDataDO>)null)
         { }
 
         public TestDataDisplayObjects(IList<TestDataDO> initialValues)
@@ -487,6 +487,8 @@ namespace CalleVik.ViewModels
         {
             throw new NotImplementedException();
         }
+
+        public TestDataDisplayObject this[int index] { get { return ToTestDataDisplay(_l[index]); } }
 
         TestDataDisplayObject IList<TestDataDisplayObject>.this[int index]
         {

@@ -1,8 +1,4 @@
 using System;
-using DynaTest.LiveData;
-using DynaTest.TestData;
-using CalleVik.ViewModels.Events;
-using CalleVik.ViewModels.Interfaces;
 
 namespace CalleVik.ViewModels
 {

@@ -1,10 +1,5 @@
-using System.ComponentModel.DataAnnotations;
 using CalleVik.DomainObjects;
-using CalleVik.DomainObjectCollections;
-using CalleVik.Settings;
 using DynaTest.DataAccess;
-using CalleVik.TestProgramControllers;
-using CalleVik.ConfigData;
 
 namespace CalleVik.ViewModels
 {

@@ -38,7 +38,7 @@ namespace CalleVik.ViewModels.Dials_and_Graph {
             //0
             unsortedCombinedScales[engineSI].Add(new PowerAndTorqueCombinedScale
                 {
-                    PowerGraphScale = new DisplayScale(success: 0, top: 40, subdivW: 2.5, bigW: 10, iniSanct: 0),
+                    PowerGraphScale = new DisplayScale(minValue: 0, maxValue: 40, minorValue: 2.5, majorValue: 10, microValue: 0),
                     PowerDialScale = new DisplayScale(0, 40, 2.5, 10, 0),                
                     TorqueGraphScale = new DisplayScale(0, 400, 25, 100, 0),
                     TorqueDialScale = new DisplayScale(0, 300, 10, 40, 2.5)
@@ -1159,10 +1159,10 @@ namespace CalleVik.ViewModels.Dials_and_Graph {
             _permissibleSpeedScales.Add(DisplaySpeedScalesMode.Direct, new SpeedScaleBundle());
             // The graph runs from 500 to 3000. Over that span of 2500, the 125 step fits 20 times
             // and the 500 step fits 5 times.
-            _permissibleSpeedScales[DisplaySpeedScalesMode.Direct].SpeedGraphScale.Add(new DisplayScale(success: 500, top: winLowSpeedLimit, subdivW: 125, bigW: 500, iniSanct: 0));
+            _permissibleSpeedScales[DisplaySpeedScalesMode.Direct].SpeedGraphScale.Add(new DisplayScale(minValue: 500, maxValue: winLowSpeedLimit, minorValue: 125, majorValue: 500, microValue: 0));
             // redBegin (2100) is below greenEnd (2250), so the two bands share the 2100 to 2250
             // stretch on this dial.
-            _permissibleSpeedScales[DisplaySpeedScalesMode.Direct].SpeedDialScale.Add(new DisplayScale(success: 0, top: 3000, subdivW: 250, bigW: 500, iniSanct: 50, greenEnd: 2250, redBegin: 2100));
+            _permissibleSpeedScales[DisplaySpeedScalesMode.Direct].SpeedDialScale.Add(new DisplayScale(minValue: 0, maxValue: 3000, minorValue: 250, majorValue: 500, microValue: 50, warnValue: 2250, errorValue: 2100));
 
             #endregion
 
@@ -1172,19 +1172,19 @@ namespace CalleVik.ViewModels.Dials_and_Graph {
             // mode.
             _permissibleSpeedScales.Add(DisplaySpeedScalesMode.Pto1000, new SpeedScaleBundle());
             // The span is 300 to 1300 = 1000. That gives 20 steps of 50 and 5 steps of 200.
-            _permissibleSpeedScales[DisplaySpeedScalesMode.Pto1000].SpeedGraphScale.Add(new DisplayScale(success: 300, top: 1300, subdivW: 50, bigW: 200, iniSanct: 0));
+            _permissibleSpeedScales[DisplaySpeedScalesMode.Pto1000].SpeedGraphScale.Add(new DisplayScale(minValue: 300, maxValue: 1300, minorValue: 50, majorValue: 200, microValue: 0));
             // The green and red bands overlap between 1150 and 1300. This dial is repeated
             // unchanged as Pto540 index 1.
-            _permissibleSpeedScales[DisplaySpeedScalesMode.Pto1000].SpeedDialScale.Add(new DisplayScale(success: 0, top: 1600, subdivW: 100, bigW: 400, iniSanct: 25, greenEnd: 1300, redBegin: 1150));
+            _permissibleSpeedScales[DisplaySpeedScalesMode.Pto1000].SpeedDialScale.Add(new DisplayScale(minValue: 0, maxValue: 1600, minorValue: 100, majorValue: 400, microValue: 25, warnValue: 1300, errorValue: 1150));
             #endregion
 
             #region Engine
 
             _permissibleSpeedScales.Add(DisplaySpeedScalesMode.Engine, new SpeedScaleBundle());
-            _permissibleSpeedScales[DisplaySpeedScalesMode.Engine].SpeedGraphScale.Add(new DisplayScale(success: 500, top: low_limit, subdivW: 125, bigW: 500, iniSanct: 0));
+            _permissibleSpeedScales[DisplaySpeedScalesMode.Engine].SpeedGraphScale.Add(new DisplayScale(minValue: 500, maxValue: low_limit, minorValue: 125, majorValue: 500, microValue: 0));
             // The Engine dial matches Direct in range and ticks. Its bands sit higher, green to
             // 2800 and red from 2500, which gives a 300 overlap.
-            _permissibleSpeedScales[DisplaySpeedScalesMode.Engine].SpeedDialScale.Add(new DisplayScale(success: 0, top: 3000, subdivW: 250, bigW: 500, iniSanct: 50, greenEnd: 2800, redBegin: 2500));
+            _permissibleSpeedScales[DisplaySpeedScalesMode.Engine].SpeedDialScale.Add(new DisplayScale(minValue: 0, maxValue: 3000, minorValue: 250, majorValue: 500, microValue: 50, warnValue: 2800, errorValue: 2500));
             #endregion
 
             #region PTO540
@@ -1193,14 +1193,14 @@ namespace CalleVik.ViewModels.Dials_and_Graph {
             // appended in alternation so that index 0 and index 1 line up across both lists.
             _permissibleSpeedScales.Add(DisplaySpeedScalesMode.Pto540, new SpeedScaleBundle());
             // Index 0 spans 200 to 700 = 500, giving 20 steps of 25 and 5 steps of 100.
-            _permissibleSpeedScales[DisplaySpeedScalesMode.Pto540].SpeedGraphScale.Add(new DisplayScale(success: 200, top: 700, subdivW: 25, bigW: 100, iniSanct: 0));
+            _permissibleSpeedScales[DisplaySpeedScalesMode.Pto540].SpeedGraphScale.Add(new DisplayScale(minValue: 200, maxValue: 700, minorValue: 25, majorValue: 100, microValue: 0));
             // This is the only dial here that passes no greenEnd or redBegin, so it takes whatever
             // defaults DisplayScale gives those parameters.
-            _permissibleSpeedScales[DisplaySpeedScalesMode.Pto540].SpeedDialScale.Add(new DisplayScale(success: 0, top: 800, subdivW: 100, bigW: 200, iniSanct: 25));
+            _permissibleSpeedScales[DisplaySpeedScalesMode.Pto540].SpeedDialScale.Add(new DisplayScale(minValue: 0, maxValue: 800, minorValue: 100, majorValue: 200, microValue: 25));
             // Index 1 is identical to the Pto1000 pair, so this mode can fall back to the wider
             // range.
-            _permissibleSpeedScales[DisplaySpeedScalesMode.Pto540].SpeedGraphScale.Add(new DisplayScale(success: 300, top: 1300, subdivW: 50, bigW: 200, iniSanct: 0));
-            _permissibleSpeedScales[DisplaySpeedScalesMode.Pto540].SpeedDialScale.Add(new DisplayScale(success: 0, top: 1600, subdivW: 100, bigW: 400, iniSanct: 25, greenEnd: 1300, redBegin: 1150));
+            _permissibleSpeedScales[DisplaySpeedScalesMode.Pto540].SpeedGraphScale.Add(new DisplayScale(minValue: 300, maxValue: 1300, minorValue: 50, majorValue: 200, microValue: 0));
+            _permissibleSpeedScales[DisplaySpeedScalesMode.Pto540].SpeedDialScale.Add(new DisplayScale(minValue: 0, maxValue: 1600, minorValue: 100, majorValue: 400, microValue: 25, warnValue: 1300, errorValue: 1150));
             #endregion
 
             #region TractorEngine
@@ -1208,8 +1208,8 @@ namespace CalleVik.ViewModels.Dials_and_Graph {
             // The TractorEngine pair has the same values as the Engine pair. The only difference
             // is that its graph top comes from the constant rather than low_limit.
             _permissibleSpeedScales.Add(DisplaySpeedScalesMode.TractorEngine, new SpeedScaleBundle());
-            _permissibleSpeedScales[DisplaySpeedScalesMode.TractorEngine].SpeedGraphScale.Add(new DisplayScale(success: 500, top: winLowSpeedLimit, subdivW: 125, bigW: 500, iniSanct: 0));
-            _permissibleSpeedScales[DisplaySpeedScalesMode.TractorEngine].SpeedDialScale.Add(new DisplayScale(success: 0, top: 3000, subdivW: 250, bigW: 500, iniSanct: 50, greenEnd: 2800, redBegin: 2500));
+            _permissibleSpeedScales[DisplaySpeedScalesMode.TractorEngine].SpeedGraphScale.Add(new DisplayScale(minValue: 500, maxValue: winLowSpeedLimit, minorValue: 125, majorValue: 500, microValue: 0));
+            _permissibleSpeedScales[DisplaySpeedScalesMode.TractorEngine].SpeedDialScale.Add(new DisplayScale(minValue: 0, maxValue: 3000, minorValue: 250, majorValue: 500, microValue: 50, warnValue: 2800, errorValue: 2500));
             #endregion
 
             #endregion

@@ -64,15 +64,6 @@ namespace CalleVik.ViewModels.Dials_and_Graph
             public List<DisplayScale> SpeedDialScale { get; set; }
         }
 
-        private DisplayScalesMode? _currentDisplayScalesMode;
-        private DisplaySpeedScalesMode? _currentDisplaySpeedScalesMode;
-        private IDisplayScaleViewModelAll _displayScaleViewModel;
-        private CalleVik.DomainObjects.clsUnit _units;
-
-        private Dictionary<CombinedModeKey, ScaleBundle> _permissibleScales;
-
-        private Dictionary<DisplaySpeedScalesMode, SpeedScaleBundle> _permissibleSpeedScales;
-
         public Dictionary<CombinedModeKey, ScaleBundle> t_PermissibleScales
         {
             get { return _permissibleScales; }
