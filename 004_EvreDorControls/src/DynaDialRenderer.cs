@@ -3,7 +3,7 @@ using ChartDirector;
 using CalleVik.ViewModels;
 using System.Drawing;
 
-namespace EvreDor.Controls
+namespace DynaTest.Controls
 {
     public class DynaDialRendererLimitExceededEventArgs : System.EventArgs
     { }

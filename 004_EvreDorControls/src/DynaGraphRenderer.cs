@@ -3,7 +3,7 @@ using ChartDirector;
 using CalleVik.ViewModels;
 using System.Drawing;
 
-namespace EvreDor.Controls
+namespace DynaTest.Controls
 {
     /// <summary>
     /// This holds the interpolated reading under the pointer. The reading fields stay null when
