@@ -1160,7 +1160,7 @@ namespace CalleVik.ViewModels.Dials_and_Graph {
             // The graph runs from 500 to 3000. Over that span of 2500, the 125 step fits 20 times
             // and the 500 step fits 5 times.
             _permissibleSpeedScales[DisplaySpeedScalesMode.Direct].SpeedGraphScale.Add(new DisplayScale(minValue: 500, maxValue: winLowSpeedLimit, minorValue: 125, majorValue: 500, microValue: 0));
-            // redBegin (2100) is below greenEnd (2250), so the two bands share the 2100 to 2250
+            // errorValue (2100) is below warnValue (2250), so the two bands share the 2100 to 2250
             // stretch on this dial.
             _permissibleSpeedScales[DisplaySpeedScalesMode.Direct].SpeedDialScale.Add(new DisplayScale(minValue: 0, maxValue: 3000, minorValue: 250, majorValue: 500, microValue: 50, warnValue: 2250, errorValue: 2100));
 
@@ -1194,7 +1194,7 @@ namespace CalleVik.ViewModels.Dials_and_Graph {
             _permissibleSpeedScales.Add(DisplaySpeedScalesMode.Pto540, new SpeedScaleBundle());
             // Index 0 spans 200 to 700 = 500, giving 20 steps of 25 and 5 steps of 100.
             _permissibleSpeedScales[DisplaySpeedScalesMode.Pto540].SpeedGraphScale.Add(new DisplayScale(minValue: 200, maxValue: 700, minorValue: 25, majorValue: 100, microValue: 0));
-            // This is the only dial here that passes no greenEnd or redBegin, so it takes whatever
+            // This is the only dial here that passes no warnValue or errorValue, so it takes whatever
             // defaults DisplayScale gives those parameters.
             _permissibleSpeedScales[DisplaySpeedScalesMode.Pto540].SpeedDialScale.Add(new DisplayScale(minValue: 0, maxValue: 800, minorValue: 100, majorValue: 200, microValue: 25));
             // Index 1 is identical to the Pto1000 pair, so this mode can fall back to the wider
