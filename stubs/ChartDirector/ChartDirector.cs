@@ -18,8 +18,7 @@ namespace ChartDirector
         public const int Center = 5, Right = 6, TopCenter = 8;
         public const int SquareShape = 1, CircleShape = 7, SquareSymbol = SquareShape, CircleSymbol = CircleShape;
 
-        private static string _licenseCode;
-        public static void setLicenseCode(string code) { _licenseCode = code; }
+        public static void setLicenseCode(string code) { }
 
         public static int CColor(Color c) { return ((255 - c.A) << 24) | (c.R << 16) | (c.G << 8) | c.B; }
         public static int metalColor(int c) { return c; }
