@@ -4,6 +4,8 @@ Imports System.Windows.Forms
 Imports Torrenix.CommonVBLib
 Imports Xunit
 
+' Mono's WinForms must not run on two threads at once, so the WinForms tests share one collection.
+<Collection("WinForms")>
 Public Class LogDisplayTests
     Implements IDisposable
 

@@ -3,6 +3,7 @@ Imports System.Windows.Forms
 Imports Torrenix.CommonVBLib
 Imports Xunit
 
+<Collection("WinForms")>
 Public Class NumericTextBoxTests
     ''' <summary>Gives a key to the box as typing would; True when the box takes it.</summary>
     Private Class TypedBox
