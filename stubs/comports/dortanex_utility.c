@@ -7,12 +7,13 @@
  * It lists the serial devices under /dev as COM ports: /dev/ttySi is COM(i+1), the port that
  * CommBase opens for that name, so a link /dev/ttyS9 made for the dyno stand-in shows as COM10.
  * A ttyS entry is listed when it is a link to a device that exists (a pty, /dev/ttyUSBn,
- * /dev/ttyACMn), or a device node that opens and has a UART behind it (the kernel keeps nodes for
- * legacy ports with none, type PORT_UNKNOWN). USB devices (ttyUSB, ttyACM) get their serial,
+ * /dev/ttyACMn), or a device node with a UART behind it (the kernel keeps nodes for legacy ports
+ * with none, type PORT_UNKNOWN). USB devices (ttyUSB, ttyACM) get their serial,
  * maker and product from sysfs; they reach a COM name through a ttyS link.
  * type1: 0 USB serial (ttyUSB), 1 USB modem class (ttyACM), 2 UART, 3 other (pty).
  */
 #include <dirent.h>
+#include <errno.h>
 #include <fcntl.h>
 #include <limits.h>
 #include <linux/serial.h>
@@ -61,13 +62,24 @@ static void usb_attr(const char *tty, const char *attr, char *out)
     }
 }
 
-/* A ttyS device node counts only when it opens and a UART is behind it. */
-static int uart_present(const char *path)
+/* A ttyS device node counts only when a UART is behind it: its sysfs type, or where sysfs has
+   none, TIOCGSERIAL on the opened port, is not PORT_UNKNOWN. A port another program holds
+   exclusively (EBUSY) is there. */
+static int uart_present(int index, const char *path)
 {
+    char attr[64];
+    int type = PORT_UNKNOWN;
+    snprintf(attr, sizeof attr, "/sys/class/tty/ttyS%d/type", index);
+    FILE *f = fopen(attr, "r");
+    if (f) {
+        int read = fscanf(f, "%d", &type);
+        fclose(f);
+        return read == 1 && type != PORT_UNKNOWN;
+    }
     struct serial_struct info;
     int fd = open(path, O_RDWR | O_NOCTTY | O_NONBLOCK);
     if (fd < 0)
-        return 0;
+        return errno == EBUSY;
     int ok = ioctl(fd, TIOCGSERIAL, &info) != 0 || info.type != PORT_UNKNOWN;
     close(fd);
     return ok;
@@ -81,7 +93,7 @@ static int describe(int index, DORTANEX_COM_PORTS *port)
     snprintf(path, sizeof path, "/dev/ttyS%d", index);
     if (lstat(path, &link) != 0 || stat(path, &dev) != 0 || !S_ISCHR(dev.st_mode))
         return 0;
-    if (!S_ISLNK(link.st_mode) && !uart_present(path))
+    if (!S_ISLNK(link.st_mode) && !uart_present(index, path))
         return 0;
     if (!realpath(path, target))
         return 0;
