@@ -59,10 +59,10 @@ Public Class frmTractor
             uTractor = mclsTractor.CustomerTractorDetail
 
             If iKey = clsInfoTractor.ciNewCustomerTractor Then
-                Me.Text = mresStrings.GetString(IIf(bManufacturerMode, "tEngineNew", "tTractorNew"))
+                Me.Text = mresStrings.GetString(If(bManufacturerMode, "tEngineNew", "tTractorNew"))
                 mclsTractor.RecordState = OleDatabase.RecordStatus.NewItem
             Else
-                Me.Text = mresStrings.GetString(IIf(bManufacturerMode, "tEngineEdit", "tTractorEdit"))
+                Me.Text = mresStrings.GetString(If(bManufacturerMode, "tEngineEdit", "tTractorEdit"))
                 txtRegistration.Text = uTractor.sRegistration
                 txtSerialNo.Text = uTractor.sSerialNo
                 If Not uTractor.uTractorYear.IsNull Then txtTractorYear.Text = uTractor.uTractorYear.iValue.ToString()
