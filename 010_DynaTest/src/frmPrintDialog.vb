@@ -143,11 +143,8 @@ Public Class frmPrintDialog
                 nudSpeedStep.Value = Math.Max(nudSpeedStep.Minimum, Math.Min(nudSpeedStep.Maximum, CDec(My.Settings.PrnTabRpm)))
             End If
 
-            If eMode = DynaGraph.DisplayMode.Compare Then
-                chkTable.Enabled = False
-                nudSpeedStep.Enabled = False
-                chkProgramSteps.Enabled = False
-            End If
+            chkTable.Enabled = eMode <> DynaGraph.DisplayMode.Compare
+            chkTable_CheckedChanged(chkTable, EventArgs.Empty)
         Catch ex As Exception
             DynoMain.ApplicationErrorDisplay(ex, MsgBoxStyle.Exclamation, _
                     mresStrings.GetString("eScreenLoad"), mresStrings.GetString("tError"), False)
@@ -162,6 +159,9 @@ Public Class frmPrintDialog
         If cboUnit.SelectedIndex >= 0 Then mclsUnit.Unit = CType(cboUnit.SelectedIndex, clsUnit.Units)
     End Sub
 
+    ''' <summary>
+    ''' The speed steps and program steps belong to the table.
+    ''' </summary>
     Private Sub chkTable_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkTable.CheckedChanged
         nudSpeedStep.Enabled = chkTable.Checked AndAlso chkTable.Enabled
         chkProgramSteps.Enabled = nudSpeedStep.Enabled
