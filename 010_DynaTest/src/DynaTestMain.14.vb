@@ -609,7 +609,7 @@ Partial Public Class DynaTestMain
         mbDataValid = bValid
     End Sub
 
-    Private Sub txtFuelDensity_Validated(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub txtFuelDensity_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles txtFuelDensity.Validated
         If IsNumeric(txtFuelDensity.Text) OrElse txtFuelDensity.Text.Length = 0 Then
             If clsInfoTest.ValidateFuelDensity(Unit, txtFuelDensity.Text) Then
                 meprDyno.SetError(txtFuelDensity, Nothing)
@@ -621,7 +621,7 @@ Partial Public Class DynaTestMain
         meprDyno.SetError(txtFuelDensity, clsInfoTest.FuelDensityError(Unit, mresStrings.GetString("eOutOfRange")))
     End Sub
 
-    Private Sub txtFuelFlow_Validated(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub txtFuelFlow_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles txtFuelFlow.Validated
         If IsNumeric(txtFuelFlow.Text) OrElse txtFuelFlow.Text.Length = 0 Then
             If clsInfoTest.ValidateFuelFlow(Unit, txtFuelFlow.Text) Then
                 meprDyno.SetError(txtFuelFlow, Nothing)
@@ -679,7 +679,9 @@ Partial Public Class DynaTestMain
     ''' <summary>
     ''' Shows a result box (kept in kW, Nm and rpm) in the display units, in its "Trans" box.
     ''' </summary>
-    Private Sub txtUnitAware_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub txtUnitAware_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles txtHighIdlekW.TextChanged, txtHighIdleRPM.TextChanged,
+            txtPTOSpeedkW.TextChanged, txtPTOSpeedRPM.TextChanged, txtMaxPowerkW.TextChanged, txtMaxPowerRPM.TextChanged, txtMaxTorqueNm.TextChanged,
+            txtMaxTorqueRPM.TextChanged, txtRatedPowerkW.TextChanged, txtRatedPowerRPM.TextChanged, txtRatedTorqueNm.TextChanged, txtRatedTorqueRPM.TextChanged
         Dim txtSource As TextBox = DirectCast(sender, TextBox)
         Dim txtTrans As TextBox
         Dim sFormat As String
@@ -741,6 +743,7 @@ Partial Public Class DynaTestMain
         mnuTractorTestModeEngineCtx.Checked = bEngine
         mnuTractorTestModePTO.Checked = bPTO
         mnuTractorTestModePTOCtx.Checked = bPTO
+        If cboTractorTestMode.Items.Count > _viewModel.DisplayModesSelectedIndex Then cboTractorTestMode.SelectedIndex = _viewModel.DisplayModesSelectedIndex
     End Sub
 
     ''' <summary>
