@@ -478,8 +478,12 @@ Partial Public Class DynaTestMain
             RatedSpeedMode = mclsTestInfoMain.RatedSpeedMode
             ScreenSpeedMode = uTest.TestSpeedMode
 
+            ' The view model's series are replaced by this test's points, and its summary is read
+            ' again for the test (ClearData empties both).
+            _viewModel.ClearData()
             LoadTestData(False, iTestID, mclsTestInfoMain)
             If bSelectInViewModel Then _viewModel.CurrentTestTestId = iTestID
+            _viewModel.Refresh()
 
             doValidTorqueReserveTrans()
             AccessControls(ScreenStatus.FromDatabase)
@@ -527,6 +531,11 @@ Partial Public Class DynaTestMain
             dlgTestList = New frmList2(OleDatabase.Mode.Search, mclsTestInfoMain.DBLocation, Nothing, iCount, dsTests, ManufacturerMode, False, TestID)
             If dlgTestList.ShowDialog = DialogResult.OK AndAlso dlgTestList.KeyID > 0 Then
                 Dim bRecomputed As Boolean
+                ' The view model keeps the series it is given, so both start again from the shown
+                ' test's points.
+                _viewModel.ClearData()
+                LoadTestData(False, TestID, mclsTestInfoMain)
+                _viewModel.Refresh()
                 mclsTestInfoCompare.Retrieve(dlgTestList.KeyID, bRecomputed)
                 _viewModel.AlternateTestTestId = dlgTestList.KeyID
                 LoadTestData(True, dlgTestList.KeyID, mclsTestInfoCompare)
