@@ -653,10 +653,10 @@ Partial Public Class DynaTestMain
         ' btnCustomer opens a picker seeded with the typed name. The menu and toolbar entries open
         ' the full list with no filter.
         If sender Is btnCustomer Then
-            purpose = frmListViewConfiguration.ScreenPurpose.Select4
+            purpose = frmListViewConfiguration.ScreenPurpose.Search
             initialFilter = txtCustomerName.Text
         Else
-            purpose = frmListViewConfiguration.ScreenPurpose.List_Edit
+            purpose = frmListViewConfiguration.ScreenPurpose.ListAll
             initialFilter = ""
         End If
         isEditable = False
@@ -670,7 +670,7 @@ Partial Public Class DynaTestMain
     ''' because .Value is read without a check. The dialog is disposed by Using.
     ''' </summary>
     Private Sub SearchListCustomer(screenPurpose As frmListViewConfiguration.ScreenPurpose, isEditable As Boolean, initialFilter As String)
-        Using clsFormList As New frmListView(frmListView.MasterDataType.Customers,
+        Using clsFormList As New frmListView(frmListView.MasterDataType.Customer,
                                               Me._masterDataViewModel, screenPurpose, isEditable, _viewModel.TestType.IsEngineTestType(), initialFilter)
             If clsFormList.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 Dim currentCustomerDO As CustomerDO = DirectCast(clsFormList.CurrentItem, CustomerDO)
@@ -689,10 +689,10 @@ Partial Public Class DynaTestMain
         ' The registration button opens a picker filtered by the typed registration. The other
         ' entries open the full list.
         If sender Is btnTractorRegistrationSelect Then
-            purpose = frmListViewConfiguration.ScreenPurpose.Select4
+            purpose = frmListViewConfiguration.ScreenPurpose.Search
             initialFilter = txtRegistration.Text
         Else
-            purpose = frmListViewConfiguration.ScreenPurpose.List_Edit
+            purpose = frmListViewConfiguration.ScreenPurpose.ListAll
             initialFilter = ""
         End If
         isEditable = False
@@ -705,7 +705,7 @@ Partial Public Class DynaTestMain
     ''' </summary>
     Private Sub Find_CustEngineNew(sender As Object, e As EventArgs) Handles btnTractorSerialNoSelect.Click
 
-        Dim purpose As frmListViewConfiguration.ScreenPurpose = frmListViewConfiguration.ScreenPurpose.Select4
+        Dim purpose As frmListViewConfiguration.ScreenPurpose = frmListViewConfiguration.ScreenPurpose.Search
         Dim isEditable As Boolean = False
         Dim initialFilter As String
 
@@ -719,7 +719,7 @@ Partial Public Class DynaTestMain
     ''' Only an OK result loads the chosen customer tractor. Its CustTractorId must have a value.
     ''' </summary>
     Private Sub SearchListCustTractor(screenPurpose As frmListViewConfiguration.ScreenPurpose, isEditable As Boolean, initialFilter As String)
-        Using clsFormList As New frmListView(frmListView.MasterDataType.CustomerTractors,
+        Using clsFormList As New frmListView(frmListView.MasterDataType.CustomerTractor,
                                               Me._masterDataViewModel, screenPurpose, isEditable, _viewModel.TestType.IsEngineTestType(), initialFilter)
 
             If clsFormList.ShowDialog = System.Windows.Forms.DialogResult.OK Then
@@ -736,7 +736,7 @@ Partial Public Class DynaTestMain
     ''' text.
     ''' </summary>
     Private Sub Find_TractorNew(sender As Object, e As EventArgs) Handles mnuSearchTractorModel.Click, btnSearchTractorModel.Click, btnSearchFormTractorModel.Click
-        Dim purpose As frmListViewConfiguration.ScreenPurpose = frmListViewConfiguration.ScreenPurpose.Select4
+        Dim purpose As frmListViewConfiguration.ScreenPurpose = frmListViewConfiguration.ScreenPurpose.Search
         Dim isEditable As Boolean
         Dim initialFilter As String
 
@@ -757,7 +757,7 @@ Partial Public Class DynaTestMain
     ''' </summary>
     Private Sub SearchListTractor(screenPurpose As frmListViewConfiguration.ScreenPurpose, isEditable As Boolean, initialFilter As String)
 
-        Using clsFormList As New frmListView(frmListView.MasterDataType.Tractors,
+        Using clsFormList As New frmListView(frmListView.MasterDataType.Tractor,
                                               Me._masterDataViewModel, screenPurpose, isEditable, _viewModel.TestType.IsEngineTestType(), initialFilter)
             If clsFormList.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 Dim tractorDO As TractorDO = DirectCast(clsFormList.CurrentItem, TractorDO)

@@ -1,4 +1,4 @@
-namespace EvreDor.Views
+namespace DynaTest.Views
 {
     /// <summary>
     /// Names of the icon resources used by the views.

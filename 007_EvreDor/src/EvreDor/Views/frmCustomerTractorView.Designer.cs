@@ -1,4 +1,4 @@
-namespace EvreDor.Views
+namespace DynaTest.Views
 {
 	partial class frmCustomerTractorView
 	{

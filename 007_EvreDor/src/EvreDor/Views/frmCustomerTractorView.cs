@@ -7,7 +7,7 @@ using CalleVik.Utils;
 using CalleVik.ViewModels;
 using Equin.ApplicationFramework;
 
-namespace EvreDor.Views
+namespace DynaTest.Views
 {
 	public partial class frmCustomerTractorView : Form
 	{

@@ -1,4 +1,4 @@
-namespace EvreDor.Views
+namespace DynaTest.Views
 {
     /// <summary>
     /// Dialog for entering or editing the view model's CurrentCustomer. Typed values are pushed

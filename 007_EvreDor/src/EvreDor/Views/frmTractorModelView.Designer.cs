@@ -2,7 +2,7 @@ using System.ComponentModel;
 using System.Drawing;
 using System.Windows.Forms;
 
-namespace EvreDor.Views
+namespace DynaTest.Views
 {
     public partial class frmTractorModelView : Form
     {

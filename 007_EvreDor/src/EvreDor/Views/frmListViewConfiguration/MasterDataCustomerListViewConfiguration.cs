@@ -9,7 +9,7 @@ using System.Drawing;
 using CalleVik.ViewModels;
 using System.ComponentModel;
 
-namespace EvreDor.Views.frmListViewConfiguration
+namespace DynaTest.Views.frmListViewConfiguration
 {
     /// <summary>
     /// Class used to view and maintain customer data from the master data manager.
@@ -49,12 +49,12 @@ namespace EvreDor.Views.frmListViewConfiguration
         {
             get
             {
-                // Selection and Filtering share one title. Any other ScreenPurpose value throws
+                // Search and ListAll share one title. Any other ScreenPurpose value throws
                 // rather than showing an empty caption.
                 switch (this.ScreenPurpose)
                 {
-                    case ScreenPurpose.Selection:
-                    case ScreenPurpose.Filtering:
+                    case ScreenPurpose.Search:
+                    case ScreenPurpose.ListAll:
                         return StringResource.GetString("iCustomersSelect");
                     case ScreenPurpose.Maintenance:
                         return StringResource.GetString("iCustomersMaintain");
@@ -73,8 +73,8 @@ namespace EvreDor.Views.frmListViewConfiguration
             {
                 switch (this.ScreenPurpose)
                 {
-                    case ScreenPurpose.Selection:
-                    case ScreenPurpose.Filtering:
+                    case ScreenPurpose.Search:
+                    case ScreenPurpose.ListAll:
                         return IconResource.GetIcon(IconResouceConstants.gciCustomers16x16);
                     case ScreenPurpose.Maintenance:
                         return IconResource.GetIcon(IconResouceConstants.gciCustomerDelete16x16);

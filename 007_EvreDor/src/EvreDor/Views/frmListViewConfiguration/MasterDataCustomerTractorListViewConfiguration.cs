@@ -9,7 +9,7 @@ using CalleVik.Utils;
 using System.Drawing;
 using System.ComponentModel;
 
-namespace EvreDor.Views.frmListViewConfiguration
+namespace DynaTest.Views.frmListViewConfiguration
 {
     /// <summary>
     /// Class used to view and maintain customer tractor data from the master data manager.
@@ -53,12 +53,12 @@ namespace EvreDor.Views.frmListViewConfiguration
         {
             get
             {
-                // Four captions exist for Selection and Filtering: edit or select, each for
+                // Four captions exist for Search and ListAll: edit or select, each for
                 // engines (manufacturer mode) or tractors.
                 switch (this.ScreenPurpose)
                 {
-                    case ScreenPurpose.Selection:
-                    case ScreenPurpose.Filtering:
+                    case ScreenPurpose.Search:
+                    case ScreenPurpose.ListAll:
                         if (IsEditable)
                         {
                             if (IsManufacturerMode)
@@ -106,8 +106,8 @@ namespace EvreDor.Views.frmListViewConfiguration
             {                
                 switch (this.ScreenPurpose)
                 {
-                    case ScreenPurpose.Selection:
-                    case ScreenPurpose.Filtering:
+                    case ScreenPurpose.Search:
+                    case ScreenPurpose.ListAll:
                         return IconResource.GetIcon(IconResouceConstants.gciCustomerEquipment16x16);
                     case ScreenPurpose.Maintenance:
                         return IconResource.GetIcon(IconResouceConstants.gciCustomerEquipmentDelete16x16);

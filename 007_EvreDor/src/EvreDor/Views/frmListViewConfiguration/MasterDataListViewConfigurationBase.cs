@@ -5,7 +5,7 @@ using Equin.ApplicationFramework;
 using System.Drawing;
 using CalleVik.Utils;
 
-namespace EvreDor.Views.frmListViewConfiguration
+namespace DynaTest.Views.frmListViewConfiguration
 {
     /// <summary>
     /// Base class for the configurtion class to configure the master data
@@ -294,13 +294,13 @@ namespace EvreDor.Views.frmListViewConfiguration
             get
             {
                 string buttonText = string.Empty;
-                // Selection and Filtering return straight away with an edit or select caption,
+                // Search and ListAll return straight away with an edit or select caption,
                 // while Maintenance falls through to the shared return. An unknown purpose throws
                 // instead of showing an empty button.
                 switch (this.ScreenPurpose)
                 {
-                    case ScreenPurpose.Selection:
-                    case ScreenPurpose.Filtering:
+                    case ScreenPurpose.Search:
+                    case ScreenPurpose.ListAll:
                         if (IsEditable)
                         {
                             buttonText = StringResource.GetString("iEditButton");

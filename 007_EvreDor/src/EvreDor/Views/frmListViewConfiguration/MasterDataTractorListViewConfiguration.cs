@@ -9,7 +9,7 @@ using CalleVik.ViewModels;
 using CalleVik.Utils;
 using System.ComponentModel;
 
-namespace EvreDor.Views.frmListViewConfiguration
+namespace DynaTest.Views.frmListViewConfiguration
 {
     /// <summary>
     /// Class used to view and maintain tractor model data from the master data manager.
@@ -47,12 +47,12 @@ namespace EvreDor.Views.frmListViewConfiguration
         {
             get
             {
-                // Selection and Filtering pick between edit and select captions for engine or
+                // Search and ListAll pick between edit and select captions for engine or
                 // tractor models. Maintenance depends only on the mode.
                 switch (this.ScreenPurpose)
                 {
-                    case ScreenPurpose.Selection:
-                    case ScreenPurpose.Filtering:
+                    case ScreenPurpose.Search:
+                    case ScreenPurpose.ListAll:
                         if (IsEditable)
                         {
                             if (IsManufacturerMode)
@@ -101,8 +101,8 @@ namespace EvreDor.Views.frmListViewConfiguration
             {
                 switch (this.ScreenPurpose)
                 {
-                    case ScreenPurpose.Selection:
-                    case ScreenPurpose.Filtering:
+                    case ScreenPurpose.Search:
+                    case ScreenPurpose.ListAll:
                         return IconResource.GetIcon(IconResouceConstants.gciTractorModel16x16);
                     case ScreenPurpose.Maintenance:
                         return IconResource.GetIcon(IconResouceConstants.gciTractorModelDelete16x16);
