@@ -28,14 +28,18 @@ Public Class clsProcessCheck
         ' also counts as a duplicate.
         For I = 0 To aProcesses.Length - 1
             objProcess = aProcesses(I)
-            If CurrentProcess.ProcessName = objProcess.ProcessName Then
-                ' We have at least 2 instances running so get out of here.
-                If CurrentProcess.Id <> objProcess.Id Then
-                    mbDuplicate = True
-                    Exit Sub
-                End If
+            Try
+                If CurrentProcess.ProcessName = objProcess.ProcessName Then
+                    ' We have at least 2 instances running so get out of here.
+                    If CurrentProcess.Id <> objProcess.Id Then
+                        mbDuplicate = True
+                        Exit Sub
+                    End If
 
-            End If
+                End If
+            Catch ex As InvalidOperationException
+                ' The process ended after the list was taken, so it has no name to compare.
+            End Try
         Next I
 
     End Sub
