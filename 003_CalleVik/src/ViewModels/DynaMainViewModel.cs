@@ -115,7 +115,6 @@ namespace CalleVik.ViewModels
             _testType.TestType = CalleVik.DomainObjects.TestType.Tractor;
             _tractorTestModeDesired.TractorTestMode = TractorTestMode.TractorPTO;
             SetDescriptions();
-            QueryCanExecuteAll();
         }
 
         private INJFCommand BuildCommand(string name, Action<object> execute, Func<bool> canExecute)
