@@ -234,6 +234,9 @@ namespace CalleVik.ViewModels
             _testRepository.InvalidateCache();
         }
 
+        /// <summary>
+        /// Both tests are read again from the database under the ids they have.
+        /// </summary>
         public void Refresh()
         {
             _testRepository.InvalidateCache();
