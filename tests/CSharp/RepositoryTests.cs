@@ -4,18 +4,16 @@ using System.Linq;
 using DynaTest.DataAccess;
 using DynaTest.DataAccess.RepositoriesImpl;
 using DynaTest.DataAccessObjects;
-using Mono.Data.Sqlite;
 using Xunit;
 
 // Each test runs on a fresh database made from the shipped schema, as the build makes the blank one.
 public class RepositoryTests : IDisposable
 {
-    private readonly string _dbFile = Path.Combine(Path.GetTempPath(), Guid.NewGuid() + ".mdb");
+    private readonly string _dbFile = TestDatabase.Create();
     private readonly DatabaseLocation _location = new DatabaseLocation();
 
     public RepositoryTests()
     {
-        Execute(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SigmaDynaTestBlank.sql")));
         _location.DBLocation = _dbFile;
     }
 
@@ -26,15 +24,7 @@ public class RepositoryTests : IDisposable
 
     private void Execute(string sql)
     {
-        using (var connection = new SqliteConnection("Data Source=" + _dbFile))
-        {
-            connection.Open();
-            using (var command = connection.CreateCommand())
-            {
-                command.CommandText = sql;
-                command.ExecuteNonQuery();
-            }
-        }
+        TestDatabase.Execute(_dbFile, sql);
     }
 
     [Fact]

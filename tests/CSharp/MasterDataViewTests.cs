@@ -1,0 +1,52 @@
+using System.Drawing;
+using System.Linq;
+using System.Windows.Forms;
+using CalleVik.DomainCollections;
+using CalleVik.Utils;
+using CalleVik.ViewModels;
+using DynaTest.DataAccess;
+using DynaTest.DataAccess.RepositoriesImpl;
+using DynaTest.DataAccessObjects;
+using DynaTest.Views;
+using DynaTest.Views.frmListViewConfiguration;
+using Xunit;
+
+[Collection("CalleVik commands")]
+public class MasterDataViewTests
+{
+    private class Resources : IStringResource, IIconResource, ISimpleLog
+    {
+        public string GetString(string tag) { return tag; }
+        public Icon GetIcon(string iconName) { return SystemIcons.Application; }
+        public void LogMessage(string message, bool info = false, bool timeStamp = true) { }
+    }
+
+    [Fact]
+    public void ListFiltersCustomersFromTheDatabaseAndReturnsTheSelectedOne()
+    {
+        var location = new DatabaseLocation { DBLocation = TestDatabase.Create() };
+        var customers = new CustomerRepository(location);
+        customers.SaveCustomer(new CustomerDao { CustomerName = "Smith Farm" });
+        customers.SaveCustomer(new CustomerDao { CustomerName = "Jones", ContactName = "Ann Smith" });
+        customers.SaveCustomer(new CustomerDao { CustomerName = "Brown" });
+        var resources = new Resources();
+        var viewModel = new MasterDataViewModel(resources, resources, resources,
+            new CustomerTractorCollection(new CustomerTractorRepository(location)), new CustomerCollection(customers),
+            new TractorCollection(new TractorRepository(location)), new ManufacturerCollection(new ManufacturerRepository(location)));
+
+        using (var form = new frmListView(frmListView.MasterDataType.Customer, viewModel, ScreenPurpose.Search, false, false, "smi"))
+        {
+            form.Show();
+            DataGridView grid = form.Controls.Find("dgrdList2", true).OfType<DataGridView>().Single();
+            Assert.Equal(2, grid.Rows.Count);
+            Assert.Equal("Smith Farm", (string)form.CurrentItem.CustomerName);
+
+            grid.Rows[1].Selected = true;
+            grid.CurrentCell = grid.Rows[1].Cells[1];
+            Assert.Equal("Jones", (string)form.CurrentItem.CustomerName);
+
+            form.txtSearch.Text = "";
+            Assert.Equal(3, grid.Rows.Count);
+        }
+    }
+}
