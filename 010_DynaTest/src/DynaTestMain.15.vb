@@ -233,10 +233,15 @@ Partial Public Class DynaTestMain
             _graphUpdateRequired = False
         End SyncLock
 
-        If bPower Then m_powerChartViewer.Image = m_powerDial.DialImage
-        If bSpeed Then m_speedChartViewer.Image = m_speedDial.DialImage
-        If bTorque Then m_torqueChartViewer.Image = m_torqueDial.DialImage
-        If bGraph Then m_graphChartViewer.Image = m_graph.GraphImage
+        ' The timer runs from the form's creation, also under its start-up messages.
+        Try
+            If bPower Then m_powerChartViewer.Image = m_powerDial.DialImage
+            If bSpeed Then m_speedChartViewer.Image = m_speedDial.DialImage
+            If bTorque Then m_torqueChartViewer.Image = m_torqueDial.DialImage
+            If bGraph Then m_graphChartViewer.Image = m_graph.GraphImage
+        Catch ex As Exception
+            gclsLog.LogException(ex, "DynaTestMain: tmrAnimation")
+        End Try
     End Sub
 
     ''' <summary>
@@ -254,11 +259,16 @@ Partial Public Class DynaTestMain
         Else
             clsDial = m_torqueDial : cvwDial = m_torqueChartViewer
         End If
-        If clsDial Is Nothing OrElse cvwDial Is Nothing Then Return
+        ' A panel laid out to nothing has no dial to draw.
+        If clsDial Is Nothing OrElse cvwDial Is Nothing OrElse panDial.ClientSize.Width = 0 OrElse panDial.ClientSize.Height = 0 Then Return
 
-        clsDial.DialSize = panDial.ClientSize
-        cvwDial.Size = panDial.ClientSize
-        cvwDial.Image = clsDial.DialImage
+        Try
+            clsDial.DialSize = panDial.ClientSize
+            cvwDial.Size = panDial.ClientSize
+            cvwDial.Image = clsDial.DialImage
+        Catch ex As Exception
+            gclsLog.LogException(ex, "DynaTestMain: Dial Resize")
+        End Try
     End Sub
 
     ''' <summary>
