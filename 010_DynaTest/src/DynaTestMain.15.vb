@@ -238,7 +238,11 @@ Partial Public Class DynaTestMain
             If bPower Then m_powerChartViewer.Image = m_powerDial.DialImage
             If bSpeed Then m_speedChartViewer.Image = m_speedDial.DialImage
             If bTorque Then m_torqueChartViewer.Image = m_torqueDial.DialImage
-            If bGraph Then m_graphChartViewer.Image = m_graph.GraphImage
+            If bGraph Then
+                ' The graph is drawn at the size SizeGraphAndDial gives it; its viewer fits it.
+                m_graphChartViewer.Image = m_graph.GraphImage
+                m_graphChartViewer.Size = m_graph.GraphSize
+            End If
         Catch ex As Exception
             gclsLog.LogException(ex, "DynaTestMain: tmrAnimation")
         End Try
@@ -276,7 +280,6 @@ Partial Public Class DynaTestMain
     ''' </summary>
     Private Sub rightContainer_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles rightContainer.Resize
         SizeGraphAndDial()
-        If m_graphChartViewer IsNot Nothing Then m_graphChartViewer.Size = rightContainer.Panel1.ClientSize
     End Sub
 
 #End Region
