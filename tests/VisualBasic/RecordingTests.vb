@@ -1,7 +1,3 @@
-' Waits for 010 to compile: then rename to RecordingTests.vb; VisualBasicTests.vbproj then needs
-' <ProjectReference Include="..\..\010_DynaTest\src\DynaTest.vbproj" /> (it brings SigmaDynaTestBlank.mdb
-' along) and <Reference Include="Mono.Data.Sqlite"> with HintPath /usr/lib/mono/4.5/Mono.Data.Sqlite.dll.
-' All four passed so (with DynaMainViewModel from f-viewmodel and 006's OleDb stand-in from c1-oledb).
 Option Strict Off
 
 Imports System.Diagnostics
