@@ -147,6 +147,9 @@ namespace ChartDirector
             {
                 double a = Angle(startValue), e = Angle(endValue);
                 int r = _radius - 4;
+                // A meter laid out smaller than its zone band (a form not yet sized) shows none.
+                if (r <= 0)
+                    return;
                 using (var p = new Pen(Chart.ToColor(color), 8))
                     g.DrawArc(p, _cx - r, _cy - r, 2 * r, 2 * r, (float)(a - 90), (float)(e - a));
             });
