@@ -138,11 +138,14 @@ Partial Public Class DynaTestMain
             End Select
 
             If bStarted Then
+                Dim dStart As Date = Now
                 mclsTestInfoMain.RecordState = OleDatabase.RecordStatus.NewItem
                 mclsTestInfoMain.Changed = True
+                ' The start is saved from the label (GetScreenData) and by the view model's save.
                 For Each lblStart As Label In {lblStartTimeTest, lblStartTimeCustomer, lblStartTimeTractor, lblStartTimeCond}
-                    lblStart.Text = Now.ToShortDateString & " " & Now.ToShortTimeString
+                    lblStart.Text = dStart.ToShortDateString & " " & dStart.ToShortTimeString
                 Next
+                _viewModel.CurrentTestTestStartedAt = dStart
                 AccessControls(ScreenStatus.InProgress)
             Else
                 AccessControls(ScreenStatus.Cleared)
