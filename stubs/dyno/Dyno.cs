@@ -1,6 +1,8 @@
 // Stand-in for the dyno: the dynamometer's controller at the far end of DynaTest's serial line,
 // which can't be had here. It makes a socat pty pair, links the program's end at /dev/ttyS(n-1)
-// so that COMn reaches it, and speaks the frame protocol of 002's CommDynoBase and 010's
+// so that COMn reaches it, enters COMn in the serial device map while it runs (the registry's
+// HARDWARE\DEVICEMAP\SERIALCOMM, where Windows lists the ports present and the program's
+// Tools, Comms menu reads them), and speaks the frame protocol of 002's CommDynoBase and 010's
 // DynoState on its own end: the 0x11 status frame (29 bytes) on its own clock, and the 0x11
 // control packet (13 bytes) that the program sends back. Speed, power and field follow the
 // control mode and set-point with a plain first-order lag.
@@ -11,6 +13,7 @@ using System.Collections.Generic;
 using System.Diagnostics;
 using System.IO;
 using System.Threading;
+using Microsoft.Win32;
 
 namespace DynoStandIn
 {
@@ -28,7 +31,8 @@ namespace DynoStandIn
         private static int miHeardTick = Environment.TickCount - mciQuietMs;
 
         private static Process mSocat;
-        private static string msLink, msEnd;
+        private static string msLink, msEnd, msDevice;
+        private const string mcsDeviceMap = @"HARDWARE\DEVICEMAP\SERIALCOMM";
 
         public static int Main(string[] args)
         {
@@ -59,6 +63,9 @@ namespace DynoStandIn
                 FileStream rx = new FileStream(msEnd, FileMode.Open, FileAccess.Read, FileShare.ReadWrite);
                 FileStream tx = new FileStream(msEnd, FileMode.Open, FileAccess.Write, FileShare.ReadWrite);
                 new Thread(() => Receive(rx)) { IsBackground = true }.Start();
+                msDevice = @"\Device\Serial" + (com - 1);
+                using (RegistryKey key = Registry.LocalMachine.CreateSubKey(mcsDeviceMap))
+                    key.SetValue(msDevice, "COM" + com);
                 Console.WriteLine("Dyno on COM{0} ({1}); Ctrl-C stops it.", com, msLink);
 
                 Model model = new Model();
@@ -102,6 +109,9 @@ namespace DynoStandIn
             }
             catch (InvalidOperationException) { }
             File.Delete(msLink);
+            if (msDevice != null)
+                using (RegistryKey key = Registry.LocalMachine.OpenSubKey(mcsDeviceMap, true))
+                    if (key != null) key.DeleteValue(msDevice, false);
             File.Delete(msEnd);
         }
 
