@@ -63,9 +63,17 @@ namespace DynoStandIn
                 FileStream rx = new FileStream(msEnd, FileMode.Open, FileAccess.Read, FileShare.ReadWrite);
                 FileStream tx = new FileStream(msEnd, FileMode.Open, FileAccess.Write, FileShare.ReadWrite);
                 new Thread(() => Receive(rx)) { IsBackground = true }.Start();
-                msDevice = @"\Device\Serial" + (com - 1);
-                using (RegistryKey key = Registry.LocalMachine.CreateSubKey(mcsDeviceMap))
-                    key.SetValue(msDevice, "COM" + com);
+                try
+                {
+                    using (RegistryKey key = Registry.LocalMachine.CreateSubKey(mcsDeviceMap))
+                        key.SetValue(@"\Device\Serial" + (com - 1), "COM" + com);
+                    msDevice = @"\Device\Serial" + (com - 1);
+                }
+                catch (UnauthorizedAccessException e)
+                {
+                    // Mono keeps the machine's registry under /etc/mono/registry.
+                    Console.Error.WriteLine("COM{0} is not in the device map: {1}", com, e.Message);
+                }
                 Console.WriteLine("Dyno on COM{0} ({1}); Ctrl-C stops it.", com, msLink);
 
                 Model model = new Model();
