@@ -119,7 +119,11 @@ namespace DynoStandIn
             File.Delete(msLink);
             if (msDevice != null)
                 using (RegistryKey key = Registry.LocalMachine.OpenSubKey(mcsDeviceMap, true))
-                    if (key != null) key.DeleteValue(msDevice, false);
+                    if (key != null)
+                    {
+                        key.DeleteValue(msDevice, false);
+                        key.Flush();
+                    }
             File.Delete(msEnd);
         }
 
