@@ -48,7 +48,6 @@ Partial Public Class DynaTestMain
             mclsDynoState.UserMode = DynoState.CtrlMode.POWER
         ElseIf sender Is radModeSpeedProgram Then
             mclsDynoState.UserMode = DynoState.CtrlMode.SPEEDPROGRAM
-            SetSpeedProgramText()
         Else
             mclsDynoState.UserMode = DynoState.CtrlMode.AUTOMode
         End If
