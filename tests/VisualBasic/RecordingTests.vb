@@ -143,17 +143,16 @@ Public Class RecordingTests
     End Sub
 
     <Fact>
-    Public Sub SaveOfATestNoRunStartedIsRefused()
-        RecordRun()
-        Dim lPoints As Long = TestDataRows("tTestData")
-        Dim clsTest As New clsInfoTest(msDb, clsInfoTest.ciNewTest)
-        clsTest.Clear()
-        clsTest.Changed = True
+    Public Sub RunWithoutLoadHasNoDataToSave()
+        SendStatus(1100, 0, 0, True, 500)
+        mclsDyno.UserMode = DynoState.CtrlMode.SPEED
+        Assert.True(mclsDyno.SignalStartTest())
+        SendStatus(1100, 0, 0, True, 3000)
+        mclsDyno.StopTest()
 
-        Assert.False(clsTest.Save(clsTest.TestDetail))
-
-        Assert.Equal(0, TestDataRows("aTest"))
-        Assert.Equal(lPoints, TestDataRows("tTestData"))
+        ' Its points are staged, but Save stays disabled and CheckSave drops them (no Data).
+        Assert.InRange(TestDataRows("tTestData"), 4, 8)
+        Assert.False(mclsDyno.Data)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
