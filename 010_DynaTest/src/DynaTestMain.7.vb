@@ -182,6 +182,10 @@ Partial Public Class DynaTestMain
         ' report document's default page settings, so the margins set here are the ones the report
         ' prints with.
         mdlgPageSetup.Document = mprnTestReport
+        muTestReport.clsUnit = New CalleVik.DomainObjects.clsUnit()
+        ' Without a printer the page settings can't be read (InvalidPrinterException), and printing
+        ' stays off (PrintAllowed).
+        If Not mbPrinterSetup Then Return
         ' Page margins are in hundredths of an inch.
         mdlgPageSetup.PageSettings.Margins.Top = mciDefaultMarginEnds
         mdlgPageSetup.PageSettings.Margins.Left = mciDefaultMarginSides
@@ -195,8 +199,6 @@ Partial Public Class DynaTestMain
         mdlgPageSetup.MinMargins.Bottom = CInt(PageMargins(mcfMinMargin))
         ' The user can't change orientation in the page setup dialog.
         mdlgPageSetup.AllowOrientation = False
-
-        muTestReport.clsUnit = New CalleVik.DomainObjects.clsUnit()
     End Sub
     ''' <summary>
     ''' This sets the thread's UI culture from Language and builds the one-decimal and zero-decimal
