@@ -266,11 +266,12 @@ Partial Public Class DynaTestMain
             clsDial = m_torqueDial : cvwDial = m_torqueChartViewer
         End If
         ' A panel laid out to nothing has no dial to draw.
-        If clsDial Is Nothing OrElse cvwDial Is Nothing OrElse panDial.ClientSize.Width = 0 OrElse panDial.ClientSize.Height = 0 Then Return
+        If clsDial Is Nothing OrElse cvwDial Is Nothing OrElse panDial.Width = 0 OrElse panDial.Height = 0 Then Return
 
         Try
-            clsDial.DialSize = panDial.ClientSize
-            cvwDial.Size = panDial.ClientSize
+            ' The panel's size, as SizeGraphAndDial gives it.
+            clsDial.DialSize = panDial.Size
+            cvwDial.Size = panDial.Size
             cvwDial.Image = clsDial.DialImage
         Catch ex As Exception
             gclsLog.LogException(ex, "DynaTestMain: Dial Resize")
