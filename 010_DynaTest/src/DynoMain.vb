@@ -57,7 +57,7 @@ Namespace BusinessLogic
 
         ''' <summary>
         ''' The database the DatabaseLocation setting names (a new one in the program's data folder
-        ''' when it names none), made from the blank database when the file is missing, and
+        ''' when it names none), made from the blank database beside DynaTest.exe when the file is missing, and
         ''' upgraded to the version this program needs. Empty, after a message, when there is no
         ''' usable database.
         ''' </summary>
@@ -74,7 +74,7 @@ Namespace BusinessLogic
                 If Not File.Exists(sDBLocation) Then
                     Dim csbBlank As New System.Data.Common.DbConnectionStringBuilder() With {
                         .ConnectionString = My.Settings.SigmaDynaTestBlankConnectionString}
-                    Dim sBlank As String = Path.Combine(Application.StartupPath, CStr(csbBlank("Data Source")))
+                    Dim sBlank As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, CStr(csbBlank("Data Source")))
                     If Not File.Exists(sBlank) Then
                         gclsLog.Message(MsgBoxStyle.Critical, gclsLog.GetString("eBlankDBMissing") & Environment.NewLine & sBlank, "tError", True)
                         Return String.Empty
