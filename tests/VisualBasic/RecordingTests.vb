@@ -1,0 +1,169 @@
+Option Strict Off
+
+Imports System.Diagnostics
+Imports System.IO
+Imports System.Threading
+Imports CalleVik.DomainObjects
+Imports DynaTest
+Imports DynaTest.BusinessLogic
+Imports Xunit
+
+''' <summary>
+''' Recording a test as the main form joins it (SetDatabase, SetCommsOpen and the Start, Stop and
+''' Save handlers): a DynoState over SerialComms on a socat pty pair whose other end the test
+''' plays as the dyno, on a database copied from the blank one.
+''' </summary>
+Public Class RecordingTests
+    Implements IDisposable
+
+    Private ReadOnly msDir As String = Path.Combine(Path.GetTempPath(), "recording-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly msDb As String = Path.Combine(msDir, "SigmaDynaTest.mdb")
+    Private ReadOnly mSocat As Process
+    Private ReadOnly mfsDevice As FileStream
+    Private ReadOnly mclsComms As New SerialComms
+    Private ReadOnly mclsDyno As DynoState
+
+    Public Sub New()
+        Directory.CreateDirectory(msDir)
+        File.Copy(Path.Combine(AppContext.BaseDirectory, "SigmaDynaTestBlank.mdb"), msDb)
+        DynoMain.gclsLog = New LogDisplayDyno(msDir, "RecordingTests.log")
+
+        Dim sPort As String = Path.Combine(msDir, "port")
+        Dim sDevice As String = Path.Combine(msDir, "device")
+        mSocat = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,link=" & sPort & " pty,raw,echo=0,link=" & sDevice) With {.UseShellExecute = False})
+        Dim sw As Stopwatch = Stopwatch.StartNew()
+        While Not (File.Exists(sPort) AndAlso File.Exists(sDevice)) AndAlso sw.ElapsedMilliseconds < 5000
+            Thread.Sleep(20)
+        End While
+        mfsDevice = New FileStream(sDevice, FileMode.Open, FileAccess.Write, FileShare.ReadWrite)
+
+        mclsComms.Port = sPort
+        Assert.True(mclsComms.Open())
+        mclsDyno = New DynoState(msDb, DynoMain.gclsLog, 250, False, mclsComms, clsUnit.Units.SI)
+    End Sub
+
+    ''' <summary>
+    ''' Sends the dyno's status frame for about the given time, one every 100 ms: running OK on the
+    ''' PTO, with the speed (rpm), power (kW) and field (%) given. The frame is the marker 0x0A, the
+    ''' 29-byte packet with each 0x0A doubled, and the one's complement of its byte sum.
+    ''' </summary>
+    Private Sub SendStatus(ByVal fSpeed As Single, ByVal fPower As Single, ByVal fField As Single, ByVal bStable As Boolean, ByVal iMilliseconds As Integer)
+        Dim byPacket(28) As Byte
+        byPacket(0) = &H11
+        Dim SetWord = Sub(iAt As Integer, iValue As Integer)
+                          byPacket(iAt) = CByte(iValue >> 8 And &HFF)
+                          byPacket(iAt + 1) = CByte(iValue And &HFF)
+                      End Sub
+        SetWord(19, CInt(fPower * 100))
+        SetWord(21, CInt(fSpeed * 10))
+        SetWord(23, CInt(fField * 320))
+        byPacket(25) = &H1 Or (1 << 3)
+        byPacket(26) = CByte(If(bStable, &H1, 0) Or (1 << 3))
+
+        Dim lstFrame As New List(Of Byte) From {&HA}
+        Dim iSum As Integer
+        For Each byData As Byte In byPacket
+            If byData = &HA Then lstFrame.Add(&HA)
+            lstFrame.Add(byData)
+            iSum += byData
+        Next
+        lstFrame.Add(CByte(Not iSum And &HFF))
+
+        Dim sw As Stopwatch = Stopwatch.StartNew()
+        Do
+            mfsDevice.Write(lstFrame.ToArray(), 0, lstFrame.Count)
+            mfsDevice.Flush()
+            Thread.Sleep(100)
+        Loop While sw.ElapsedMilliseconds < iMilliseconds
+    End Sub
+
+    Private Function TestDataRows(ByVal sTable As String) As Long
+        Using dbConnection As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & msDb)
+            dbConnection.Open()
+            Using dbCommand As New Mono.Data.Sqlite.SqliteCommand("select count(*) from " & sTable, dbConnection)
+                Return CLng(dbCommand.ExecuteScalar())
+            End Using
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' Start, a loaded run and Stop, as the Start and Stop handlers drive them in constant speed.
+    ''' </summary>
+    Private Sub RecordRun()
+        SendStatus(1100, 0, 0, True, 500)
+        Assert.True(mclsDyno.CommsActive)
+        mclsDyno.UserMode = DynoState.CtrlMode.SPEED
+        Assert.True(mclsDyno.SignalStartTest())
+        SendStatus(900, 60, 45, True, 3000)
+        mclsDyno.StopTest()
+    End Sub
+
+    <Fact>
+    Public Sub StatusFrameReachesTheLiveData()
+        SendStatus(1234.5, 45.67, 20, True, 600)
+
+        Assert.True(mclsDyno.CommsActive)
+        Assert.Equal(1234.5F, mclsDyno.LastDynoData.fSpeed)
+        Assert.Equal(45.67F, mclsDyno.LastDynoData.fPower)
+        Assert.True(mclsDyno.LastDynoData.uMode.bRunningOK)
+    End Sub
+
+    <Fact>
+    Public Sub StartFramesAndStopLeaveTheRunsPointsInTTestData()
+        RecordRun()
+
+        Assert.Equal(DynoState.TestStatus.CompletedManual, mclsDyno.TestState)
+        Assert.True(mclsDyno.Data)
+        ' A manual test keeps a point at most every half second: the start point and about six.
+        Assert.InRange(TestDataRows("tTestData"), 4, 8)
+    End Sub
+
+    <Fact>
+    Public Sub SaveWritesTheTestAndItsPoints()
+        RecordRun()
+        Dim lPoints As Long = TestDataRows("tTestData")
+        Assert.NotEqual(0L, lPoints)
+        Dim clsTest As New clsInfoTest(msDb, clsInfoTest.ciNewTest)
+        clsTest.Clear()
+        clsTest.RecordState = OleDatabase.RecordStatus.NewItem
+        clsTest.Changed = True
+        Dim uTest As clsInfoTest.TestDetails = clsTest.TestDetail
+        uTest.sTestMode = "iManualTest"
+        uTest.iDuration = mclsDyno.Duration
+        uTest.dStartDate = New Date(2026, 12, 15, 8, 30, 0)
+
+        Assert.True(clsTest.Save(uTest))
+
+        Dim bRecomputed As Boolean
+        Assert.True(clsTest.Retrieve(uTest.iTestID, bRecomputed))
+        Assert.Equal("iManualTest", clsTest.TestDetail.sTestMode)
+        Assert.Equal(New Date(2026, 12, 15, 8, 30, 0), clsTest.TestDetail.dStartDate)
+        Assert.Equal(lPoints, clsTest.TestDataFull.Tables("aTestData").Rows.Count)
+        Assert.Equal(0, TestDataRows("tTestData"))
+    End Sub
+
+    <Fact>
+    Public Sub RunWithoutLoadHasNoDataToSave()
+        SendStatus(1100, 0, 0, True, 500)
+        mclsDyno.UserMode = DynoState.CtrlMode.SPEED
+        Assert.True(mclsDyno.SignalStartTest())
+        SendStatus(1100, 0, 0, True, 3000)
+        mclsDyno.StopTest()
+
+        ' Its points are staged, but Save stays disabled and CheckSave drops them (no Data).
+        Assert.InRange(TestDataRows("tTestData"), 4, 8)
+        Assert.False(mclsDyno.Data)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        mclsComms.Close()
+        mfsDevice.Dispose()
+        Try
+            mSocat.Kill()
+        Catch ex As InvalidOperationException
+        End Try
+        mSocat.WaitForExit(5000)
+        Directory.Delete(msDir, True)
+    End Sub
+
+End Class
