@@ -1,9 +1,4 @@
-' Waits for 010 to compile: then rename to ComPortTests.vb and add to VisualBasicTests.vbproj
-' <ProjectReference Include="..\..\010_DynaTest\src\DynaTest.vbproj" /> (it brings the native
-' stand-in libdortanex_utility.so along) and an xunit.runner.json holding {"shadowCopy": false}
-' as Content copied to the output: xunit's shadow copy leaves the .so behind, and Mono then
-' throws DllNotFoundException. Linking under /dev needs root, as CI has. Both tests passed so,
-' against 010's classes compiled alone.
+' Linking under /dev needs root, as CI has.
 Imports System.IO
 Imports DynaTest
 Imports Xunit

@@ -7,9 +7,8 @@ Imports DynaTest.DataAccess
 Imports Xunit
 
 ''' <summary>
-''' 010's start on a new machine (not compiled until 010 builds; the test project then needs a
-''' ProjectReference to 010_DynaTest/src/DynaTest.vbproj, which copies SigmaDynaTestBlank.mdb beside
-''' the tests). The form is built but not shown, so the trial message of its Load does not come up.
+''' 010's start on a new machine (010's project copies SigmaDynaTestBlank.mdb beside the tests).
+''' The form is built but not shown, so the trial message of its Load does not come up.
 ''' </summary>
 <Collection("WinForms")>
 Public Class MainFormTests
