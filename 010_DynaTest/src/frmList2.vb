@@ -591,8 +591,9 @@ Public Class frmList2
             ' With no rows there is nothing current, and miKey keeps its previous value.
             If RowCount > 0 Then
                 Dim bm As BindingManagerBase = DirectCast(sender, BindingManagerBase)
-                ' Current can be something other than a DataRowView, for example while the list is
-                ' being rebound. The key is then left unchanged.
+                ' Current can be something other than a DataRowView, or no row at all (Position -1),
+                ' while the list is being rebound. The key is then left unchanged.
+                If bm.Position < 0 Then Return
                 If bm.Current.GetType IsNot GetType(System.Data.DataRowView) Then Return
                 Dim drv As DataRowView = DirectCast(bm.Current, DataRowView)
 
