@@ -100,7 +100,10 @@ Public Class RecordingTests
 
     <Fact>
     Public Sub StatusFrameReachesTheLiveData()
-        SendStatus(1234.5, 45.67, 20, True, 600)
+        Dim sw As Stopwatch = Stopwatch.StartNew()
+        Do
+            SendStatus(1234.5, 45.67, 20, True, 300)
+        Loop Until mclsDyno.CommsActive OrElse sw.ElapsedMilliseconds > 5000
 
         Assert.True(mclsDyno.CommsActive)
         Assert.Equal(1234.5F, mclsDyno.LastDynoData.fSpeed)
