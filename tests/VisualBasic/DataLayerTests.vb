@@ -31,7 +31,7 @@ Public Class DataLayerTests
         Return sFile
     End Function
 
-    Private Shared Function Execute(ByVal sFile As String, ByVal sSql As String) As Object
+    Friend Shared Function Execute(ByVal sFile As String, ByVal sSql As String) As Object
         Using cnSqlite As New SqliteConnection("Data Source=" & sFile)
             cnSqlite.Open()
             Using cmdSqlite As New SqliteCommand(sSql, cnSqlite)

@@ -78,12 +78,7 @@ Public Class RecordingTests
     End Sub
 
     Private Function TestDataRows(ByVal sTable As String) As Long
-        Using dbConnection As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & msDb)
-            dbConnection.Open()
-            Using dbCommand As New Mono.Data.Sqlite.SqliteCommand("select count(*) from " & sTable, dbConnection)
-                Return CLng(dbCommand.ExecuteScalar())
-            End Using
-        End Using
+        Return CLng(DataLayerTests.Execute(msDb, "select count(*) from " & sTable))
     End Function
 
     ''' <summary>
