@@ -43,13 +43,13 @@ Public Class DataLayerTests
     ''' <summary>
     ''' Stages three points in tTestData, as DynoState does during a run, and saves them as a test.
     ''' </summary>
-    Friend Shared Function SaveTest(ByVal sDb As String, ByVal sMake As String, ByVal dStart As Date) As Integer
+    Friend Shared Function SaveTest(ByVal sDb As String, ByVal sMake As String, ByVal dStart As Date, Optional ByVal sGearBoxMode As String = "DIRECT") As Integer
         Execute(sDb, "insert into tTestData (TickCount, Speed, Power, FieldExcitation) values (0, 10000, 2000, 500), (100, 20000, 4000, 500), (200, 15000, 3000, 500)")
         Dim clsTest As New clsInfoTest(sDb)
         Dim uTest As clsInfoTest.TestDetails = clsTest.TestDetail
         uTest.uTractor.sMake = sMake
         uTest.dStartDate = dStart
-        uTest.sGearBoxMode = "DIRECT"
+        uTest.sGearBoxMode = sGearBoxMode
         uTest.sComments = "bench 2"
         uTest.uMaxPowerkW.fValue = 40
         uTest.uMaxPowerkW.IsNull = False

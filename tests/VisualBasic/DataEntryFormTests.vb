@@ -12,31 +12,30 @@ Imports Xunit
 ''' <summary>
 ''' The main form's data entry and display (DynaTestMain.16.vb). The form is built on a new database
 ''' holding one saved test, shown on start, but not shown; its controls are Friend, so they are
-''' reached by name. Pending: under the test host
-''' the constructor still stops on a modal "An error occurred." box (SetupScreen, not logged); closed
-''' by hand, the units test passes, and the ratio stays empty because the ratio is only a PTO test's
-''' (SaveTest saves a DIRECT one).
+''' reached by name. The saved test is a PTO one, as only a PTO test has an engine to PTO ratio.
 ''' </summary>
 <Collection("WinForms")>
 Public Class DataEntryFormTests
 
-    Private Shared Function NewMainForm() As DynaTestMain
+    Friend Shared Function NewMainForm() As DynaTestMain
+        ' The form reads the region of the culture (LANG=C gives Mono the invariant one).
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
         Dim sDb As String = DataLayerTests.NewDatabase()
-        DataLayerTests.SaveTest(sDb, "Fendt", New Date(2024, 5, 6, 7, 8, 0))
+        DataLayerTests.SaveTest(sDb, "Fendt", New Date(2024, 5, 6, 7, 8, 0), "PTO")
         Dim setDefault As ApplicationSettingsBase = GetType(DynaTestMain).Assembly.GetType("DynaTest.My.MySettings").GetProperty("Default").GetValue(Nothing)
         setDefault("DatabaseLocation") = sDb
         DynoMain.gclsLog = New LogDisplayDyno(IO.Path.GetTempPath(), "DataEntryTests.log")
         Return New DynaTestMain(New DatabaseLocation With {.DBLocation = sDb}, Nothing, Nothing)
     End Function
 
-    Private Shared Function Member(ByVal frmMain As DynaTestMain, ByVal sName As String) As Object
+    Friend Shared Function Member(ByVal frmMain As DynaTestMain, ByVal sName As String) As Object
         Return GetType(DynaTestMain).GetProperty(sName, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frmMain)
     End Function
 
     ''' <summary>
     ''' Raises a control's event as the form would get it (OnValidated, OnLostFocus, OnKeyPress).
     ''' </summary>
-    Private Shared Sub Raise(ByVal ctlField As Control, ByVal sOnEvent As String, ByVal e As EventArgs)
+    Friend Shared Sub Raise(ByVal ctlField As Control, ByVal sOnEvent As String, ByVal e As EventArgs)
         GetType(Control).GetMethod(sOnEvent, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(ctlField, {e})
     End Sub
 
