@@ -643,6 +643,8 @@ Partial Public Class DynaTestMain
 	''' </remarks>
 	''' -----------------------------------------------------------------------------------------
 	Private Sub PrintPreview()
+		' The preview puts its own controller on the document; printing goes back to this one.
+		Dim pcPrint As PrintController = mprnTestReport.PrintController
 		Try
 			' A new preview dialog is created on every call and disposed in Finally, so none is
 			' reused.
@@ -684,6 +686,7 @@ Partial Public Class DynaTestMain
 
 		Finally
 			If Not IsNothing(mdlgPrintPreview) Then mdlgPrintPreview.Dispose()
+			mprnTestReport.PrintController = pcPrint
 		End Try
 
 	End Sub

@@ -155,8 +155,8 @@ Public Class TestReport
             ' this Graphics starts at the printable area instead, and the margins are moved back
             ' by half the unprintable border on each axis. That assumes the border is equal on
             ' opposite sides. Example: page width 850, visible width 800, left margin 100 gives
-            ' 75.
-            If grfxPrint.VisibleClipBounds.X < 0 Then
+            ' 75. A Graphics with no clip (Mono's printer Graphics) starts at the paper edge too.
+            If grfxPrint.VisibleClipBounds.X < 0 OrElse grfxPrint.VisibleClipBounds.IsEmpty Then
                 rectlPrintArea = ppea.MarginBounds
             Else
                 rectlPrintArea = New RectangleF(ppea.MarginBounds.Left - (ppea.PageBounds.Width - grfxPrint.VisibleClipBounds.Width) / 2,

@@ -157,6 +157,7 @@ Partial Class frmList2
         '
         'dgrdList2
         '
+        Me.dgrdList2.AllowUserToAddRows = False
         Me.dgrdList2.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dgrdList2.Dock = System.Windows.Forms.DockStyle.Fill
         Me.dgrdList2.Location = New System.Drawing.Point(0, 27)
