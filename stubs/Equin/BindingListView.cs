@@ -25,6 +25,18 @@ namespace Equin.ApplicationFramework
             return Convert.ToString(Object);
         }
 
+        /// <summary>A row equals its item (or a row of the same item), so a combo given the item selects its row.</summary>
+        public override bool Equals(object obj)
+        {
+            var view = obj as ObjectView<T>;
+            return view != null ? Equals(Object, view.Object) : Equals(Object, obj);
+        }
+
+        public override int GetHashCode()
+        {
+            return Object == null ? 0 : Object.GetHashCode();
+        }
+
         AttributeCollection ICustomTypeDescriptor.GetAttributes() { return TypeDescriptor.GetAttributes(typeof(T)); }
         string ICustomTypeDescriptor.GetClassName() { return typeof(T).Name; }
         string ICustomTypeDescriptor.GetComponentName() { return null; }
