@@ -42,31 +42,34 @@ Public Class MasterDataFormTests
     ''' <summary>
     ''' Runs each step on the dialog on top when it comes up. Each step's timer is set before the
     ''' step runs, as a step's click may open the next dialog and wait in it. A dialog left open
-    ''' after the last step is closed, so a failing job ends in its assertions.
+    ''' after the last step is closed, so a failing job ends in its assertions; the timers stop
+    ''' when the job returns.
     ''' </summary>
-    Private Shared Sub Drive(ByVal frmMain As Form, ByVal steps As Queue(Of Action(Of Form)))
+    Private Shared Sub Drive(ByVal steps As Queue(Of Action(Of Form)), ByVal bDone As Runtime.CompilerServices.StrongBox(Of Boolean))
         Dim tmrStep As New Timer With {.Interval = 150}
         AddHandler tmrStep.Tick, Sub()
                                      tmrStep.Dispose()
-                                     If frmMain.IsDisposed Then Return
+                                     If bDone.Value Then Return
                                      Dim frmTop As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso f.Modal)
                                      If frmTop Is Nothing Then
-                                         If steps.Count > 0 Then Drive(frmMain, steps)
+                                         If steps.Count > 0 Then Drive(steps, bDone)
                                      ElseIf steps.Count = 0 Then
-                                         Drive(frmMain, steps)
+                                         Drive(steps, bDone)
                                          frmTop.Close()
                                      Else
                                          Dim stepNext As Action(Of Form) = steps.Dequeue()
-                                         Drive(frmMain, steps)
+                                         Drive(steps, bDone)
                                          stepNext(frmTop)
                                      End If
                                  End Sub
         tmrStep.Start()
     End Sub
 
-    Private Shared Sub Run(ByVal frmMain As DynaTestMain, ByVal startJob As Action, ByVal ParamArray steps As Action(Of Form)())
-        Drive(frmMain, New Queue(Of Action(Of Form))(steps))
+    Private Shared Sub Run(ByVal startJob As Action, ByVal ParamArray steps As Action(Of Form)())
+        Dim bDone As New Runtime.CompilerServices.StrongBox(Of Boolean)(False)
+        Drive(New Queue(Of Action(Of Form))(steps), bDone)
         startJob()
+        bDone.Value = True
     End Sub
 
     <Fact>
@@ -74,7 +77,7 @@ Public Class MasterDataFormTests
         Dim sDb As String = Nothing
         Using frmMain As DynaTestMain = NewMainForm(sDb)
             DataEntryFormTests.Member(frmMain, "txtRegistration").Text = "cd34"
-            Run(frmMain, Sub() DataEntryFormTests.Raise(DataEntryFormTests.Member(frmMain, "btnTractorRegistrationSelect"), "OnClick", EventArgs.Empty),
+            Run(Sub() DataEntryFormTests.Raise(DataEntryFormTests.Member(frmMain, "btnTractorRegistrationSelect"), "OnClick", EventArgs.Empty),
                 Sub(frmList) Ctl(frmList, "btnSelect").PerformClick())
 
             Assert.Equal("CD34 QRS", DataEntryFormTests.Member(frmMain, "txtRegistration").Text)
@@ -90,7 +93,7 @@ Public Class MasterDataFormTests
     Public Sub ACustomerAddedInTheCustomerListIsSavedAndChosen()
         Dim sDb As String = Nothing
         Using frmMain As DynaTestMain = NewMainForm(sDb)
-            Run(frmMain, Sub() DataEntryFormTests.Member(frmMain, "mnuSearchCustomer").PerformClick(),
+            Run(Sub() DataEntryFormTests.Member(frmMain, "mnuSearchCustomer").PerformClick(),
                 Sub(frmList) Ctl(frmList, "btnNew").PerformClick(),
                 Sub(frmCustomer)
                     Ctl(frmCustomer, "txtCustomerName").Text = "Brown Estate"
@@ -109,7 +112,7 @@ Public Class MasterDataFormTests
     Public Sub ATractorModelEditedInTheModelListIsSavedAndChosen()
         Dim sDb As String = Nothing
         Using frmMain As DynaTestMain = NewMainForm(sDb)
-            Run(frmMain, Sub() DataEntryFormTests.Member(frmMain, "mnuSearchTractorModel").PerformClick(),
+            Run(Sub() DataEntryFormTests.Member(frmMain, "mnuSearchTractorModel").PerformClick(),
                 Sub(frmList)
                     Ctl(frmList, "txtSearch").Text = "zetor"
                     Ctl(frmList, "btnEdit").PerformClick()
@@ -133,7 +136,7 @@ Public Class MasterDataFormTests
     Public Sub ACustomerChosenWithTheCustomerButtonOfACustomerTractorBecomesItsCustomer()
         Dim sDb As String = Nothing
         Using frmMain As DynaTestMain = NewMainForm(sDb)
-            Run(frmMain, Sub() DataEntryFormTests.Member(frmMain, "mnuSearchCustomerTractor").PerformClick(),
+            Run(Sub() DataEntryFormTests.Member(frmMain, "mnuSearchCustomerTractor").PerformClick(),
                 Sub(frmList)
                     Ctl(frmList, "txtSearch").Text = "AB12"
                     Ctl(frmList, "btnEdit").PerformClick()
@@ -154,10 +157,17 @@ Public Class MasterDataFormTests
     End Sub
 
     <Fact>
-    Public Sub AMakeAddedInTractorMakesIsSavedAndListed()
+    Public Sub AMakeAddedInTractorMakesIsSavedAndListedAfterTheEditFormsHaveClosed()
         Dim sDb As String = Nothing
         Using frmMain As DynaTestMain = NewMainForm(sDb)
-            Run(frmMain, Sub() DataEntryFormTests.Member(frmMain, "mnuTractorMake").PerformClick(),
+            ' The closed edit forms' make lists stay on the view model's makes, which the new make reloads.
+            For Each sMenu As String In {"mnuSearchCustomerTractor", "mnuSearchTractorModel"}
+                Run(Sub() DataEntryFormTests.Member(frmMain, sMenu).PerformClick(),
+                    Sub(frmList) Ctl(frmList, "btnEdit").PerformClick(),
+                    Sub(frmEdit) Ctl(frmEdit, "btnCancel").PerformClick(),
+                    Sub(frmList) Ctl(frmList, "btnCancel").PerformClick())
+            Next
+            Run(Sub() DataEntryFormTests.Member(frmMain, "mnuTractorMake").PerformClick(),
                 Sub(frmMakes)
                     Dim tblMakes As DataTable = Ctl(frmMakes, "dgrdManufacturer").DataSource.Tables("xManufacturer")
                     Dim rowMake As DataRow = tblMakes.NewRow()
@@ -169,6 +179,9 @@ Public Class MasterDataFormTests
             Assert.Equal(0L, DataLayerTests.Execute(sDb, "select EngineManufacturer from xManufacturer where Make = 'Claas'"))
             Dim cboMake As ComboBox = DataEntryFormTests.Member(frmMain, "cboMake")
             Assert.Contains("Claas", cboMake.Items.Cast(Of Object).Select(Function(o) cboMake.GetItemText(o)))
+            Dim viewModel As Object = GetType(DynaTestMain).GetField("_masterDataViewModel", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frmMain)
+            Assert.Equal({"Fendt", "Zetor"}, CType(viewModel.Tractors, IEnumerable).Cast(Of Object).Select(Function(t) CStr(t.Make)))
+            Assert.Equal({1, 2}, CType(viewModel.CustomerTractors, IEnumerable).Cast(Of Object).Select(Function(t) CInt(t.TractorId)))
         End Using
     End Sub
 
@@ -177,7 +190,7 @@ Public Class MasterDataFormTests
         Dim sDb As String = Nothing
         Dim sLogo As String = IO.Path.Combine(IO.Path.GetTempPath(), "MasterDataFormTests.png")
         Using frmMain As DynaTestMain = NewMainForm(sDb)
-            Run(frmMain, Sub() DataEntryFormTests.Member(frmMain, "mnuTested").PerformClick(),
+            Run(Sub() DataEntryFormTests.Member(frmMain, "mnuTested").PerformClick(),
                 Sub(frmTested)
                     Ctl(frmTested, "txtTestedBy").Text = "Tom Baker"
                     Ctl(frmTested, "txtDetails").Text = "North Bench Centre"
@@ -197,7 +210,7 @@ Public Class MasterDataFormTests
         Dim sOther As String = DataLayerTests.NewDatabase()
         DataLayerTests.SaveTest(sOther, "Zetor", New Date(2025, 1, 2, 3, 4, 0), "PTO")
         Using frmMain As DynaTestMain = NewMainForm(sDb)
-            Run(frmMain, Sub() DataEntryFormTests.Member(frmMain, "mnuDBAdmin").PerformClick(),
+            Run(Sub() DataEntryFormTests.Member(frmMain, "mnuDBAdmin").PerformClick(),
                 Sub(frmAdmin)
                     Ctl(frmAdmin, "txtDBLoc").Text = sOther
                     Ctl(frmAdmin, "btnOK").PerformClick()

@@ -716,6 +716,10 @@ namespace DynaTest.Views
 			{
 				_masterDataViewModel.CurrentCustomerTractor.CancelEdit();
 			}
+			// The lists stay on the view model's collections; their reloads must not reach the record.
+			cboCustomerName.SelectedIndexChanged -= cboCustomerName_SelectedIndexChanged;
+			cboMake.SelectedIndexChanged -= cboMake_SelectedIndexChanged;
+			cboModel.SelectedIndexChanged -= cboModel_SelectedIndexChanged;
 		}
 
 		/// <summary>

@@ -611,6 +611,8 @@ namespace DynaTest.Views
             {
                 _masterDataViewModel.CurrentTractor.CancelEdit();
             }
+            // The make list stays on the view model's makes; their reloads must not reach the record.
+            cboMake.SelectedIndexChanged -= cboMake_SelectedIndexChanged;
         }
         #endregion
     }
