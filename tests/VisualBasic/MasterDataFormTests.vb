@@ -161,12 +161,16 @@ Public Class MasterDataFormTests
         Dim sDb As String = Nothing
         Using frmMain As DynaTestMain = NewMainForm(sDb)
             ' The closed edit forms' make lists stay on the view model's makes, which the new make reloads.
-            For Each sMenu As String In {"mnuSearchCustomerTractor", "mnuSearchTractorModel"}
-                Run(Sub() DataEntryFormTests.Member(frmMain, sMenu).PerformClick(),
-                    Sub(frmList) Ctl(frmList, "btnEdit").PerformClick(),
-                    Sub(frmEdit) Ctl(frmEdit, "btnCancel").PerformClick(),
-                    Sub(frmList) Ctl(frmList, "btnCancel").PerformClick())
-            Next
+            Run(Sub() DataEntryFormTests.Member(frmMain, "mnuSearchCustomerTractor").PerformClick(),
+                Sub(frmList) Ctl(frmList, "btnEdit").PerformClick(),
+                Sub(frmEdit) Ctl(frmEdit, "btnModel").PerformClick(),
+                Sub(frmModels) Ctl(frmModels, "btnSelect").PerformClick(),
+                Sub(frmEdit) Ctl(frmEdit, "btnCancel").PerformClick(),
+                Sub(frmList) Ctl(frmList, "btnCancel").PerformClick())
+            Run(Sub() DataEntryFormTests.Member(frmMain, "mnuSearchTractorModel").PerformClick(),
+                Sub(frmList) Ctl(frmList, "btnEdit").PerformClick(),
+                Sub(frmEdit) Ctl(frmEdit, "btnCancel").PerformClick(),
+                Sub(frmList) Ctl(frmList, "btnCancel").PerformClick())
             Run(Sub() DataEntryFormTests.Member(frmMain, "mnuTractorMake").PerformClick(),
                 Sub(frmMakes)
                     Dim tblMakes As DataTable = Ctl(frmMakes, "dgrdManufacturer").DataSource.Tables("xManufacturer")
