@@ -193,6 +193,7 @@ Public Class MasterDataFormTests
     Public Sub TestedByDetailsAndTheReportLogoAreSaved()
         Dim sDb As String = Nothing
         Dim sLogo As String = IO.Path.Combine(IO.Path.GetTempPath(), "MasterDataFormTests.png")
+        Dim sLogoBefore As String = Settings()("RepLogoImage")
         Using frmMain As DynaTestMain = NewMainForm(sDb)
             Run(Sub() DataEntryFormTests.Member(frmMain, "mnuTested").PerformClick(),
                 Sub(frmTested)
@@ -205,7 +206,10 @@ Public Class MasterDataFormTests
 
             Assert.Equal("North Bench Centre", DataLayerTests.Execute(sDb, "select Details from aTester where TestedBy = 'Tom Baker'"))
             Assert.Equal(sLogo, Settings()("RepLogoImage"))
+            Dim clsTester As clsInfoTester = GetType(DynaTestMain).GetField("mclsTester", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frmMain)
+            Assert.Equal("Tom Baker", clsTester.TesterDetail.sTestedBy)
         End Using
+        Settings()("RepLogoImage") = sLogoBefore
     End Sub
 
     <Fact>
@@ -223,6 +227,9 @@ Public Class MasterDataFormTests
             Assert.Equal(sOther, Settings()("DatabaseLocation"))
             Assert.Equal("Zetor", DataEntryFormTests.Member(frmMain, "lblMake").Text)
         End Using
+        ' OK saved the location in the test host's settings; a later start must not find it there.
+        Settings()("DatabaseLocation") = ""
+        Settings().Save()
     End Sub
 
     Private Shared Function Settings() As ApplicationSettingsBase
