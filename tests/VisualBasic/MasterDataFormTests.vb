@@ -109,14 +109,12 @@ Public Class MasterDataFormTests
     End Sub
 
     <Fact>
-    Public Sub ATractorModelEditedInTheModelListIsSavedAndChosen()
+    Public Sub ATractorModelOfTheChosenMakeEditedInTheModelListIsSavedAndChosen()
         Dim sDb As String = Nothing
         Using frmMain As DynaTestMain = NewMainForm(sDb)
-            Run(Sub() DataEntryFormTests.Member(frmMain, "mnuSearchTractorModel").PerformClick(),
-                Sub(frmList)
-                    Ctl(frmList, "txtSearch").Text = "zetor"
-                    Ctl(frmList, "btnEdit").PerformClick()
-                End Sub,
+            DataEntryFormTests.Member(frmMain, "cboMake").Text = "Zetor"
+            Run(Sub() DataEntryFormTests.Raise(DataEntryFormTests.Member(frmMain, "btnSearchFormTractorModel"), "OnClick", EventArgs.Empty),
+                Sub(frmList) Ctl(frmList, "btnEdit").PerformClick(),
                 Sub(frmModel)
                     Ctl(frmModel, "txtEngineCylinders").Text = "3"
                     Ctl(frmModel, "btnOK").PerformClick()
