@@ -131,7 +131,7 @@ Imports Torrenix.CommonCsLib
     ''' </summary>
     Function Deserialize() As clsSpeedProgram
         Dim SpeedPrg As New clsSpeedProgram
-        Dim OpenFileDialog As New clsCYREVOSaveFileDialog
+        Dim OpenFileDialog As New clsCYREVOOpenFileDialog
 
         Try
             ' Specify a text format or XML, and set some properties.

@@ -439,7 +439,8 @@ Public Class frmSpeedProgram
         If indexSection > 0 Then
           indexSection = indexSection - 1
           If setValues Then
-            spn.Text = speedprogram.SpeedProgram(indexSection).Speed.ToString()
+            ' Value, kept in range as a typed Text would be: under Mono a Text set here may not reach Value.
+            spn.Value = Math.Min(Math.Max(speedprogram.SpeedProgram(indexSection).Speed, spn.Minimum), spn.Maximum)
             spn.Enabled = speedprogram.SpeedProgram(indexSection).Active
           Else
             speedprogram.SpeedProgram(indexSection).Speed = CInt(spn.Value)

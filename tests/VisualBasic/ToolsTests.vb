@@ -1,0 +1,97 @@
+Option Strict Off
+
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports DynaTest
+Imports Xunit
+
+''' <summary>
+''' Tools and help, and leaving, as the main menu and buttons of DynaTestMain run them on a database
+''' holding a saved test (DataEntryFormTests.NewMainForm). The modal windows they open, file dialogs
+''' included, are answered by a timer on the test's thread (Answering).
+''' </summary>
+<Collection("WinForms")>
+Public Class ToolsTests
+
+    Private Shared Iterator Function AllControls(ByVal ctlParent As Control) As IEnumerable(Of Control)
+        For Each ctl As Control In ctlParent.Controls
+            Yield ctl
+            For Each ctlChild As Control In AllControls(ctl)
+                Yield ctlChild
+            Next
+        Next
+    End Function
+
+    ''' <summary>
+    ''' Runs work, which opens modal windows, while a timer on this thread hands each window that comes
+    ''' up to the next step; a window still up when the steps have run out is closed. Mono's timer
+    ''' does not tick again inside its own Tick, so each step is posted rather than run there.
+    ''' </summary>
+    Private Shared Sub Answering(ByVal work As Action, ParamArray steps() As Action(Of Form))
+        Dim queSteps As New Queue(Of Action(Of Form))(steps)
+        Dim frmsBefore As List(Of Form) = Application.OpenForms.Cast(Of Form)().ToList()
+        Dim exStep As Exception = Nothing
+        Using tmrAnswer As New Timer With {.Interval = 300}
+            AddHandler tmrAnswer.Tick, Sub()
+                                           Dim frmTop As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(frm) frm.Visible AndAlso Not frmsBefore.Contains(frm))
+                                           If frmTop Is Nothing Then Return
+                                           If queSteps.Count = 0 Then frmTop.Close() : Return
+                                           Dim stpNext As Action(Of Form) = queSteps.Dequeue()
+                                           frmTop.BeginInvoke(Sub()
+                                                                  Try
+                                                                      stpNext(frmTop)
+                                                                  Catch ex As Exception
+                                                                      exStep = If(exStep, ex)
+                                                                  End Try
+                                                              End Sub)
+                                       End Sub
+            tmrAnswer.Start()
+            work()
+        End Using
+        If exStep IsNot Nothing Then Throw New Exception("A step failed", exStep)
+        Assert.Empty(queSteps)
+    End Sub
+
+    Private Shared Sub ChooseFile(ByVal dlgFile As Form, ByVal sFile As String)
+        AllControls(dlgFile).OfType(Of ComboBox)().First(Function(cbo) cbo.DropDownStyle = ComboBoxStyle.DropDown).Text = sFile
+        CType(dlgFile.AcceptButton, Button).PerformClick()
+    End Sub
+
+    Private Shared Function Find(ByVal frm As Form, ByVal sName As String) As Object
+        Return frm.Controls.Find(sName, True).Single()
+    End Function
+
+    Private Shared Sub Click(ByVal frm As Form, ByVal sButton As String)
+        Find(frm, sButton).PerformClick()
+    End Sub
+
+    Private Shared Function Steps(ByVal frmMain As DynaTestMain) As String()
+        Dim clsProgram As clsSpeedProgram = GetType(DynaTestMain).GetField("mclsSpeedProgram", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frmMain)
+        Return clsProgram.SpeedProgram.Select(Function(uStep) String.Format("{0} {1} {2:H:mm:ss}", uStep.Active, uStep.Speed, uStep.Duration)).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub SpeedProgramSavedIsLoadedWithTheSameSteps()
+        Dim sFile As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xml")
+        Using frmSaving As DynaTestMain = DataEntryFormTests.NewMainForm(), frmLoading As DynaTestMain = DataEntryFormTests.NewMainForm()
+            Answering(Sub() DataEntryFormTests.Raise(DataEntryFormTests.Member(frmSaving, "btnSpeedProgram"), "OnClick", EventArgs.Empty),
+                      Sub(frmProgram)
+                          Find(frmProgram, "chkSpeedStep2").Checked = True
+                          Find(frmProgram, "dtpSpeed2").Value = Today.AddMinutes(5)
+                          Find(frmProgram, "spnSpeedStep2").Value = 1000
+                          Click(frmProgram, "btnSave")
+                      End Sub,
+                      Sub(dlgFile) ChooseFile(dlgFile, sFile),
+                      Sub(frmProgram) Click(frmProgram, "btnOk"))
+            Answering(Sub() DataEntryFormTests.Raise(DataEntryFormTests.Member(frmLoading, "btnSpeedProgram"), "OnClick", EventArgs.Empty),
+                      Sub(frmProgram) Click(frmProgram, "btnOpen"),
+                      Sub(dlgFile) ChooseFile(dlgFile, sFile),
+                      Sub(frmProgram) Click(frmProgram, "btnOk"))
+
+            Assert.Equal("True 1000 0:05:00", Steps(frmSaving)(1))
+            Assert.Equal(Steps(frmSaving), Steps(frmLoading))
+            Assert.Equal(DataEntryFormTests.Member(frmSaving, "txtSpeedProgram").Text, DataEntryFormTests.Member(frmLoading, "txtSpeedProgram").Text)
+        End Using
+    End Sub
+
+End Class
