@@ -94,4 +94,55 @@ Public Class ToolsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub RegistrationShowsTheRequestCodeAndRefusesAWrongKey()
+        Using frmMain As DynaTestMain = DataEntryFormTests.NewMainForm()
+            Dim setDefault As Object = GetType(DynaTestMain).Assembly.GetType("DynaTest.My.MySettings").GetProperty("Default").GetValue(Nothing)
+            Dim sCode As String = Nothing, bApply As Boolean = True, sError As String = Nothing
+            Answering(Sub() DataEntryFormTests.Member(frmMain, "mnuHelpRegistration").PerformClick(),
+                      Sub(frmRegistration)
+                          sCode = Find(frmRegistration, "txtActivateCode").Text
+                          Find(frmRegistration, "txtAuthKey").Text = "1234-5678-9ABC-DEF0-1234"
+                          bApply = Find(frmRegistration, "btnApply").Enabled
+                          sError = frmRegistration.GetType().GetField("meprAuthorise", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frmRegistration).GetError(Find(frmRegistration, "txtAuthKey"))
+                          Click(frmRegistration, "btnApply")
+                          Click(frmRegistration, "btnClose")
+                      End Sub)
+
+            Assert.Matches("^[0-9A-F]{4}(-[0-9A-F]{4}){4}$", sCode)
+            Assert.False(bApply)
+            Assert.NotEmpty(sError)
+            Assert.NotEqual("123456789ABCDEF01234", setDefault.AuthKey)
+            Assert.Empty(setDefault.Registration)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' File, Exit on a changed test asks first: Cancel keeps the window and the change, No leaves.
+    ''' The form is shown as the program shows it, past the trial message of its Load.
+    ''' </summary>
+    <Fact>
+    Public Sub ExitWithAnUnsavedChangeAsksAndCancelKeepsTheChange()
+        Using frmMain As DynaTestMain = DataEntryFormTests.NewMainForm()
+            Dim sButtons As String = Nothing
+            Answering(Sub() frmMain.Show(), Sub(msgTrial) msgTrial.Close())
+            ' The fixture's test holds 0 cylinders and 0 cc, which the range check refuses.
+            DataEntryFormTests.Member(frmMain, "txtEngineCylinders").Text = "6"
+            DataEntryFormTests.Member(frmMain, "txtCubicCapacity").Text = "4400"
+            DataEntryFormTests.Member(frmMain, "txtComments").Text = "bench 3"
+            Answering(Sub() DataEntryFormTests.Member(frmMain, "mnuExit").PerformClick(),
+                      Sub(msgSave)
+                          sButtons = String.Join(",", AllControls(msgSave).Select(Function(ctl) ctl.Text))
+                          AllControls(msgSave).OfType(Of Button)().Single(Function(btn) btn.Text = "Cancel").PerformClick()
+                      End Sub)
+            Assert.Equal("Yes,No,Cancel", sButtons)
+            Assert.True(frmMain.Visible)
+            Assert.Equal("bench 3", DataEntryFormTests.Member(frmMain, "txtComments").Text)
+
+            Answering(Sub() DataEntryFormTests.Member(frmMain, "mnuExit").PerformClick(),
+                      Sub(msgSave) AllControls(msgSave).OfType(Of Button)().Single(Function(btn) btn.Text = "No").PerformClick())
+            Assert.False(frmMain.Visible)
+        End Using
+    End Sub
+
 End Class
