@@ -145,4 +145,32 @@ Public Class ToolsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' File, Export tests writes the test chosen in the list to the file named in the save dialog;
+    ''' File, Import reads it back as a new test and goes to it.
+    ''' </summary>
+    <Fact>
+    Public Sub TestExportedFromTheMenuIsImportedAsANewTest()
+        Dim sFile As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xml")
+        Using frmMain As DynaTestMain = DataEntryFormTests.NewMainForm()
+            Dim sSavedID As String = DataEntryFormTests.Member(frmMain, "lblTestIDTestData").Text
+            Answering(Sub() DataEntryFormTests.Member(frmMain, "mnuExportMultiple").PerformClick(),
+                      Sub(frmList)
+                          Find(frmList, "dgrdList2").Rows(0).Selected = True
+                          Click(frmList, "btnSelect")
+                      End Sub,
+                      Sub(dlgFile) ChooseFile(dlgFile, sFile))
+            Assert.True(IO.File.Exists(sFile))
+
+            Answering(Sub() DataEntryFormTests.Member(frmMain, "mnuImport").PerformClick(),
+                      Sub(dlgFile) ChooseFile(dlgFile, sFile))
+            ' The view model goes to the imported test (the form does not follow it yet: see the report).
+            Dim sDb As String = GetType(DynaTestMain).Assembly.GetType("DynaTest.My.MySettings").GetProperty("Default").GetValue(Nothing)("DatabaseLocation")
+            Dim vmMain As Object = GetType(DynaTestMain).GetField("_viewModel", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frmMain)
+            Assert.Equal(2L, DataLayerTests.Execute(sDb, "select count(*) from aTest"))
+            Assert.Equal(CInt(DataLayerTests.Execute(sDb, "select max(TestID) from aTest")), CInt(vmMain.CurrentTestTestId))
+            Assert.StartsWith("bench 2", DataLayerTests.Execute(sDb, "select Comments from aTest where TestID = " & vmMain.CurrentTestTestId))
+        End Using
+    End Sub
+
 End Class
