@@ -147,13 +147,12 @@ Public Class ToolsTests
 
     ''' <summary>
     ''' File, Export tests writes the test chosen in the list to the file named in the save dialog;
-    ''' File, Import reads it back as a new test and goes to it.
+    ''' File, Import reads it back as a new test, which the form then shows.
     ''' </summary>
     <Fact>
-    Public Sub TestExportedFromTheMenuIsImportedAsANewTest()
+    Public Sub TestExportedFromTheMenuIsImportedAndShownAsANewTest()
         Dim sFile As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xml")
         Using frmMain As DynaTestMain = DataEntryFormTests.NewMainForm()
-            Dim sSavedID As String = DataEntryFormTests.Member(frmMain, "lblTestIDTestData").Text
             Answering(Sub() DataEntryFormTests.Member(frmMain, "mnuExportMultiple").PerformClick(),
                       Sub(frmList)
                           Find(frmList, "dgrdList2").Rows(0).Selected = True
@@ -164,12 +163,12 @@ Public Class ToolsTests
 
             Answering(Sub() DataEntryFormTests.Member(frmMain, "mnuImport").PerformClick(),
                       Sub(dlgFile) ChooseFile(dlgFile, sFile))
-            ' The view model goes to the imported test (the form does not follow it yet: see the report).
             Dim sDb As String = GetType(DynaTestMain).Assembly.GetType("DynaTest.My.MySettings").GetProperty("Default").GetValue(Nothing)("DatabaseLocation")
-            Dim vmMain As Object = GetType(DynaTestMain).GetField("_viewModel", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frmMain)
+            Dim sShownID As String = DataEntryFormTests.Member(frmMain, "lblTestIDTestData").Text
             Assert.Equal(2L, DataLayerTests.Execute(sDb, "select count(*) from aTest"))
-            Assert.Equal(CInt(DataLayerTests.Execute(sDb, "select max(TestID) from aTest")), CInt(vmMain.CurrentTestTestId))
-            Assert.StartsWith("bench 2", DataLayerTests.Execute(sDb, "select Comments from aTest where TestID = " & vmMain.CurrentTestTestId))
+            Assert.Equal(DataLayerTests.Execute(sDb, "select max(TestID) from aTest").ToString(), sShownID)
+            Assert.StartsWith("bench 2", DataLayerTests.Execute(sDb, "select Comments from aTest where TestID = " & sShownID))
+            Assert.Equal("Fendt", DataEntryFormTests.Member(frmMain, "cboMake").Text)
         End Using
     End Sub
 
