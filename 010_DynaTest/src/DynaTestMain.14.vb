@@ -793,7 +793,7 @@ Partial Public Class DynaTestMain
             Case "CurrentTestTestId"
                 Dim iNewTestId As Integer? = _viewModel.CurrentTestTestId
                 If Not mbLoadingData AndAlso iNewTestId.HasValue AndAlso
-                        (mclsTestInfoMain Is Nothing OrElse iNewTestId.Value <> miTestID) Then
+                        (mclsTestInfoMain Is Nothing OrElse iNewTestId.Value <> mclsTestInfoMain.TestNo) Then
                     LoadTestFromNavigation(iNewTestId)
                 End If
             Case "Units"

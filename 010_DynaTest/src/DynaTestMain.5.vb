@@ -390,6 +390,9 @@ Partial Public Class DynaTestMain
                             ' including imported ones, is read again.
                             _viewModel.InvalidateCache()
                             _viewModel.NavigateToLastTestCommand.Execute(Me, New ExecuteCommandEventArgs())
+                            ' Import left the test info on the imported test, so the form does not
+                            ' follow the view model there by itself: it is shown as a saved new one is.
+                            RefreshTest(mclsTestInfoMain.TestNo.ToString)
                         End If
                     Catch ex As Exception
                         ApplicationErrorDisplay(ex, MsgBoxStyle.Exclamation, mresStrings.GetString("eImportFailed"), mresStrings.GetString("tError"), False)
