@@ -94,6 +94,24 @@ Public Class ToolsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Help, About shows the program's version, formatted by the log display with the program's
+    ''' strings as the start gives it them.
+    ''' </summary>
+    <Fact>
+    Public Sub AboutShowsTheVersion()
+        Using frmMain As DynaTestMain = DataEntryFormTests.NewMainForm()
+            DynaTest.BusinessLogic.DynoMain.gclsLog = New LogDisplayDyno(IO.Path.GetTempPath(), "ToolsTests.log", New Resources.ResourceManager("DynaTest.Dyno", GetType(DynaTestMain).Assembly))
+            Dim sVersion As String = Nothing
+            Answering(Sub() DataEntryFormTests.Member(frmMain, "mnuHelpAbout").PerformClick(),
+                      Sub(frmVersion)
+                          sVersion = Find(frmVersion, "lblVersion").Text
+                          Click(frmVersion, "btnOk")
+                      End Sub)
+            Assert.Equal("Version " & GetType(DynaTestMain).Assembly.GetName().Version.ToString(), sVersion)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub RegistrationShowsTheRequestCodeAndRefusesAWrongKey()
         Using frmMain As DynaTestMain = DataEntryFormTests.NewMainForm()
