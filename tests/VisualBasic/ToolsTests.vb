@@ -112,6 +112,39 @@ Public Class ToolsTests
         End Using
     End Sub
 
+    Private Shared Function Field(ByVal frm As Form, ByVal sName As String) As Object
+        Return frm.GetType().GetField(sName, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm)
+    End Function
+
+    ''' <summary>
+    ''' The auto test setup keeps what OK saved: the next opening shows it, and the main form's list
+    ''' of automatic tests names the warm-up chosen.
+    ''' </summary>
+    <Fact>
+    Public Sub AutoTestSetupSavedIsShownAgainAndNamesTheWarmUp()
+        Using frmMain As DynaTestMain = DataEntryFormTests.NewMainForm()
+            Dim sWarmUp As String = Nothing, sShown As String = Nothing
+            Answering(Sub() DataEntryFormTests.Raise(DataEntryFormTests.Member(frmMain, "btnAutomaticTestConfig"), "OnClick", EventArgs.Empty),
+                      Sub(frmSetup)
+                          Find(frmSetup, "cboWarmUp").SelectedIndex = 1
+                          sWarmUp = Find(frmSetup, "cboWarmUp").Text
+                          Field(frmSetup, "mchkPower")(2).Checked = True
+                          Field(frmSetup, "mnudPower")(2).Value = 60
+                          Field(frmSetup, "mdtpPower")(2).Value = Today.AddMinutes(10)
+                          Click(frmSetup, "btnOK")
+                      End Sub)
+            Answering(Sub() DataEntryFormTests.Member(frmMain, "mnuAutoSetup").PerformClick(),
+                      Sub(frmSetup)
+                          sShown = String.Format("{0} {1} {2} {3:H:mm:ss}", Find(frmSetup, "cboWarmUp").SelectedIndex, Field(frmSetup, "mchkPower")(2).Checked,
+                                                 Field(frmSetup, "mnudPower")(2).Value, Field(frmSetup, "mdtpPower")(2).Value)
+                          Click(frmSetup, "btnCancel")
+                      End Sub)
+
+            Assert.Equal("1 True 60 0:10:00", sShown)
+            Assert.Contains(sWarmUp, DataEntryFormTests.Member(frmMain, "cboAutoMode").Items(0).ToString())
+        End Using
+    End Sub
+
     <Fact>
     Public Sub RegistrationShowsTheRequestCodeAndRefusesAWrongKey()
         Using frmMain As DynaTestMain = DataEntryFormTests.NewMainForm()
