@@ -70,6 +70,10 @@ Public Class ToolsTests
         Return clsProgram.SpeedProgram.Select(Function(uStep) String.Format("{0} {1} {2:H:mm:ss}", uStep.Active, uStep.Speed, uStep.Duration)).ToArray()
     End Function
 
+    ''' <summary>
+    ''' A speed program edited and saved to a file (the editor's Save) is loaded on another main form
+    ''' (the editor's Open) with the same twelve steps.
+    ''' </summary>
     <Fact>
     Public Sub SpeedProgramSavedIsLoadedWithTheSameSteps()
         Dim sFile As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xml")
@@ -145,6 +149,10 @@ Public Class ToolsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Help, Registration shows the request code; a wrong key of the right length is marked and
+    ''' cannot be applied, so nothing is stored.
+    ''' </summary>
     <Fact>
     Public Sub RegistrationShowsTheRequestCodeAndRefusesAWrongKey()
         Using frmMain As DynaTestMain = DataEntryFormTests.NewMainForm()
