@@ -22,6 +22,8 @@ Public Class DataEntryFormTests
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
         Dim sDb As String = DataLayerTests.NewDatabase()
         DataLayerTests.SaveTest(sDb, "Fendt", New Date(2024, 5, 6, 7, 8, 0), "PTO")
+        ' SaveTest leaves these zero; saved from the form (GetScreenData) blank boxes are null.
+        DataLayerTests.Execute(sDb, "update aTest set CubicCapacity = null, EngineCylinders = null")
         Dim setDefault As ApplicationSettingsBase = GetType(DynaTestMain).Assembly.GetType("DynaTest.My.MySettings").GetProperty("Default").GetValue(Nothing)
         setDefault("DatabaseLocation") = sDb
         DynoMain.gclsLog = New LogDisplayDyno(IO.Path.GetTempPath(), "DataEntryTests.log")
