@@ -505,7 +505,7 @@ Partial Public Class DynaTestMain
             If clsTest.TestDataFull IsNot Nothing Then
                 For Each drData As TestEntityDataSet.aTestDataRow In clsTest.TestDataFull.aTestData.Rows
                     _viewModel.AddRawValue(bCompare, iTestID, DBInt(drData("TickCount")), DBInt(drData("Speed")),
-                                           DBInt(drData("Power")), DBInt(drData("FieldExcitation")), False, False)
+                                           DBInt(drData("Power")), DBInt(drData("FieldExcitation")), True, False)
                 Next
             End If
         Finally
