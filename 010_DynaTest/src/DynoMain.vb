@@ -47,6 +47,8 @@ Namespace BusinessLogic
                 Dim sDBLocation As String = GetDBName()
                 If sDBLocation.Length > 0 Then
                     Application.Run(New DynaTestMain(New DatabaseLocation With {.DBLocation = sDBLocation}, Nothing, Nothing))
+                    ' The screen's choices (units, time scale, colours, language) are kept for the next start.
+                    My.Settings.Save()
                 End If
             Catch ex As Exception
                 ApplicationErrorDisplay(ex, MsgBoxStyle.Critical, gclsLog.GetString("eAppRun"), gclsLog.GetString("tError"), True)
