@@ -167,20 +167,25 @@ Partial Public Class DynaTestMain
 
     ''' <summary>
     ''' The units chosen in the tool bar or the View menu go to the view model (Units); its
-    ''' change reaches the screen through OnViewModelPropertyChanged.
+    ''' change reaches the screen through OnViewModelPropertyChanged. Fields shown again in the
+    ''' new units do not mark the test changed.
     ''' </summary>
     Private Sub cboUnits_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboUnits.SelectedIndexChanged,
             mnuSI.Click, mnuMetric.Click, mnuImperial.Click, mnuMixed.Click
         Dim mnuUnits() As ToolStripMenuItem = {mnuSI, mnuMetric, mnuImperial, mnuMixed}
         Dim iUnit As Integer = If(sender Is cboUnits, cboUnits.SelectedIndex, Array.IndexOf(mnuUnits, sender))
         If iUnit < 0 OrElse _viewModel Is Nothing Then Return
+        Dim bLoadingData As Boolean = mbLoadingData
         Try
+            mbLoadingData = True
             If iUnit <> CInt(Units) Then Units = CType(iUnit, clsUnit.Units)
             For iItem As Integer = 0 To mnuUnits.Length - 1
                 mnuUnits(iItem).Checked = (iItem = CInt(Units))
             Next
         Catch ex As Exception
             ApplicationErrorDisplay(ex, MsgBoxStyle.Exclamation, mresStrings.GetString("eMenuFail"), mresStrings.GetString("tError"), False)
+        Finally
+            mbLoadingData = bLoadingData
         End Try
     End Sub
 

@@ -24,10 +24,13 @@ Public Class DataEntryFormTests
         DataLayerTests.SaveTest(sDb, "Fendt", New Date(2024, 5, 6, 7, 8, 0), "PTO")
         ' SaveTest leaves these zero; saved from the form (GetScreenData) blank boxes are null.
         DataLayerTests.Execute(sDb, "update aTest set CubicCapacity = null, EngineCylinders = null")
-        Dim setDefault As ApplicationSettingsBase = GetType(DynaTestMain).Assembly.GetType("DynaTest.My.MySettings").GetProperty("Default").GetValue(Nothing)
-        setDefault("DatabaseLocation") = sDb
+        Settings()("DatabaseLocation") = sDb
         DynoMain.gclsLog = New LogDisplayDyno(IO.Path.GetTempPath(), "DataEntryTests.log")
         Return New DynaTestMain(New DatabaseLocation With {.DBLocation = sDb}, Nothing, Nothing)
+    End Function
+
+    Friend Shared Function Settings() As ApplicationSettingsBase
+        Return GetType(DynaTestMain).Assembly.GetType("DynaTest.My.MySettings").GetProperty("Default").GetValue(Nothing)
     End Function
 
     Friend Shared Function Member(ByVal frmMain As DynaTestMain, ByVal sName As String) As Object
@@ -52,6 +55,9 @@ Public Class DataEntryFormTests
             Member(frmMain, "txtEngineRatedSpeed").Text = "2100"
             Member(frmMain, "txtPTORatedSpeed").Text = "1000"
             Assert.Equal(2.1D, Math.Round(CDec(Member(frmMain, "lblEnginePTORatedSpeedRatio").Text), 3))
+            Assert.True(Member(frmMain, "mclsTestInfoMain").Changed)
+            Raise(Member(frmMain, "txtPTORatedSpeed"), "OnLostFocus", EventArgs.Empty)
+            Assert.Equal("20", Member(frmMain, "txtRatedPowerkW").Text)
 
             txtCylinders.Text = "12"
             Raise(txtCylinders, "OnValidated", EventArgs.Empty)
@@ -70,10 +76,30 @@ Public Class DataEntryFormTests
             Assert.Equal(clsUnit.Units.Imperial, frmMain.Units)
             Assert.Equal(String.Format(DynaTestMain.csFormatPower, 134.1F), Member(frmMain, "txtMaxPowerkWTrans").Text)
             Assert.True(Member(frmMain, "mnuImperial").Checked)
+            Assert.False(Member(frmMain, "mclsTestInfoMain").Changed)
 
             Member(frmMain, "mnuTimeScaleCtx10").PerformClick()
             Assert.True(Member(frmMain, "mnuTimeScale10").Checked)
             Assert.False(Member(frmMain, "mnuTimeScale2").Checked)
+            Assert.Equal(CInt(DynaGraph.TimeScale.TenMins), Settings()("TimeScaleMode"))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The engine mode needs the engine to PTO ratio: chosen without it, the tool bar goes back to
+    ''' the PTO mode; with it, the choice stays.
+    ''' </summary>
+    <Fact>
+    Public Sub EngineModeChosenWithoutTheRatioGoesBackToPTO()
+        Using frmMain As DynaTestMain = NewMainForm()
+            Dim cboMode As ToolStripComboBox = Member(frmMain, "cboTractorTestMode")
+            cboMode.SelectedIndex = 1
+            Assert.Equal(0, cboMode.SelectedIndex)
+
+            Member(frmMain, "txtEngineRatedSpeed").Text = "2100"
+            Member(frmMain, "txtPTORatedSpeed").Text = "1000"
+            cboMode.SelectedIndex = 1
+            Assert.Equal(1, cboMode.SelectedIndex)
         End Using
     End Sub
 
