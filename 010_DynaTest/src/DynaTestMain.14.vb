@@ -403,6 +403,8 @@ Partial Public Class DynaTestMain
             miTotalTests = mclsTestInfoMain.Count
 
             Dim uTest As clsInfoTest.TestDetails = mclsTestInfoMain.TestDetail
+            ' A save takes the fields that are not on screen (duration, test mode, ...) from here.
+            muTestDetails = uTest
 
             txtCustomerName.Text = uTest.uCustomer.sCustomerName
             txtContactName.Text = uTest.uCustomer.sContactName

@@ -17,13 +17,15 @@ Imports Xunit
 <Collection("WinForms")>
 Public Class DataEntryFormTests
 
-    Friend Shared Function NewMainForm() As DynaTestMain
+    Friend Shared Function NewMainForm(Optional ByVal sUpdateTest As String = Nothing) As DynaTestMain
         ' The form reads the region of the culture (LANG=C gives Mono the invariant one).
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
         Dim sDb As String = DataLayerTests.NewDatabase()
         DataLayerTests.SaveTest(sDb, "Fendt", New Date(2024, 5, 6, 7, 8, 0), "PTO")
-        ' SaveTest leaves these zero; saved from the form (GetScreenData) blank boxes are null.
-        DataLayerTests.Execute(sDb, "update aTest set CubicCapacity = null, EngineCylinders = null")
+        ' SaveTest leaves the cubic capacity zero, out of range; saved from the form (GetScreenData)
+        ' a blank box is null.
+        DataLayerTests.Execute(sDb, "update aTest set CubicCapacity = null")
+        If sUpdateTest IsNot Nothing Then DataLayerTests.Execute(sDb, sUpdateTest)
         Settings()("DatabaseLocation") = sDb
         DynoMain.gclsLog = New LogDisplayDyno(IO.Path.GetTempPath(), "DataEntryTests.log")
         Return New DynaTestMain(New DatabaseLocation With {.DBLocation = sDb}, Nothing, Nothing)
@@ -82,6 +84,19 @@ Public Class DataEntryFormTests
             Assert.True(Member(frmMain, "mnuTimeScale10").Checked)
             Assert.False(Member(frmMain, "mnuTimeScale2").Checked)
             Assert.Equal(CInt(DynaGraph.TimeScale.TenMins), Settings()("TimeScaleMode"))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Saving a detail typed into a saved test keeps what the screen does not show.
+    ''' </summary>
+    <Fact>
+    Public Sub ADetailSavedIntoASavedTestKeepsItsRun()
+        Using frmMain As DynaTestMain = NewMainForm("update aTest set EngineCylinders = null, Duration = 5000, TestMode = 'iAutoTest'")
+            Member(frmMain, "txtComments").Text = "bench 3"
+            Member(frmMain, "btnSaveTest").PerformClick()
+            Assert.Equal("bench 3 5000 iAutoTest", DataLayerTests.Execute(Settings()("DatabaseLocation"),
+                         "select Comments || ' ' || ifnull(Duration, '') || ' ' || ifnull(TestMode, '') from aTest"))
         End Using
     End Sub
 
