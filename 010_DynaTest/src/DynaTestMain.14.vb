@@ -560,7 +560,9 @@ Partial Public Class DynaTestMain
     End Sub
 
     ''' <summary>
-    ''' Writes the screen's test (muTestDetails, read by GetScreenData) to the database.
+    ''' Writes the screen's test (muTestDetails, read by GetScreenData) to the database. A saved
+    ''' test whose details did not change needs no write, and that is no failure (the view model
+    ''' saves its own changes after, e.g. the engine to PTO loss).
     ''' </summary>
     Private Function SaveData() As Boolean
         Try
@@ -569,7 +571,7 @@ Partial Public Class DynaTestMain
                 MsgBox(mresStrings.GetString("eNotValid"), MsgBoxStyle.Exclamation, mresStrings.GetString("tError"))
                 Return False
             End If
-            If mclsTestInfoMain.Save(muTestDetails) Then
+            If mclsTestInfoMain.Save(muTestDetails) OrElse Not mclsTestInfoMain.Changed Then
                 miTestID = mclsTestInfoMain.TestNo
                 Return True
             End If

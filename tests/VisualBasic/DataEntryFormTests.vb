@@ -101,6 +101,20 @@ Public Class DataEntryFormTests
     End Sub
 
     ''' <summary>
+    ''' The engine to PTO loss is kept by the view model; typed alone, it is saved too.
+    ''' </summary>
+    <Fact>
+    Public Sub AnEnginePTOLossTypedAloneIsSaved()
+        Using frmMain As DynaTestMain = NewMainForm("update aTest set EngineCylinders = null")
+            Dim txtLoss As TextBox = Member(frmMain, "txtEnginePTOLoss")
+            txtLoss.Text = "2.5"
+            Raise(txtLoss, "OnValidated", EventArgs.Empty)
+            Member(frmMain, "btnSaveTest").PerformClick()
+            Assert.Equal(250L, CLng(DataLayerTests.Execute(Settings()("DatabaseLocation"), "select EnginePTOLossPP10k from aTest")))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' The engine mode needs the engine to PTO ratio: chosen without it, the tool bar goes back to
     ''' the PTO mode; with it, the choice stays.
     ''' </summary>
