@@ -429,7 +429,6 @@ Partial Public Class DynaTestMain
             lblRegistration.Text = uTest.uCustTractor.sRegistration
             txtSerialNo.Text = uTest.uCustTractor.sSerialNo
             txtTractorYear.Text = OleDatabase.PutFormValue(uTest.uCustTractor.uTractorYear)
-            txtEnginePTOLoss.Text = If(uTest.iEnginePTOLossPP10k.HasValue, (uTest.iEnginePTOLossPP10k.Value / 100).ToString(), Nothing)
 
             txtComments.Text = uTest.sComments
             txtTestedBy.Text = uTest.sTestedBy
@@ -486,6 +485,9 @@ Partial Public Class DynaTestMain
             LoadTestData(False, iTestID, mclsTestInfoMain)
             If bSelectInViewModel Then _viewModel.CurrentTestTestId = iTestID
             _viewModel.Refresh()
+            ' The loss is read with the view model's test (clsInfoTest's single-test select has none).
+            Dim dLoss As Decimal? = _viewModel.CurrentTestEnginePTOLossPercent
+            txtEnginePTOLoss.Text = If(dLoss.HasValue, dLoss.Value.ToString(), Nothing)
 
             doValidTorqueReserveTrans()
             AccessControls(ScreenStatus.FromDatabase)

@@ -101,12 +101,14 @@ Public Class DataEntryFormTests
     End Sub
 
     ''' <summary>
-    ''' The engine to PTO loss is kept by the view model; typed alone, it is saved too.
+    ''' The engine to PTO loss is kept by the view model: a saved one is shown, and one typed alone
+    ''' is saved.
     ''' </summary>
     <Fact>
-    Public Sub AnEnginePTOLossTypedAloneIsSaved()
-        Using frmMain As DynaTestMain = NewMainForm("update aTest set EngineCylinders = null")
+    Public Sub AnEnginePTOLossIsShownAndSavedAlone()
+        Using frmMain As DynaTestMain = NewMainForm("update aTest set EngineCylinders = null, EnginePTOLossPP10k = 150")
             Dim txtLoss As TextBox = Member(frmMain, "txtEnginePTOLoss")
+            Assert.Equal("1.5", txtLoss.Text)
             txtLoss.Text = "2.5"
             Raise(txtLoss, "OnValidated", EventArgs.Empty)
             Member(frmMain, "btnSaveTest").PerformClick()
