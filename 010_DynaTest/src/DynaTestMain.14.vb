@@ -403,6 +403,8 @@ Partial Public Class DynaTestMain
             miTotalTests = mclsTestInfoMain.Count
 
             Dim uTest As clsInfoTest.TestDetails = mclsTestInfoMain.TestDetail
+            ' A save takes the fields that are not on screen (duration, test mode, ...) from here.
+            muTestDetails = uTest
 
             txtCustomerName.Text = uTest.uCustomer.sCustomerName
             txtContactName.Text = uTest.uCustomer.sContactName
@@ -427,7 +429,6 @@ Partial Public Class DynaTestMain
             lblRegistration.Text = uTest.uCustTractor.sRegistration
             txtSerialNo.Text = uTest.uCustTractor.sSerialNo
             txtTractorYear.Text = OleDatabase.PutFormValue(uTest.uCustTractor.uTractorYear)
-            txtEnginePTOLoss.Text = If(uTest.iEnginePTOLossPP10k.HasValue, (uTest.iEnginePTOLossPP10k.Value / 100).ToString(), Nothing)
 
             txtComments.Text = uTest.sComments
             txtTestedBy.Text = uTest.sTestedBy
@@ -484,6 +485,9 @@ Partial Public Class DynaTestMain
             LoadTestData(False, iTestID, mclsTestInfoMain)
             If bSelectInViewModel Then _viewModel.CurrentTestTestId = iTestID
             _viewModel.Refresh()
+            ' The loss is read with the view model's test (clsInfoTest's single-test select has none).
+            Dim dLoss As Decimal? = _viewModel.CurrentTestEnginePTOLossPercent
+            txtEnginePTOLoss.Text = If(dLoss.HasValue, dLoss.Value.ToString(), Nothing)
 
             doValidTorqueReserveTrans()
             AccessControls(ScreenStatus.FromDatabase)
@@ -558,7 +562,9 @@ Partial Public Class DynaTestMain
     End Sub
 
     ''' <summary>
-    ''' Writes the screen's test (muTestDetails, read by GetScreenData) to the database.
+    ''' Writes the screen's test (muTestDetails, read by GetScreenData) to the database. A saved
+    ''' test whose details did not change needs no write, and that is no failure (the view model
+    ''' saves its own changes after, e.g. the engine to PTO loss).
     ''' </summary>
     Private Function SaveData() As Boolean
         Try
@@ -567,7 +573,7 @@ Partial Public Class DynaTestMain
                 MsgBox(mresStrings.GetString("eNotValid"), MsgBoxStyle.Exclamation, mresStrings.GetString("tError"))
                 Return False
             End If
-            If mclsTestInfoMain.Save(muTestDetails) Then
+            If mclsTestInfoMain.Save(muTestDetails) OrElse Not mclsTestInfoMain.Changed Then
                 miTestID = mclsTestInfoMain.TestNo
                 Return True
             End If

@@ -17,15 +17,22 @@ Imports Xunit
 <Collection("WinForms")>
 Public Class DataEntryFormTests
 
-    Friend Shared Function NewMainForm() As DynaTestMain
+    Friend Shared Function NewMainForm(Optional ByVal sUpdateTest As String = Nothing) As DynaTestMain
         ' The form reads the region of the culture (LANG=C gives Mono the invariant one).
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
         Dim sDb As String = DataLayerTests.NewDatabase()
         DataLayerTests.SaveTest(sDb, "Fendt", New Date(2024, 5, 6, 7, 8, 0), "PTO")
-        Dim setDefault As ApplicationSettingsBase = GetType(DynaTestMain).Assembly.GetType("DynaTest.My.MySettings").GetProperty("Default").GetValue(Nothing)
-        setDefault("DatabaseLocation") = sDb
+        ' SaveTest leaves the cubic capacity zero, out of range; saved from the form (GetScreenData)
+        ' a blank box is null.
+        DataLayerTests.Execute(sDb, "update aTest set CubicCapacity = null")
+        If sUpdateTest IsNot Nothing Then DataLayerTests.Execute(sDb, sUpdateTest)
+        Settings()("DatabaseLocation") = sDb
         DynoMain.gclsLog = New LogDisplayDyno(IO.Path.GetTempPath(), "DataEntryTests.log")
         Return New DynaTestMain(New DatabaseLocation With {.DBLocation = sDb}, Nothing, Nothing)
+    End Function
+
+    Friend Shared Function Settings() As ApplicationSettingsBase
+        Return GetType(DynaTestMain).Assembly.GetType("DynaTest.My.MySettings").GetProperty("Default").GetValue(Nothing)
     End Function
 
     Friend Shared Function Member(ByVal frmMain As DynaTestMain, ByVal sName As String) As Object
@@ -50,6 +57,9 @@ Public Class DataEntryFormTests
             Member(frmMain, "txtEngineRatedSpeed").Text = "2100"
             Member(frmMain, "txtPTORatedSpeed").Text = "1000"
             Assert.Equal(2.1D, Math.Round(CDec(Member(frmMain, "lblEnginePTORatedSpeedRatio").Text), 3))
+            Assert.True(Member(frmMain, "mclsTestInfoMain").Changed)
+            Raise(Member(frmMain, "txtPTORatedSpeed"), "OnLostFocus", EventArgs.Empty)
+            Assert.Equal("20", Member(frmMain, "txtRatedPowerkW").Text)
 
             txtCylinders.Text = "12"
             Raise(txtCylinders, "OnValidated", EventArgs.Empty)
@@ -68,10 +78,59 @@ Public Class DataEntryFormTests
             Assert.Equal(clsUnit.Units.Imperial, frmMain.Units)
             Assert.Equal(String.Format(DynaTestMain.csFormatPower, 134.1F), Member(frmMain, "txtMaxPowerkWTrans").Text)
             Assert.True(Member(frmMain, "mnuImperial").Checked)
+            Assert.False(Member(frmMain, "mclsTestInfoMain").Changed)
 
             Member(frmMain, "mnuTimeScaleCtx10").PerformClick()
             Assert.True(Member(frmMain, "mnuTimeScale10").Checked)
             Assert.False(Member(frmMain, "mnuTimeScale2").Checked)
+            Assert.Equal(CInt(DynaGraph.TimeScale.TenMins), Settings()("TimeScaleMode"))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Saving a detail typed into a saved test keeps what the screen does not show.
+    ''' </summary>
+    <Fact>
+    Public Sub ADetailSavedIntoASavedTestKeepsItsRun()
+        Using frmMain As DynaTestMain = NewMainForm("update aTest set EngineCylinders = null, Duration = 5000, TestMode = 'iAutoTest'")
+            Member(frmMain, "txtComments").Text = "bench 3"
+            Member(frmMain, "btnSaveTest").PerformClick()
+            Assert.Equal("bench 3 5000 iAutoTest", DataLayerTests.Execute(Settings()("DatabaseLocation"),
+                         "select Comments || ' ' || ifnull(Duration, '') || ' ' || ifnull(TestMode, '') from aTest"))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The engine to PTO loss is kept by the view model: a saved one is shown, and one typed alone
+    ''' is saved.
+    ''' </summary>
+    <Fact>
+    Public Sub AnEnginePTOLossIsShownAndSavedAlone()
+        Using frmMain As DynaTestMain = NewMainForm("update aTest set EngineCylinders = null, EnginePTOLossPP10k = 150")
+            Dim txtLoss As TextBox = Member(frmMain, "txtEnginePTOLoss")
+            Assert.Equal("1.5", txtLoss.Text)
+            txtLoss.Text = "2.5"
+            Raise(txtLoss, "OnValidated", EventArgs.Empty)
+            Member(frmMain, "btnSaveTest").PerformClick()
+            Assert.Equal(250L, CLng(DataLayerTests.Execute(Settings()("DatabaseLocation"), "select EnginePTOLossPP10k from aTest")))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The engine mode needs the engine to PTO ratio: chosen without it, the tool bar goes back to
+    ''' the PTO mode; with it, the choice stays.
+    ''' </summary>
+    <Fact>
+    Public Sub EngineModeChosenWithoutTheRatioGoesBackToPTO()
+        Using frmMain As DynaTestMain = NewMainForm()
+            Dim cboMode As ToolStripComboBox = Member(frmMain, "cboTractorTestMode")
+            cboMode.SelectedIndex = 1
+            Assert.Equal(0, cboMode.SelectedIndex)
+
+            Member(frmMain, "txtEngineRatedSpeed").Text = "2100"
+            Member(frmMain, "txtPTORatedSpeed").Text = "1000"
+            cboMode.SelectedIndex = 1
+            Assert.Equal(1, cboMode.SelectedIndex)
         End Using
     End Sub
 
