@@ -21,8 +21,6 @@ Public Class InvalidSaveTests
             Dim sDb As String = setDefault("DatabaseLocation")
             Dim btnSave As ToolStripButton = DataEntryFormTests.Member(frmMain, "btnSaveTest")
             Assert.True(btnSave.Enabled)
-            ' The fixture's test holds 0 cylinders and cubic capacity, both out of range.
-            DataEntryFormTests.Member(frmMain, "txtCubicCapacity").Text = "2000"
             DataEntryFormTests.Member(frmMain, "txtEngineCylinders").Text = "99"
 
             ' The message box is modal: a timer on this thread reads its text (Mono's MessageBoxForm
