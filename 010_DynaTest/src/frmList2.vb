@@ -26,6 +26,7 @@ Public Class frmList2
     Private m_CurrentTest As Int32                          ' Current Test 
     Private m_aiTests() As Int32                            ' List of Tests for Export
     Private mdvGridList As DataView                         ' DataView for the Grid
+    Private muCols() As clsGrid.ColumnInfo                  ' Test columns to show (formatted again when the grid is bound again)
     ''' <summary>
     ''' Holds the IDs of rows hidden by Delete. Nothing means no rows are marked.
     ''' </summary>
@@ -503,6 +504,7 @@ Public Class frmList2
         ' ScreenSetupCommonPost is not called for tests, so no filter text is set and the grid's
         ' read-only state and selection mode come only from DataViewGridFormat.
         mdsTestList.Merge(dsTestList)
+        muCols = uCols
         clsInfoTest.DataViewGridFormat(dgrdList2, ScreenMode, DBLocation, uCols, l_ManufacturerMode, l_Export)
     End Sub
 
@@ -964,6 +966,8 @@ Public Class frmList2
 
                     ' Dumn column setup order, so force it here
                 Case DataSets.Test
+                    ' Mono binds the grid again when it is shown, making its columns afresh.
+                    clsInfoTest.DataViewGridFormat(theDGVSender, ScreenMode, DBLocation, muCols, m_ManufacturerMode, m_Export)
                     If Not IsNothing(theDGVSender.Columns("TestID")) Then
                         If theDGVSender.ColumnCount > 1 Then
                             theDGVSender.Columns("TestID").DisplayIndex = 1
