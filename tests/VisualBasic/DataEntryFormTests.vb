@@ -17,11 +17,16 @@ Imports Xunit
 <Collection("WinForms")>
 Public Class DataEntryFormTests
 
-    Friend Shared Function NewMainForm(Optional ByVal sUpdateTest As String = Nothing) As DynaTestMain
+    ''' <summary>
+    ''' The main form on a new database holding the saved test, any tests saveMore saves after it,
+    ''' and the change sUpdateTest makes to them.
+    ''' </summary>
+    Friend Shared Function NewMainForm(Optional ByVal sUpdateTest As String = Nothing, Optional ByVal saveMore As Action(Of String) = Nothing) As DynaTestMain
         ' The form reads the region of the culture (LANG=C gives Mono the invariant one).
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
         Dim sDb As String = DataLayerTests.NewDatabase()
         DataLayerTests.SaveTest(sDb, "Fendt", New Date(2024, 5, 6, 7, 8, 0), "PTO")
+        If saveMore IsNot Nothing Then saveMore(sDb)
         ' SaveTest leaves the cubic capacity zero, out of range; saved from the form (GetScreenData)
         ' a blank box is null.
         DataLayerTests.Execute(sDb, "update aTest set CubicCapacity = null")
@@ -31,6 +36,9 @@ Public Class DataEntryFormTests
         Return New DynaTestMain(New DatabaseLocation With {.DBLocation = sDb}, Nothing, Nothing)
     End Function
 
+    ''' <summary>
+    ''' My.Settings is Friend to 010; its settings are reached through ApplicationSettingsBase.
+    ''' </summary>
     Friend Shared Function Settings() As ApplicationSettingsBase
         Return GetType(DynaTestMain).Assembly.GetType("DynaTest.My.MySettings").GetProperty("Default").GetValue(Nothing)
     End Function

@@ -1,6 +1,5 @@
 Option Strict Off
 
-Imports System.Configuration
 Imports System.Reflection
 Imports System.Windows.Forms
 Imports DynaTest
@@ -17,8 +16,7 @@ Public Class InvalidSaveTests
     <Fact>
     Public Sub SaveWithAFieldOutOfRangeShowsNotValidAndWritesNothing()
         Using frmMain As DynaTestMain = DataEntryFormTests.NewMainForm()
-            Dim setDefault As ApplicationSettingsBase = GetType(DynaTestMain).Assembly.GetType("DynaTest.My.MySettings").GetProperty("Default").GetValue(Nothing)
-            Dim sDb As String = setDefault("DatabaseLocation")
+            Dim sDb As String = DataEntryFormTests.Settings()("DatabaseLocation")
             Dim btnSave As ToolStripButton = DataEntryFormTests.Member(frmMain, "btnSaveTest")
             Assert.True(btnSave.Enabled)
             DataEntryFormTests.Member(frmMain, "txtEngineCylinders").Text = "99"

@@ -1,6 +1,5 @@
 Option Strict Off
 
-Imports System.Configuration
 Imports DynaTest
 Imports DynaTest.BusinessLogic
 Imports DynaTest.DataAccess
@@ -13,13 +12,6 @@ Imports Xunit
 <Collection("WinForms")>
 Public Class MainFormTests
 
-    ''' <summary>
-    ''' My.Settings is Friend to 010; its DatabaseLocation is set through ApplicationSettingsBase.
-    ''' </summary>
-    Private Shared Function Settings() As ApplicationSettingsBase
-        Return GetType(DynaTestMain).Assembly.GetType("DynaTest.My.MySettings").GetProperty("Default").GetValue(Nothing)
-    End Function
-
     <Fact>
     Public Sub MainFormOpensClearedOnANewDatabaseMadeFromTheBlankOne()
         ' The form reads the region of the culture (LANG=C gives Mono the invariant one).
@@ -27,7 +19,7 @@ Public Class MainFormTests
         ' With no DatabaseLocation set, a first start makes the database in the data folder.
         Dim sDb As String = IO.Path.Combine(IO.Path.GetDirectoryName(Windows.Forms.Application.CommonAppDataPath), "SigmaDynaTest.mdb")
         IO.File.Delete(sDb)
-        Settings()("DatabaseLocation") = ""
+        DataEntryFormTests.Settings()("DatabaseLocation") = ""
         DynoMain.gclsLog = New LogDisplayDyno(IO.Path.GetTempPath(), "MainFormTests.log")
 
         Assert.Equal(sDb, DynoMain.GetDBName())

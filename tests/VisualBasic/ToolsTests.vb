@@ -1,6 +1,5 @@
 Option Strict Off
 
-Imports System.Reflection
 Imports System.Windows.Forms
 Imports DynaTest
 Imports Xunit
@@ -8,65 +7,22 @@ Imports Xunit
 ''' <summary>
 ''' Tools and help, and leaving, as the main menu and buttons of DynaTestMain run them on a database
 ''' holding a saved test (DataEntryFormTests.NewMainForm). The modal windows they open, file dialogs
-''' included, are answered by a timer on the test's thread (Answering).
+''' included, are answered by a timer on the test's thread (FormSteps.Answering).
 ''' </summary>
 <Collection("WinForms")>
 Public Class ToolsTests
-
-    Private Shared Iterator Function AllControls(ByVal ctlParent As Control) As IEnumerable(Of Control)
-        For Each ctl As Control In ctlParent.Controls
-            Yield ctl
-            For Each ctlChild As Control In AllControls(ctl)
-                Yield ctlChild
-            Next
-        Next
-    End Function
-
-    ''' <summary>
-    ''' Runs work, which opens modal windows, while a timer on this thread hands each window that comes
-    ''' up to the next step; a window still up when the steps have run out is closed. Mono's timer
-    ''' does not tick again inside its own Tick, so each step is posted rather than run there.
-    ''' </summary>
-    Private Shared Sub Answering(ByVal work As Action, ParamArray steps() As Action(Of Form))
-        Dim queSteps As New Queue(Of Action(Of Form))(steps)
-        Dim frmsBefore As List(Of Form) = Application.OpenForms.Cast(Of Form)().ToList()
-        Dim exStep As Exception = Nothing
-        Using tmrAnswer As New Timer With {.Interval = 300}
-            AddHandler tmrAnswer.Tick, Sub()
-                                           Dim frmTop As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(frm) frm.Visible AndAlso Not frmsBefore.Contains(frm))
-                                           If frmTop Is Nothing Then Return
-                                           If queSteps.Count = 0 Then frmTop.Close() : Return
-                                           Dim stpNext As Action(Of Form) = queSteps.Dequeue()
-                                           frmTop.BeginInvoke(Sub()
-                                                                  Try
-                                                                      stpNext(frmTop)
-                                                                  Catch ex As Exception
-                                                                      exStep = If(exStep, ex)
-                                                                  End Try
-                                                              End Sub)
-                                       End Sub
-            tmrAnswer.Start()
-            work()
-        End Using
-        If exStep IsNot Nothing Then Throw New Exception("A step failed", exStep)
-        Assert.Empty(queSteps)
-    End Sub
 
     Private Shared Sub ChooseFile(ByVal dlgFile As Form, ByVal sFile As String)
         AllControls(dlgFile).OfType(Of ComboBox)().First(Function(cbo) cbo.DropDownStyle = ComboBoxStyle.DropDown).Text = sFile
         CType(dlgFile.AcceptButton, Button).PerformClick()
     End Sub
 
-    Private Shared Function Find(ByVal frm As Form, ByVal sName As String) As Object
-        Return frm.Controls.Find(sName, True).Single()
-    End Function
-
     Private Shared Sub Click(ByVal frm As Form, ByVal sButton As String)
         Find(frm, sButton).PerformClick()
     End Sub
 
     Private Shared Function Steps(ByVal frmMain As DynaTestMain) As String()
-        Dim clsProgram As clsSpeedProgram = GetType(DynaTestMain).GetField("mclsSpeedProgram", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frmMain)
+        Dim clsProgram As clsSpeedProgram = Field(frmMain, "mclsSpeedProgram")
         Return clsProgram.SpeedProgram.Select(Function(uStep) String.Format("{0} {1} {2:H:mm:ss}", uStep.Active, uStep.Speed, uStep.Duration)).ToArray()
     End Function
 
@@ -116,10 +72,6 @@ Public Class ToolsTests
         End Using
     End Sub
 
-    Private Shared Function Field(ByVal frm As Form, ByVal sName As String) As Object
-        Return frm.GetType().GetField(sName, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm)
-    End Function
-
     ''' <summary>
     ''' The auto test setup keeps what OK saved: the next opening shows it, and the main form's list
     ''' of automatic tests names the warm-up chosen.
@@ -156,14 +108,14 @@ Public Class ToolsTests
     <Fact>
     Public Sub RegistrationShowsTheRequestCodeAndRefusesAWrongKey()
         Using frmMain As DynaTestMain = DataEntryFormTests.NewMainForm()
-            Dim setDefault As Object = GetType(DynaTestMain).Assembly.GetType("DynaTest.My.MySettings").GetProperty("Default").GetValue(Nothing)
+            Dim setDefault As Object = DataEntryFormTests.Settings()
             Dim sCode As String = Nothing, bApply As Boolean = True, sError As String = Nothing
             Answering(Sub() DataEntryFormTests.Member(frmMain, "mnuHelpRegistration").PerformClick(),
                       Sub(frmRegistration)
                           sCode = Find(frmRegistration, "txtActivateCode").Text
                           Find(frmRegistration, "txtAuthKey").Text = "1234-5678-9ABC-DEF0-1234"
                           bApply = Find(frmRegistration, "btnApply").Enabled
-                          sError = frmRegistration.GetType().GetField("meprAuthorise", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frmRegistration).GetError(Find(frmRegistration, "txtAuthKey"))
+                          sError = Field(frmRegistration, "meprAuthorise").GetError(Find(frmRegistration, "txtAuthKey"))
                           Click(frmRegistration, "btnApply")
                           Click(frmRegistration, "btnClose")
                       End Sub)
@@ -222,7 +174,7 @@ Public Class ToolsTests
 
             Answering(Sub() DataEntryFormTests.Member(frmMain, "mnuImport").PerformClick(),
                       Sub(dlgFile) ChooseFile(dlgFile, sFile))
-            Dim sDb As String = GetType(DynaTestMain).Assembly.GetType("DynaTest.My.MySettings").GetProperty("Default").GetValue(Nothing)("DatabaseLocation")
+            Dim sDb As String = DataEntryFormTests.Settings()("DatabaseLocation")
             Dim sShownID As String = DataEntryFormTests.Member(frmMain, "lblTestIDTestData").Text
             Assert.Equal(2L, DataLayerTests.Execute(sDb, "select count(*) from aTest"))
             Assert.Equal(DataLayerTests.Execute(sDb, "select max(TestID) from aTest").ToString(), sShownID)
