@@ -165,6 +165,15 @@ public class DynaMainViewModelTests : IDisposable
     }
 
     [Fact]
+    public void AfterAResetTheDialsShowAReadingThatHasNotMoved()
+    {
+        _vm.AddCookedValue(false, null, 1000, 1100.0, 45.0, 0.0, true, false, false, true);
+        _vm.ResetScales();
+        _vm.AddCookedValue(false, null, 2000, 1100.0, 45.0, 0.0, true, false, false, true);
+        Assert.Equal(1100.0, _vm.SpeedDialViewModel.CurrentOuterValueInDisplayUnits);
+    }
+
+    [Fact]
     public void TheEngineModeTakesEffectOnlyOnATestWithTheRatioAndShowsEngineFigures()
     {
         Run(_vm.NavigateToLastTestCommand);

@@ -424,13 +424,15 @@ namespace CalleVik.ViewModels
 
         /// <summary>
         /// Adding no rows still resets the list, which makes the scales drop their chosen indexes
-        /// and bounds and fit the data afresh.
+        /// and bounds and fit the data afresh. Dropping the live reading makes the dial adapters
+        /// pass on the next one, even if it has not moved.
         /// </summary>
         public void ResetScales()
         {
             _powerDial.ClearState();
             _speedDial.ClearState();
             _torqueDial.ClearState();
+            _currentData.SetLiveTestData(null);
             _currentData.AddRange(new TestDataDO[0]);
         }
 
