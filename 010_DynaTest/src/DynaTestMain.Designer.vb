@@ -1903,7 +1903,6 @@ Partial Class DynaTestMain
         Me.cboMake.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.cboMake.BackColor = System.Drawing.SystemColors.Window
         Me.cboMake.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cboMake.ItemHeight = 13
         Me.cboMake.Location = New System.Drawing.Point(160, 112)
         Me.cboMake.MaxLength = 40
         Me.cboMake.Name = mcsMake

@@ -218,7 +218,6 @@ namespace DynaTest.Views
 			// cboMake
 			// 
 			this.cboMake.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList;
-			this.cboMake.ItemHeight = 13;
 			this.cboMake.Location = new System.Drawing.Point(136, 16);
 			this.cboMake.Name = "cboMake";
 			this.cboMake.Size = new System.Drawing.Size(168, 21);

@@ -60,7 +60,6 @@ namespace DynaTest.Views
             cboMake.Anchor = ((AnchorStyles)(AnchorStyles.Top | AnchorStyles.Right));
             cboMake.DropDownStyle = ComboBoxStyle.DropDownList;
             cboMake.DisplayMember = "Make";
-            cboMake.ItemHeight = 13;
             cboMake.Location = new Point(166, 5);
             cboMake.Name = "cboMake";
             cboMake.Size = new Size(168, 21);
