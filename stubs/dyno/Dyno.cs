@@ -5,7 +5,9 @@
 // Tools, Comms menu reads them), and speaks the frame protocol of 002's CommDynoBase and 010's
 // DynoState on its own end: the 0x11 status frame (29 bytes) on its own clock, and the 0x11
 // control packet (13 bytes) that the program sends back. Speed, power and field follow the
-// control mode and set-point with a plain first-order lag.
+// control mode and set-point with a plain first-order lag; in auto mode the dyno sweeps the load
+// itself, as for the automatic test. It reports a printer: the print bit of the control packet
+// makes it busy printing for a few seconds and writes the printed results to this console.
 //
 //     mono stubs/dyno/bin/Debug/net48/dyno.exe [COM number, default 10]     (Ctrl-C stops it)
 using System;
@@ -200,22 +202,28 @@ namespace DynoStandIn
     /// A tractor on the PTO shaft (1000 rpm PTO) and the dyno's field. Load (field, 0-100 %)
     /// pulls the governed speed down from the free speed; power = 2 kW per % field at free speed,
     /// scaled by speed. The field moves a fraction of the way to its target each step, and the
-    /// speed follows it the same way.
+    /// speed follows it the same way. In auto mode the field rises steadily from 0 until the
+    /// speed falls to the lugging limit; then the load comes off and stays off.
     /// </summary>
     internal class Model
     {
         private const double FreeSpeed = 1100;      // rpm with no load
         private const double Lag = 0.2;             // share of the gap closed per step
+        private const double LugSpeed = 0.6 * FreeSpeed;    // the auto sweep lets go here
+        private const double SweepRate = 4;         // % field a second in the auto sweep
+        private const double PrintSeconds = 4;      // busy printing for this long
 
         private double mField, mSpeed = FreeSpeed, mPower;
         private double mMaxPower, mMaxPowerSpeed, mMaxTorque, mMaxTorqueSpeed;
         private double mIdleSpeed = FreeSpeed, mIdlePower;
-        private bool mEnabled;
+        private bool mEnabled, mLugged, mPrint;
+        private double mSweep, mPrinting;
 
         /// <summary>
-        /// Mode word: bit 0 enable, bits 5..3 control mode (0 field, 1 speed, 2 power, 3 torque;
-        /// others hold the field). Set-point units are those of the status frame: field in 1/320 %,
-        /// speed in 0.1 rpm, power in 0.01 kW. Returns the 29-byte status packet.
+        /// Mode word: bit 0 enable, bits 5..3 control mode (0 field, 1 speed, 2 power, 3 torque,
+        /// 4 auto; others hold the field), bit 7 print. Set-point units are those of the status
+        /// frame: field in 1/320 %, speed in 0.1 rpm, power in 0.01 kW. Returns the 29-byte status
+        /// packet.
         /// </summary>
         public byte[] Step(int modeWord, int setPoint, double seconds)
         {
@@ -223,13 +231,28 @@ namespace DynoStandIn
             if (enabled && !mEnabled)
                 mMaxPower = mMaxPowerSpeed = mMaxTorque = mMaxTorqueSpeed = 0;
             mEnabled = enabled;
+            int mode = (modeWord >> 3) & 7;
+            if (!enabled || mode != 4)
+            {
+                mSweep = 0;
+                mLugged = false;
+            }
+            bool print = (modeWord & 0x80) != 0;
+            if (print && !mPrint)
+            {
+                mPrinting = PrintSeconds;
+                Console.WriteLine("Print: max power {0:0.0} kW at {1:0} rpm, max torque {2:0} N m at {3:0} rpm",
+                    mMaxPower, mMaxPowerSpeed, mMaxTorque, mMaxTorqueSpeed);
+            }
+            mPrint = print;
+            mPrinting = Math.Max(0, mPrinting - seconds);
 
             double target = mField;
             if (!enabled)
                 target = 0;
             else
             {
-                switch ((modeWord >> 3) & 7)
+                switch (mode)
                 {
                     case 0: target = setPoint / 320.0; break;
                     case 1: target = 200 * (1 - setPoint / 10.0 / FreeSpeed); break;
@@ -237,6 +260,11 @@ namespace DynoStandIn
                     case 3:
                         double half = setPoint / 100.0 / 2;      // power = 2 (f - f^2 / 200)
                         target = half >= 50 ? 100 : 100 - Math.Sqrt(10000 - 200 * half);
+                        break;
+                    case 4:
+                        mLugged |= mSpeed <= LugSpeed;
+                        mSweep = mLugged ? 0 : mSweep + SweepRate * seconds;
+                        target = mField = mSweep;
                         break;
                 }
             }
@@ -247,7 +275,7 @@ namespace DynoStandIn
             mPower = 2 * mField * mSpeed / FreeSpeed;
             double torque = 9549 * mPower / mSpeed;         // N m
 
-            if (mField < 0.5)
+            if (mField < 0.5 && !mLugged)
             {
                 mIdleSpeed = mSpeed;
                 mIdlePower = mPower;
@@ -264,7 +292,8 @@ namespace DynoStandIn
             }
             double ratedTorque = mMaxPowerSpeed > 0 ? 9549 * mMaxPower / mMaxPowerSpeed : 0;
             double backup = ratedTorque > 0 ? (mMaxTorque - ratedTorque) / ratedTorque * 100 : 0;
-            bool stable = Math.Abs(target - mField) < 0.5 && Math.Abs(targetSpeed - mSpeed) < 1;
+            bool stable = Math.Abs(target - mField) < 0.5 && Math.Abs(targetSpeed - mSpeed) < 1
+                || enabled && mode == 4;            // the sweep is slow enough to read
 
             byte[] p = new byte[29];
             p[0] = 0x11;
@@ -280,8 +309,8 @@ namespace DynoStandIn
             Word(p, 19, mPower * 100);
             Word(p, 21, mSpeed * 10);
             Word(p, 23, mField * 320);
-            p[25] = 0x01 | 1 << 3;                  // running OK, gearbox PTO
-            p[26] = (byte)((stable ? 0x01 : 0) | 1 << 3);   // stable data, PTO 1000
+            p[25] = 0x01 | 1 << 3 | 1 << 6;         // running OK, gearbox PTO, printer
+            p[26] = (byte)((stable ? 0x01 : 0) | (mPrinting > 0 ? 0x04 : 0) | 1 << 3);  // stable, busy printing, PTO 1000
             return p;                               // bytes 27-28: no faults
         }
 
