@@ -141,6 +141,20 @@ Public Class RecordingTests
     End Sub
 
     <Fact>
+    Public Sub AutoTestKeepsEveryStableReadingAndEndsWhenTheLoadComesOff()
+        SendStatus(1100, 0, 0, True, 500)
+        mclsDyno.UserMode = DynoState.CtrlMode.AUTOMode
+        Assert.True(mclsDyno.SignalStartTest(New DynoState.AutoTestInfo(DynoState.AutoTestType.Auto, "Auto"), DynoState.WarmUpPeriod.Off, Nothing))
+        SendStatus(900, 60, 45, True, 6000)
+        Assert.Equal(DynoState.TestStatus.InProgress, mclsDyno.TestState)
+
+        SendStatus(1100, 0, 0, True, 1000)
+        Assert.Equal(DynoState.TestStatus.CompletedAuto, mclsDyno.TestState)
+        ' A manual test would keep at most a dozen points in six seconds.
+        Assert.InRange(TestDataRows("tTestData"), 30L, 80L)
+    End Sub
+
+    <Fact>
     Public Sub RunWithoutLoadHasNoDataToSave()
         SendStatus(1100, 0, 0, True, 500)
         mclsDyno.UserMode = DynoState.CtrlMode.SPEED
