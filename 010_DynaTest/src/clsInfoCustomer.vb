@@ -393,9 +393,9 @@ Public Class clsInfoCustomer
                 ' The filter is passed as a parameter and never pasted into the SQL text.
                 adbAdapter.SelectCommand.Parameters.Add(New OleDbParameter("CustomerName", OleDbType.VarWChar, 50, ParameterDirection.Input, True, 0, 0, "CustomerName", DataRowVersion.Original, "%" & LCase(sFilter) & "%"))
             Else
-                ' Nothing or "" as the filter gives every customer. String.Format replaces {0}
-                ' with an empty string here.
-                adbAdapter.SelectCommand.CommandText = String.Format(sSQL, Nothing)
+                ' Nothing or "" as the filter gives every customer: {0} becomes an empty string
+                ' (Nothing alone would be taken as a null argument array, which String.Format refuses).
+                adbAdapter.SelectCommand.CommandText = String.Format(sSQL, "")
             End If
             ' check the connection
             adbAdapter.SelectCommand.Connection.Open()

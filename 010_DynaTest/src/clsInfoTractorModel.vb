@@ -661,8 +661,9 @@ Public Class clsInfoTractorModel
 
             mdbComSearch.Parameters.Add(New OleDbParameter("Make", OleDbType.VarWChar, 40, ParameterDirection.Input, True, CType(0, Byte), CType(0, Byte), "Make", DataRowVersion.Original, "%" & LCase(sFilter) & "%"))
         Else
-            ' Formatting with Nothing drops the {0} placeholder and leaves no WHERE clause.
-            mdbComSearch.CommandText = String.Format(csSelect, Nothing)
+            ' An empty string for the {0} placeholder leaves no WHERE clause (Nothing alone would
+            ' be taken as a null argument array, which String.Format refuses).
+            mdbComSearch.CommandText = String.Format(csSelect, "")
         End If
     End Sub
 

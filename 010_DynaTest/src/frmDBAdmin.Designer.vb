@@ -18,6 +18,10 @@ Partial Class frmDBAdmin
     Friend WithEvents txtDBLoc As System.Windows.Forms.TextBox
     Friend WithEvents btnOpen As System.Windows.Forms.Button
     Friend WithEvents btnNew As System.Windows.Forms.Button
+    Friend WithEvents btnTests As System.Windows.Forms.Button
+    Friend WithEvents btnCustomers As System.Windows.Forms.Button
+    Friend WithEvents btnTractors As System.Windows.Forms.Button
+    Friend WithEvents btnTractorModels As System.Windows.Forms.Button
     Friend WithEvents panBottom As System.Windows.Forms.Panel
     Friend WithEvents btnOK As System.Windows.Forms.Button
     Friend WithEvents btnCancel As System.Windows.Forms.Button
@@ -31,6 +35,10 @@ Partial Class frmDBAdmin
         Me.txtDBLoc = New System.Windows.Forms.TextBox
         Me.btnOpen = New System.Windows.Forms.Button
         Me.btnNew = New System.Windows.Forms.Button
+        Me.btnTests = New System.Windows.Forms.Button
+        Me.btnCustomers = New System.Windows.Forms.Button
+        Me.btnTractors = New System.Windows.Forms.Button
+        Me.btnTractorModels = New System.Windows.Forms.Button
         Me.panBottom = New System.Windows.Forms.Panel
         Me.btnOK = New System.Windows.Forms.Button
         Me.btnCancel = New System.Windows.Forms.Button
@@ -69,15 +77,47 @@ Partial Class frmDBAdmin
         Me.btnNew.TabIndex = 3
         Me.btnNew.Text = "New"
         '
+        'btnTests
+        '
+        Me.btnTests.Location = New System.Drawing.Point(8, 92)
+        Me.btnTests.Name = "btnTests"
+        Me.btnTests.Size = New System.Drawing.Size(96, 23)
+        Me.btnTests.TabIndex = 4
+        Me.btnTests.Text = "Tests"
+        '
+        'btnCustomers
+        '
+        Me.btnCustomers.Location = New System.Drawing.Point(108, 92)
+        Me.btnCustomers.Name = "btnCustomers"
+        Me.btnCustomers.Size = New System.Drawing.Size(96, 23)
+        Me.btnCustomers.TabIndex = 5
+        Me.btnCustomers.Text = "Customers"
+        '
+        'btnTractors
+        '
+        Me.btnTractors.Location = New System.Drawing.Point(208, 92)
+        Me.btnTractors.Name = "btnTractors"
+        Me.btnTractors.Size = New System.Drawing.Size(96, 23)
+        Me.btnTractors.TabIndex = 6
+        Me.btnTractors.Text = "Tractors"
+        '
+        'btnTractorModels
+        '
+        Me.btnTractorModels.Location = New System.Drawing.Point(308, 92)
+        Me.btnTractorModels.Name = "btnTractorModels"
+        Me.btnTractorModels.Size = New System.Drawing.Size(96, 23)
+        Me.btnTractorModels.TabIndex = 7
+        Me.btnTractorModels.Text = "Tractor Models"
+        '
         'panBottom
         '
         Me.panBottom.Controls.Add(Me.btnOK)
         Me.panBottom.Controls.Add(Me.btnCancel)
         Me.panBottom.Dock = System.Windows.Forms.DockStyle.Bottom
-        Me.panBottom.Location = New System.Drawing.Point(0, 92)
+        Me.panBottom.Location = New System.Drawing.Point(0, 124)
         Me.panBottom.Name = "panBottom"
         Me.panBottom.Size = New System.Drawing.Size(416, 40)
-        Me.panBottom.TabIndex = 4
+        Me.panBottom.TabIndex = 8
         '
         'btnOK
         '
@@ -102,11 +142,15 @@ Partial Class frmDBAdmin
         Me.AcceptButton = Me.btnOK
         Me.CancelButton = Me.btnCancel
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
-        Me.ClientSize = New System.Drawing.Size(416, 132)
+        Me.ClientSize = New System.Drawing.Size(416, 164)
         Me.Controls.Add(Me.lblDBLoc)
         Me.Controls.Add(Me.txtDBLoc)
         Me.Controls.Add(Me.btnOpen)
         Me.Controls.Add(Me.btnNew)
+        Me.Controls.Add(Me.btnTests)
+        Me.Controls.Add(Me.btnCustomers)
+        Me.Controls.Add(Me.btnTractors)
+        Me.Controls.Add(Me.btnTractorModels)
         Me.Controls.Add(Me.panBottom)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False

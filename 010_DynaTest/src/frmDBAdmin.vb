@@ -5,15 +5,16 @@ Imports System.IO
 ''' Chooses the database file the program works on: an existing file, or a new copy of the blank
 ''' database SigmaDynaTestBlank.mdb from the program folder. OK stores the choice in
 ''' My.Settings.DatabaseLocation, where DynoMain.GetDBName reads it when the main form reopens the
-''' database; Cancel leaves the setting as it was.
+''' database; Cancel leaves the setting as it was. The list buttons open the lists of the database
+''' now open in frmList2's maintenance mode and delete what was deleted there.
 ''' </summary>
 Public Class frmDBAdmin
     Private mresStrings As New ResourceManager("DynaTest.Dyno", GetType(frmDBAdmin).Module.Assembly)
     Private msDBLocation As String
+    Private mbManufacturerMode As Boolean
 
     ''' <summary>
-    ''' sDBLocation is the database now open. The location is the same in manufacturer mode, so
-    ''' bManufacturerMode changes nothing here.
+    ''' sDBLocation is the database now open. bManufacturerMode names the tractor lists as engines.
     ''' </summary>
     Public Sub New(ByVal sDBLocation As String, ByVal bManufacturerMode As Boolean)
 
@@ -21,11 +22,16 @@ Public Class frmDBAdmin
         InitializeComponent()
 
         msDBLocation = sDBLocation
+        mbManufacturerMode = bManufacturerMode
         Try
             Me.Text = mresStrings.GetString("tDBAdmin")
             lblDBLoc.Text = mresStrings.GetString("iDBLoc") & ":"
             btnOpen.Text = mresStrings.GetString("iOpen")
             btnNew.Text = mresStrings.GetString("iNewDB")
+            btnTests.Text = mresStrings.GetString("iTests")
+            btnCustomers.Text = mresStrings.GetString("iCustomers")
+            btnTractors.Text = mresStrings.GetString(IIf(bManufacturerMode, "iEngines", "iTractors"))
+            btnTractorModels.Text = mresStrings.GetString(IIf(bManufacturerMode, "iEngineModels", "iTractorModels"))
             btnOK.Text = mresStrings.GetString("iOK")
             btnCancel.Text = mresStrings.GetString("iCancel")
             txtDBLoc.Text = sDBLocation
@@ -82,6 +88,44 @@ Public Class frmDBAdmin
                     mresStrings.GetString("eNewDB"), mresStrings.GetString("tError"), False)
         Finally
             dlgFile.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Shows the whole list of the database now open, as the search lists load it, in maintenance
+    ''' mode. OK there deletes the rows deleted in the list (a test with its data points, a customer
+    ''' with its tractors); Cancel deletes nothing.
+    ''' </summary>
+    Private Sub btnMaintain_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTests.Click, btnCustomers.Click, btnTractors.Click, btnTractorModels.Click
+        Dim dlgList As frmList2 = Nothing
+
+        Try
+            If sender Is btnTests Then
+                Dim clsTest As New clsInfoTest(msDBLocation)
+                Dim dsTest As New TestEntityDataSet
+                dlgList = New frmList2(OleDatabase.Mode.Maintanence, msDBLocation, Nothing, clsTest.Search(dsTest, Nothing), dsTest, mbManufacturerMode, False, 0)
+                If dlgList.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then clsTest.Delete(dlgList.TestList)
+            ElseIf sender Is btnCustomers Then
+                Dim clsCust As New clsInfoCustomer(msDBLocation)
+                Dim dsCust As New aCustomer
+                dlgList = New frmList2(OleDatabase.Mode.Maintanence, msDBLocation, clsCust.Search(dsCust, Nothing), dsCust, Nothing, False)
+                If dlgList.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then clsCust.Delete(dlgList.CustList)
+            ElseIf sender Is btnTractors Then
+                Dim clsReg As New clsInfoTractor(msDBLocation)
+                Dim dsReg As New aCustomerTractor
+                dlgList = New frmList2(OleDatabase.Mode.Maintanence, msDBLocation, clsReg.Search(dsReg, Nothing), dsReg, Nothing, False, mbManufacturerMode)
+                If dlgList.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then clsReg.Delete(dlgList.CustTractorList)
+            Else
+                Dim clsModel As New clsInfoTractorModel(msDBLocation)
+                Dim dsModel As New aTractor
+                dlgList = New frmList2(OleDatabase.Mode.Maintanence, msDBLocation, clsModel.Search(dsModel, Nothing), dsModel, Nothing, False, mbManufacturerMode)
+                If dlgList.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then clsModel.Delete(dlgList.TractorList)
+            End If
+        Catch ex As Exception
+            DynoMain.ApplicationErrorDisplay(ex, MsgBoxStyle.Exclamation, _
+                    ex.Message, mresStrings.GetString("tError"), False)
+        Finally
+            If dlgList IsNot Nothing Then dlgList.Dispose()
         End Try
     End Sub
 

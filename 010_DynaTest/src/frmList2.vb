@@ -672,18 +672,25 @@ Public Class frmList2
                 If aRowsToDelete Is Nothing Then ReDim aRowsToDelete(0) Else ReDim Preserve aRowsToDelete(UBound(aRowsToDelete) + 1)
                 aRowsToDelete(UBound(aRowsToDelete)) = Me.dgrdList2.SelectedRows(iCounter).Index
             Next
-            ReDim drDeletedRowIDs(UBound(aRowsToDelete))
+            ' Mono cannot hide the row at the currency manager's position either, so that moves to a
+            ' row that stays.
+            For Each rowStay As DataGridViewRow In dgrdList2.Rows
+                If rowStay.Visible AndAlso Not rowStay.Selected Then mbmGridList.Position = rowStay.Index : Exit For
+            Next
             ' The grid cannot hide the row that holds the current cell, so the current cell is
             ' cleared before any selected row is hidden.
             Me.dgrdList2.CurrentCell = Nothing
             If Not aRowsToDelete Is Nothing Then
+                ' The IDs hidden by an earlier Delete are kept.
+                Dim iFirst As Int32 = If(drDeletedRowIDs Is Nothing, 0, drDeletedRowIDs.Length)
+                ReDim Preserve drDeletedRowIDs(iFirst + UBound(aRowsToDelete))
                 For iCounter = LBound(aRowsToDelete) To UBound(aRowsToDelete)
                     dgrdList2.Rows(aRowsToDelete(iCounter)).Selected = False
                     ' Rows are only hidden here, and their IDs are kept in drDeletedRowIDs. The
                     ' actual DataRow.Delete happens when OK is pressed, so Cancel leaves the data
                     ' untouched.
                     dgrdList2.Rows(aRowsToDelete(iCounter)).Visible = False
-                    drDeletedRowIDs(iCounter) = Me.dgrdList2.Rows(aRowsToDelete(iCounter)).Cells(mIDColumnName).Value
+                    drDeletedRowIDs(iFirst + iCounter) = Me.dgrdList2.Rows(aRowsToDelete(iCounter)).Cells(mIDColumnName).Value
                 Next
             End If
             ' Calculate new displayed row count
@@ -1134,12 +1141,12 @@ Public Class frmList2
             If Not IsNothing(drDeletedRowIDs) Then
                 ' collate the rows into a list to delete
                 Dim aData(UBound(drDeletedRowIDs)) As DataRow
-                ' A stored ID is matched to a table row by using the grid row index as the table
-                ' row index. This holds only while grid rows and table rows line up one to one.
+                ' A stored ID is matched to the table row bound to the grid row (a sorted grid's
+                ' rows are in another order than the table's).
                 For iRow = LBound(drDeletedRowIDs) To UBound(drDeletedRowIDs)
                     For iRow2 = 0 To dgrdList2.Rows.Count - 1
                         If CInt(dgrdList2.Rows(iRow2).Cells(mIDColumnName).Value) = drDeletedRowIDs(iRow) Then
-                            aData(iRow) = tblDataTable.Rows(iRow2)
+                            aData(iRow) = DirectCast(dgrdList2.Rows(iRow2).DataBoundItem, DataRowView).Row
                         End If
                     Next
                 Next

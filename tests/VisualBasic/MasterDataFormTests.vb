@@ -8,7 +8,7 @@ Imports Xunit
 ''' <summary>
 ''' The master data jobs of the main form's menus and buttons: the customer, customer tractor and
 ''' tractor model lists (frmListView with its edit forms), tractor makes (frmMakeAdmin), tested-by
-''' details (frmTestedBy) and database admin (frmDBAdmin). The main form is built as in
+''' details (frmTestedBy) and database admin (frmDBAdmin, with its maintenance lists in frmList2). The main form is built as in
 ''' DataEntryFormTests, on a database holding these rows; the dialogs are real and are driven by
 ''' a timer on the test's thread, one step for each dialog that comes up (FormSteps.Answering).
 ''' </summary>
@@ -189,6 +189,45 @@ Public Class MasterDataFormTests
         ' OK saved the location in the test host's settings; a later start must not find it there.
         DataEntryFormTests.Settings()("DatabaseLocation") = ""
         DataEntryFormTests.Settings().Save()
+    End Sub
+
+    ''' <summary>
+    ''' In a maintenance list (frmList2) sorted by sColumn downwards, deletes the rows of aiIDs one
+    ''' Delete at a time, then presses sClose.
+    ''' </summary>
+    Private Shared Sub DeleteRows(ByVal frmList As Form, ByVal sColumn As String, ByVal sClose As String, ParamArray aiIDs() As Integer)
+        Dim dgrdList As DataGridView = Find(frmList, "dgrdList2")
+        dgrdList.Sort(dgrdList.Columns(sColumn), System.ComponentModel.ListSortDirection.Descending)
+        For Each iID As Integer In aiIDs
+            For Each rowList As DataGridViewRow In dgrdList.Rows
+                rowList.Selected = (CInt(rowList.Cells(sColumn).Value) = iID)
+            Next
+            Find(frmList, "btnDelete").PerformClick()
+        Next
+        Find(frmList, sClose).PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub DatabaseAdminListsDeleteTheTestsAndCustomersDeletedThereAndNothingOnCancel()
+        Dim sDb As String = Nothing
+        Using frmMain As DynaTestMain = NewMainForm(sDb)
+            Dim aiTests() As Integer = {DataLayerTests.SaveTest(sDb, "Zetor", New Date(2025, 1, 2, 3, 4, 0)),
+                                        DataLayerTests.SaveTest(sDb, "Zetor", New Date(2025, 1, 3, 3, 4, 0))}
+            Answering(Sub() DataEntryFormTests.Member(frmMain, "mnuDBAdmin").PerformClick(),
+                      Sub(frmAdmin) Find(frmAdmin, "btnTests").PerformClick(),
+                      Sub(frmList) DeleteRows(frmList, "TestID", "btnSelect", aiTests),
+                      Sub(frmAdmin) Find(frmAdmin, "btnCustomers").PerformClick(),
+                      Sub(frmList) DeleteRows(frmList, "CustomerID", "btnSelect", 1),
+                      Sub(frmAdmin) Find(frmAdmin, "btnTractorModels").PerformClick(),
+                      Sub(frmList) DeleteRows(frmList, "TractorID", "btnCancel", 1),
+                      Sub(frmAdmin) Find(frmAdmin, "btnCancel").PerformClick())
+
+            Assert.Equal(1L, DataLayerTests.Execute(sDb, "select count(*) from aTest"))
+            Assert.Equal(3L, DataLayerTests.Execute(sDb, "select count(*) from aTestData"))
+            Assert.Equal("Jones Ltd", DataLayerTests.Execute(sDb, "select group_concat(CustomerName) from aCustomer"))
+            Assert.Equal("CD34 QRS", DataLayerTests.Execute(sDb, "select group_concat(Registration) from aCustomerTractor"))
+            Assert.Equal(2L, DataLayerTests.Execute(sDb, "select count(*) from aTractor"))
+        End Using
     End Sub
 
 End Class
