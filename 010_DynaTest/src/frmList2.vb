@@ -672,14 +672,10 @@ Public Class frmList2
                 If aRowsToDelete Is Nothing Then ReDim aRowsToDelete(0) Else ReDim Preserve aRowsToDelete(UBound(aRowsToDelete) + 1)
                 aRowsToDelete(UBound(aRowsToDelete)) = Me.dgrdList2.SelectedRows(iCounter).Index
             Next
-            ' Mono cannot hide the row at the currency manager's position either, so that moves to a
-            ' row that stays.
-            For Each rowStay As DataGridViewRow In dgrdList2.Rows
-                If rowStay.Visible AndAlso Not rowStay.Selected Then mbmGridList.Position = rowStay.Index : Exit For
-            Next
             ' The grid cannot hide the row that holds the current cell, so the current cell is
             ' cleared before any selected row is hidden.
             Me.dgrdList2.CurrentCell = Nothing
+            LeaveCurrencyPosition()
             If Not aRowsToDelete Is Nothing Then
                 ' The IDs hidden by an earlier Delete are kept.
                 Dim iFirst As Int32 = If(drDeletedRowIDs Is Nothing, 0, drDeletedRowIDs.Length)
@@ -710,6 +706,15 @@ Public Class frmList2
         Finally
             Me.Cursor = Cursors.Default
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Under Mono the grid will not hide the row at the currency manager's position either, where
+    ''' a cleared current cell (or a sort) leaves it, so the manager is set on no row (its
+    ''' listposition field).
+    ''' </summary>
+    Private Sub LeaveCurrencyPosition()
+        GetType(CurrencyManager).GetField("listposition", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(mbmGridList, -1)
     End Sub
 
     Private Sub Delete2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -942,7 +947,12 @@ Public Class frmList2
         If TypeOf (sender) Is DataGridView Then
             Dim theDGVSender As DataGridView = CType(sender, DataGridView)
             Select Case DataSetDisplayed
+                Case DataSets.Customer
+                    ' Mono binds the grid again when it is shown, making its columns afresh; the
+                    ' other lists' formats change their columns outside maintenance mode.
+                    clsInfoCustomer.DataViewGridFormat(theDGVSender, ScreenMode)
                 Case DataSets.CustTractor
+                    If ScreenMode = OleDatabase.Mode.Maintanence Then clsInfoTractor.DataViewGridFormat(theDGVSender, ScreenMode, DBLocation, m_Editable, m_ManufacturerMode)
                     If Not IsNothing(theDGVSender.Columns("CustomerID")) Then
                         ' DisplayIndex must be less than ColumnCount, so each move is guarded.
                         ' Indexes are assigned in rising order so later moves do not push earlier
@@ -965,6 +975,7 @@ Public Class frmList2
                     End If
 
                 Case DataSets.Tractor
+                    If ScreenMode = OleDatabase.Mode.Maintanence Then clsInfoTractorModel.DataViewGridFormat(theDGVSender, ScreenMode, DBLocation, m_ManufacturerMode)
                     If Not IsNothing(theDGVSender.Columns("Make")) Then
                         If theDGVSender.ColumnCount > 1 Then
                             theDGVSender.Columns("Make").DisplayIndex = 1
@@ -1277,7 +1288,7 @@ Public Class frmList2
                     End If
                     bFilterActive = True
                 ' Tests are never filtered. bFilterActive stays False, and the counts are left as
-                ' they were.
+                ' they were unless rows are marked deleted (hidden again after a sort).
                 Case Else
             End Select
 
@@ -1286,9 +1297,10 @@ Public Class frmList2
         ' 4 and TotalRows 8. Each pass over a deleted ID resets both counters, and rows hidden by
         ' earlier passes are no longer Visible, so the last pass leaves iNewRow as the visible
         ' rows that are not marked deleted.
-        If bFilterActive Then
+        If bFilterActive OrElse drDeletedRowIDs IsNot Nothing Then
             'Total count = count of those visible and those NOT visible (ie deleted)
             If Not drDeletedRowIDs Is Nothing Then
+                LeaveCurrencyPosition()
                 For iCount = LBound(drDeletedRowIDs) To UBound(drDeletedRowIDs)
                     iOrigRow = 0
                     iNewRow = 0

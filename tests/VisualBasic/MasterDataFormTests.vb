@@ -193,7 +193,7 @@ Public Class MasterDataFormTests
 
     ''' <summary>
     ''' In a maintenance list (frmList2) sorted by sColumn downwards, deletes the rows of aiIDs one
-    ''' Delete at a time, then presses sClose.
+    ''' Delete at a time, sorts it back (the deleted rows stay hidden), then presses sClose.
     ''' </summary>
     Private Shared Sub DeleteRows(ByVal frmList As Form, ByVal sColumn As String, ByVal sClose As String, ParamArray aiIDs() As Integer)
         Dim dgrdList As DataGridView = Find(frmList, "dgrdList2")
@@ -204,6 +204,8 @@ Public Class MasterDataFormTests
             Next
             Find(frmList, "btnDelete").PerformClick()
         Next
+        dgrdList.Sort(dgrdList.Columns(sColumn), System.ComponentModel.ListSortDirection.Ascending)
+        Assert.Equal(dgrdList.Rows.Count - aiIDs.Length, dgrdList.Rows.Cast(Of DataGridViewRow).Count(Function(rowList) rowList.Visible))
         Find(frmList, sClose).PerformClick()
     End Sub
 
