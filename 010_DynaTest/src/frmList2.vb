@@ -672,18 +672,21 @@ Public Class frmList2
                 If aRowsToDelete Is Nothing Then ReDim aRowsToDelete(0) Else ReDim Preserve aRowsToDelete(UBound(aRowsToDelete) + 1)
                 aRowsToDelete(UBound(aRowsToDelete)) = Me.dgrdList2.SelectedRows(iCounter).Index
             Next
-            ReDim drDeletedRowIDs(UBound(aRowsToDelete))
             ' The grid cannot hide the row that holds the current cell, so the current cell is
             ' cleared before any selected row is hidden.
             Me.dgrdList2.CurrentCell = Nothing
+            LeaveCurrencyPosition()
             If Not aRowsToDelete Is Nothing Then
+                ' The IDs hidden by an earlier Delete are kept.
+                Dim iFirst As Int32 = If(drDeletedRowIDs Is Nothing, 0, drDeletedRowIDs.Length)
+                ReDim Preserve drDeletedRowIDs(iFirst + UBound(aRowsToDelete))
                 For iCounter = LBound(aRowsToDelete) To UBound(aRowsToDelete)
                     dgrdList2.Rows(aRowsToDelete(iCounter)).Selected = False
                     ' Rows are only hidden here, and their IDs are kept in drDeletedRowIDs. The
                     ' actual DataRow.Delete happens when OK is pressed, so Cancel leaves the data
                     ' untouched.
                     dgrdList2.Rows(aRowsToDelete(iCounter)).Visible = False
-                    drDeletedRowIDs(iCounter) = Me.dgrdList2.Rows(aRowsToDelete(iCounter)).Cells(mIDColumnName).Value
+                    drDeletedRowIDs(iFirst + iCounter) = Me.dgrdList2.Rows(aRowsToDelete(iCounter)).Cells(mIDColumnName).Value
                 Next
             End If
             ' Calculate new displayed row count
@@ -703,6 +706,15 @@ Public Class frmList2
         Finally
             Me.Cursor = Cursors.Default
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Under Mono the grid will not hide the row at the currency manager's position either, where
+    ''' a cleared current cell (or a sort) leaves it, so the manager is set on no row (its
+    ''' listposition field).
+    ''' </summary>
+    Private Sub LeaveCurrencyPosition()
+        GetType(CurrencyManager).GetField("listposition", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(mbmGridList, -1)
     End Sub
 
     Private Sub Delete2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -935,7 +947,12 @@ Public Class frmList2
         If TypeOf (sender) Is DataGridView Then
             Dim theDGVSender As DataGridView = CType(sender, DataGridView)
             Select Case DataSetDisplayed
+                Case DataSets.Customer
+                    ' Mono binds the grid again when it is shown, making its columns afresh; the
+                    ' other lists' formats change their columns outside maintenance mode.
+                    clsInfoCustomer.DataViewGridFormat(theDGVSender, ScreenMode)
                 Case DataSets.CustTractor
+                    If ScreenMode = OleDatabase.Mode.Maintanence Then clsInfoTractor.DataViewGridFormat(theDGVSender, ScreenMode, DBLocation, m_Editable, m_ManufacturerMode)
                     If Not IsNothing(theDGVSender.Columns("CustomerID")) Then
                         ' DisplayIndex must be less than ColumnCount, so each move is guarded.
                         ' Indexes are assigned in rising order so later moves do not push earlier
@@ -958,6 +975,7 @@ Public Class frmList2
                     End If
 
                 Case DataSets.Tractor
+                    If ScreenMode = OleDatabase.Mode.Maintanence Then clsInfoTractorModel.DataViewGridFormat(theDGVSender, ScreenMode, DBLocation, m_ManufacturerMode)
                     If Not IsNothing(theDGVSender.Columns("Make")) Then
                         If theDGVSender.ColumnCount > 1 Then
                             theDGVSender.Columns("Make").DisplayIndex = 1
@@ -1134,12 +1152,12 @@ Public Class frmList2
             If Not IsNothing(drDeletedRowIDs) Then
                 ' collate the rows into a list to delete
                 Dim aData(UBound(drDeletedRowIDs)) As DataRow
-                ' A stored ID is matched to a table row by using the grid row index as the table
-                ' row index. This holds only while grid rows and table rows line up one to one.
+                ' A stored ID is matched to the table row bound to the grid row (a sorted grid's
+                ' rows are in another order than the table's).
                 For iRow = LBound(drDeletedRowIDs) To UBound(drDeletedRowIDs)
                     For iRow2 = 0 To dgrdList2.Rows.Count - 1
                         If CInt(dgrdList2.Rows(iRow2).Cells(mIDColumnName).Value) = drDeletedRowIDs(iRow) Then
-                            aData(iRow) = tblDataTable.Rows(iRow2)
+                            aData(iRow) = DirectCast(dgrdList2.Rows(iRow2).DataBoundItem, DataRowView).Row
                         End If
                     Next
                 Next
@@ -1270,7 +1288,7 @@ Public Class frmList2
                     End If
                     bFilterActive = True
                 ' Tests are never filtered. bFilterActive stays False, and the counts are left as
-                ' they were.
+                ' they were unless rows are marked deleted (hidden again after a sort).
                 Case Else
             End Select
 
@@ -1279,9 +1297,10 @@ Public Class frmList2
         ' 4 and TotalRows 8. Each pass over a deleted ID resets both counters, and rows hidden by
         ' earlier passes are no longer Visible, so the last pass leaves iNewRow as the visible
         ' rows that are not marked deleted.
-        If bFilterActive Then
+        If bFilterActive OrElse drDeletedRowIDs IsNot Nothing Then
             'Total count = count of those visible and those NOT visible (ie deleted)
             If Not drDeletedRowIDs Is Nothing Then
+                LeaveCurrencyPosition()
                 For iCount = LBound(drDeletedRowIDs) To UBound(drDeletedRowIDs)
                     iOrigRow = 0
                     iNewRow = 0
