@@ -79,6 +79,17 @@ Public Class DataEntryFormTests
     End Sub
 
     <Fact>
+    Public Sub CubicCapacityLeftOutOfRangeIsMarked()
+        Using frmMain As DynaTestMain = NewMainForm()
+            Dim txtCapacity As TextBox = Member(frmMain, "txtCubicCapacity")
+            txtCapacity.Text = "9500"
+            Raise(txtCapacity, "OnValidated", EventArgs.Empty)
+            Assert.False(frmMain.DataValid)
+            Assert.NotEmpty(Field(frmMain, "meprDyno").GetError(txtCapacity))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub UnitsChosenInTheToolBarConvertTheSummaryAndATimeScaleIsKept()
         Using frmMain As DynaTestMain = NewMainForm()
             Member(frmMain, "txtMaxPowerkW").Text = "100"
