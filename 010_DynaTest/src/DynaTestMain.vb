@@ -413,7 +413,7 @@ Partial Public Class DynaTestMain
     Private m_engineMode As Boolean
     'Form updates (1.51.35-175)
     'Form updates (1.51.35-175)
-    Private m_speedMode As DynoState.ConnectionType
+    Private m_speedMode As DynoState.ConnectionType = DynaControl.DefaultSpeedMode
     'Form updates (1.50.5-Version 3)
     Private m_powerTorqueScale As DynaControl.PowerTorqueScale
     'Form updates (1.51.22-112)

@@ -78,6 +78,22 @@ Public Class DataEntryFormTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A new test before any run is on the PTO, the default connection: the rated speeds typed give
+    ''' the ratio and the engine mode.
+    ''' </summary>
+    <Fact>
+    Public Sub RatedSpeedsTypedOnANewTestBeforeARunGiveTheRatioAndTheEngineMode()
+        Using frmMain As DynaTestMain = NewMainForm("delete from aTest")
+            Member(frmMain, "btnNewTest").PerformClick()
+            Member(frmMain, "txtEngineRatedSpeed").Text = "2100"
+            Member(frmMain, "txtPTORatedSpeed").Text = "1000"
+            Raise(Member(frmMain, "txtPTORatedSpeed"), "OnValidated", EventArgs.Empty)
+            Assert.Equal("2.100", Member(frmMain, "lblEnginePTORatedSpeedRatio").Text)
+            Assert.True(Field(frmMain, "_viewModel").TractorTestEngineModeSetCommand.CanExecute)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub CubicCapacityLeftOutOfRangeIsMarked()
         Using frmMain As DynaTestMain = NewMainForm()
