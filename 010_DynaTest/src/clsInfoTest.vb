@@ -2165,6 +2165,9 @@ Public Class clsInfoTest
         ' that have just rebuilt the summary pass bDontRetrieve = True.
         If TestNo > 0 AndAlso bDontRetrieve = False Then
             Retrieve(TestNo, blIgnoredDontCare)
+        ElseIf bDontRetrieve = False Then
+            ' A run not saved yet: its own points, staged in tTestData, and the figures they give.
+            RetrieveStaged()
         End If
 
         ' constrain the state to what we know is correct
@@ -2270,6 +2273,32 @@ Public Class clsInfoTest
 
         Return blCalculate
     End Function
+
+    ''' <summary>
+    ''' Reads the points staged in tTestData into the unique-speed array, fastest first as Retrieve
+    ''' reads a saved test's, and rebuilds the summary from them.
+    ''' </summary>
+    Private Sub RetrieveStaged()
+        Dim lstPoints As New List(Of TestData)
+        Dim dbCommand As New OleDb.OleDbCommand("select Speed, max(Power) from tTestData group by Speed order by Speed desc")
+        dbCommand.Connection = OleDBConnect
+        Try
+            OleDBConnect.Open()
+            Using dbDataReader As OleDb.OleDbDataReader = dbCommand.ExecuteReader()
+                Do While dbDataReader.Read()
+                    Dim uPoint As TestData
+                    uPoint.fSpeed = CSng(Math.Round(CSng(dbDataReader.Item(TestDataUniCols.Speed)) * 0.1F, 1))
+                    uPoint.fPower = CSng(Math.Round(CSng(dbDataReader.Item(TestDataUniCols.Power)) * 0.01F, 2))
+                    uPoint.fTorque = DynoState.CalcTorque(uPoint.fPower, uPoint.fSpeed)
+                    lstPoints.Add(uPoint)
+                Loop
+            End Using
+        Finally
+            OleDBConnect.Close()
+        End Try
+        muTestDataUnique = lstPoints.ToArray()
+        RecomputeSummaryData()
+    End Sub
 
     ''' <summary>
     ''' Closes the connection that the shared overload leaves open.

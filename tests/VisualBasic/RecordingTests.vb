@@ -6,6 +6,7 @@ Imports System.Threading
 Imports CalleVik.DomainObjects
 Imports DynaTest
 Imports DynaTest.BusinessLogic
+Imports DynaTest.DataAccess
 Imports Xunit
 
 ''' <summary>
@@ -13,6 +14,7 @@ Imports Xunit
 ''' Save handlers): a DynoState over SerialComms on a socat pty pair whose other end the test
 ''' plays as the dyno, on a database copied from the blank one.
 ''' </summary>
+<Collection("WinForms")>
 Public Class RecordingTests
     Implements IDisposable
 
@@ -151,6 +153,39 @@ Public Class RecordingTests
         ' Its points are staged, but Save stays disabled and CheckSave drops them (no Data).
         Assert.InRange(TestDataRows("tTestData"), 4, 8)
         Assert.False(mclsDyno.Data)
+    End Sub
+
+    ''' <summary>
+    ''' A manual run on the main form, at 1000 rpm and 50 kW, then 900 rpm and 55 kW, after a saved
+    ''' test was shown: the PTO rated speed typed after Stop takes the rated point and the torque
+    ''' reserve from the run's own points, and Save writes them.
+    ''' </summary>
+    <Fact>
+    Public Sub RatedSpeedTypedAfterARunTakesTheRunsOwnPoints()
+        DataLayerTests.SaveTest(msDb, "Fendt", New Date(2024, 5, 6, 7, 8, 0), "PTO")
+        DataLayerTests.Execute(msDb, "update aTest set CubicCapacity = null, EngineCylinders = null")
+        Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+        DataEntryFormTests.Settings()("DatabaseLocation") = msDb
+        Using frmMain As New DynaTestMain(New DatabaseLocation With {.DBLocation = msDb}, Nothing, Nothing)
+            ' The form's own link takes the pty before the fixture's leaves it, so socat stays.
+            Dim clsFormComms As SerialComms = Field(frmMain, "mclsComms")
+            clsFormComms.Port = mclsComms.Port
+            Assert.True(clsFormComms.Open())
+            mclsComms.Close()
+            SendStatus(1100, 0, 0, True, 500)
+            DataEntryFormTests.Member(frmMain, "radModeConst").Checked = True
+            DataEntryFormTests.Member(frmMain, "btnStart").PerformClick()
+            SendStatus(1000, 50, 45, True, 1500)
+            SendStatus(900, 55, 45, True, 1500)
+            DataEntryFormTests.Member(frmMain, "btnStop").PerformClick()
+
+            DataEntryFormTests.Member(frmMain, "txtPTORatedSpeed").Text = "1000"
+            Answering(Sub() DataEntryFormTests.Raise(DataEntryFormTests.Member(frmMain, "txtPTORatedSpeed"), "OnLostFocus", EventArgs.Empty))
+            Assert.Equal({"50", "1000", "22.2"}, {"txtRatedPowerkW", "txtRatedPowerRPM", "txtTorqueReserveTrans"}.Select(Function(s) DataEntryFormTests.Member(frmMain, s).Text))
+            Answering(Sub() DataEntryFormTests.Member(frmMain, "btnSaveTest").PerformClick())
+            Assert.Equal("50.0 1000.0", DataLayerTests.Execute(msDb, "select RatedPowerkW || ' ' || RatedPowerRPM from aTest order by TestID desc"))
+            clsFormComms.Close()
+        End Using
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
