@@ -146,8 +146,17 @@ Public Class TestReport
         Dim fntNormalFont As Font = Nothing
         Dim fPageMetrics As GraphicsState
         Dim pntSetPointLocF As PointF
+        Dim bmpPage As Bitmap = Nothing
         Try
             grfxPrint = ppea.Graphics
+            ' Mono's printer Graphics (the one with no clip, starting at the paper edge) draws text
+            ' 100/72 times larger and further out than lines. There the page is drawn on a 100 dpi
+            ' bitmap of the paper, as the preview and SizePage draw it, and printed (Finally).
+            If grfxPrint.VisibleClipBounds.IsEmpty Then
+                bmpPage = New Bitmap(ppea.PageBounds.Width, ppea.PageBounds.Height)
+                bmpPage.SetResolution(100, 100)
+                grfxPrint = Graphics.FromImage(bmpPage)
+            End If
             fntHeadingFont = New Font(FontFamily.GenericSansSerif, mcfFontSizeHeading, FontStyle.Bold)
             fntNormalFont = New Font(FontFamily.GenericSansSerif, mcfFontSizeNormal)
 
@@ -155,8 +164,8 @@ Public Class TestReport
             ' this Graphics starts at the printable area instead, and the margins are moved back
             ' by half the unprintable border on each axis. That assumes the border is equal on
             ' opposite sides. Example: page width 850, visible width 800, left margin 100 gives
-            ' 75. A Graphics with no clip (Mono's printer Graphics) starts at the paper edge too.
-            If grfxPrint.VisibleClipBounds.X < 0 OrElse grfxPrint.VisibleClipBounds.IsEmpty Then
+            ' 75.
+            If grfxPrint.VisibleClipBounds.X < 0 Then
                 rectlPrintArea = ppea.MarginBounds
             Else
                 rectlPrintArea = New RectangleF(ppea.MarginBounds.Left - (ppea.PageBounds.Width - grfxPrint.VisibleClipBounds.Width) / 2,
@@ -450,6 +459,11 @@ Public Class TestReport
         Finally
             If Not IsNothing(fntNormalFont) Then fntNormalFont.Dispose()
             If Not IsNothing(fntHeadingFont) Then fntHeadingFont.Dispose()
+            If Not IsNothing(bmpPage) Then
+                grfxPrint.Dispose()
+                ppea.Graphics.DrawImage(bmpPage, ppea.PageBounds)
+                bmpPage.Dispose()
+            End If
         End Try
     End Sub
     ''' <summary>
