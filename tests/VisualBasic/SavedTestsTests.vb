@@ -98,7 +98,16 @@ Public Class SavedTestsTests
                           frm.Close()
                       End Sub)
             Assert.True(iCurvePixels > 20, "power curve pixels on the report page: " & iCurvePixels)
-            Assert.IsNotType(Of PreviewPrintController)(CType(Field(frmMain, "mprnTestReport"), PrintDocument).PrintController)
+            Dim docPrint As PrintDocument = Field(frmMain, "mprnTestReport")
+            Assert.IsNotType(Of PreviewPrintController)(docPrint.PrintController)
+            ' Printed (to a PostScript file), the page is the one the preview draws: Mono's printer
+            ' Graphics sets no text, which it draws 100/72 times larger and further out than lines.
+            docPrint.PrinterSettings.PrintToFile = True
+            docPrint.PrinterSettings.PrintFileName = IO.Path.GetTempFileName()
+            Answering(Sub() DataEntryFormTests.Member(frmMain, "mnuPrint").PerformClick(), Sub(frm) Find(frm, "btnOK").PerformClick())
+            Dim sPage() As String = IO.File.ReadAllLines(docPrint.PrinterSettings.PrintFileName)
+            Assert.Contains("%%Pages: 1", sPage)
+            Assert.DoesNotContain(sPage, Function(sLine) sLine.EndsWith(" Tm"))
         End Using
     End Sub
 
