@@ -766,7 +766,9 @@ Partial Public Class DynaTestMain
 		' Converts thousandths of an inch to hundredths of a millimetre, rounded to the nearest
 		' 10. For example, 394 becomes 1000.76, then 100.076 after dividing by 10, then 100, then
 		' 1000. Math.Round rounds halves to even, so 102.5 becomes 102 and the result is 1020.
-		If PrintIsMetric Then
+		' This is for the Windows page setup dialog in a metric region; Mono's dialog takes and
+		' gives hundredths of an inch, so there the margins stay as they are.
+		If PrintIsMetric AndAlso Type.GetType("Mono.Runtime") Is Nothing Then
 			PageMargins = CSng(System.Math.Round(System.Drawing.Printing.PrinterUnitConvert.Convert(CDbl(fSize), PrinterUnit.ThousandthsOfAnInch, PrinterUnit.HundredthsOfAMillimeter) / 10) * 10)
 		Else
 			PageMargins = fSize

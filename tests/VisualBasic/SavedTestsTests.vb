@@ -111,4 +111,14 @@ Public Class SavedTestsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub PageSetupClosedWithOKKeepsTheMargins()
+        Using frmMain As DynaTestMain = NewMainForm()
+            Dim dlgPageSetup As PageSetupDialog = Field(frmMain, "mdlgPageSetup")
+            Dim sMargins As String = dlgPageSetup.PageSettings.Margins.ToString()
+            Answering(Sub() DataEntryFormTests.Member(frmMain, "mnuPageSet").PerformClick(), Sub(frm) CType(frm.AcceptButton, Button).PerformClick())
+            Assert.Equal(sMargins, dlgPageSetup.PageSettings.Margins.ToString())
+        End Using
+    End Sub
+
 End Class
