@@ -37,6 +37,39 @@ Public Class SavedTestsTests
         Find(frm, "btnSelect").PerformClick()
     End Sub
 
+    ''' <summary>
+    ''' The first page of the report that File, Print Preview shows: the dialog's document is the
+    ''' form's report, and its pages are drawn once more into a controller of the test's own.
+    ''' </summary>
+    Private Shared Function PreviewPage(ByVal frmMain As DynaTestMain) As Bitmap
+        Dim bmpPage As Bitmap = Nothing
+        Answering(Sub() DataEntryFormTests.Member(frmMain, "mnuPrintPreview").PerformClick(),
+                  Sub(frm)
+                      Dim docReport As PrintDocument = DirectCast(frm, PrintPreviewDialog).Document
+                      Dim ctlPages As New PreviewPrintController
+                      docReport.PrintController = ctlPages
+                      docReport.Print()
+                      bmpPage = New Bitmap(ctlPages.GetPreviewPageInfo()(0).Image)
+                      frm.Close()
+                  End Sub)
+        Return bmpPage
+    End Function
+
+    ''' <summary>
+    ''' The runs of the page's pixel rows that hold at least iMinPixels pixels isInk takes, top to
+    ''' bottom, as {first, last}.
+    ''' </summary>
+    Private Shared Function RowRuns(ByVal bmpPage As Bitmap, ByVal isInk As Func(Of Color, Boolean), Optional ByVal iMinPixels As Integer = 1) As List(Of Integer())
+        Dim lstRuns As New List(Of Integer())
+        For iY As Integer = 0 To bmpPage.Height - 1
+            Dim iRow As Integer = iY
+            If Enumerable.Range(0, bmpPage.Width).Where(Function(iX) isInk(bmpPage.GetPixel(iX, iRow))).Take(iMinPixels).Count() = iMinPixels Then
+                If lstRuns.Count > 0 AndAlso lstRuns.Last()(1) = iY - 1 Then lstRuns.Last()(1) = iY Else lstRuns.Add({iY, iY})
+            End If
+        Next
+        Return lstRuns
+    End Function
+
     <Fact>
     Public Sub NavigationLoadsTheOtherSavedTestWithItsCurve()
         Using frmMain As DynaTestMain = NewMainForm()
@@ -79,24 +112,14 @@ Public Class SavedTestsTests
         Using frmMain As DynaTestMain = NewMainForm()
             Dim clrPower As Color = Field(frmMain, "_viewModel").GraphViewModel.PowerColour
             Dim iCurvePixels As Integer = 0
-            Answering(Sub() DataEntryFormTests.Member(frmMain, "mnuPrintPreview").PerformClick(),
-                      Sub(frm)
-                          ' The dialog's document is the form's report; its pages are drawn once more
-                          ' into a controller of the test's own.
-                          Dim docReport As PrintDocument = DirectCast(frm, PrintPreviewDialog).Document
-                          Dim ctlPages As New PreviewPrintController
-                          docReport.PrintController = ctlPages
-                          docReport.Print()
-                          Using bmpPage As New Bitmap(ctlPages.GetPreviewPageInfo()(0).Image)
-                              For iX As Integer = 0 To bmpPage.Width - 1 Step 3
-                                  For iY As Integer = 0 To bmpPage.Height - 1 Step 3
-                                      Dim clrPixel As Color = bmpPage.GetPixel(iX, iY)
-                                      If Math.Abs(CInt(clrPixel.R) - clrPower.R) + Math.Abs(CInt(clrPixel.G) - clrPower.G) + Math.Abs(CInt(clrPixel.B) - clrPower.B) < 60 Then iCurvePixels += 1
-                                  Next
-                              Next
-                          End Using
-                          frm.Close()
-                      End Sub)
+            Using bmpPage As Bitmap = PreviewPage(frmMain)
+                For iX As Integer = 0 To bmpPage.Width - 1 Step 3
+                    For iY As Integer = 0 To bmpPage.Height - 1 Step 3
+                        Dim clrPixel As Color = bmpPage.GetPixel(iX, iY)
+                        If Math.Abs(CInt(clrPixel.R) - clrPower.R) + Math.Abs(CInt(clrPixel.G) - clrPower.G) + Math.Abs(CInt(clrPixel.B) - clrPower.B) < 60 Then iCurvePixels += 1
+                    Next
+                Next
+            End Using
             Assert.True(iCurvePixels > 20, "power curve pixels on the report page: " & iCurvePixels)
             Dim docPrint As PrintDocument = Field(frmMain, "mprnTestReport")
             Assert.IsNotType(Of PreviewPrintController)(docPrint.PrintController)
@@ -108,6 +131,21 @@ Public Class SavedTestsTests
             Dim sPage() As String = IO.File.ReadAllLines(docPrint.PrinterSettings.PrintFileName)
             Assert.Contains("%%Pages: 1", sPage)
             Assert.DoesNotContain(sPage, Function(sLine) sLine.EndsWith(" Tm"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReportOfATestWithoutHighIdleKeepsTheTable()
+        Using frmMain As DynaTestMain = DataEntryFormTests.NewMainForm("update aTest set TestMode = 'iManualTest'")
+            Using bmpPage As Bitmap = PreviewPage(frmMain)
+                ' The table stands between the graph (the first tall run of ink) and the last grey
+                ' title bar, Tested By: its heading and its rows 2000 (and 1000 beside it) and 1500.
+                Dim lstBars As List(Of Integer()) = RowRuns(bmpPage, Function(clr) clr.ToArgb() = Color.LightGray.ToArgb(), bmpPage.Width \ 2)
+                Dim lstInk As List(Of Integer()) = RowRuns(bmpPage, Function(clr) CInt(clr.R) + clr.G + clr.B < 300)
+                Dim runGraph As Integer() = lstInk.First(Function(run) run(1) - run(0) > 100)
+                Assert.Equal(5, lstBars.Count)
+                Assert.Equal(3, lstInk.Where(Function(run) run(0) > runGraph(1) AndAlso run(1) < lstBars(4)(0)).Count())
+            End Using
         End Using
     End Sub
 

@@ -178,9 +178,9 @@ namespace CalleVik.ViewModels
             double minSpeed = dataDictionaryKeys.Min();
 
             // Keeps matched speeds from the slowest reading up to just under the rounded high idle
-            // speed plus 0.5, e.g. high idle 2150.3 allows up to 2150.49. Throws if the high idle
-            // speed is null.
-            List<double> distinctClosestValues = closestValues.Keys.Select(k => closestValues[k]).Where(x => x >= minSpeed && x <= Math.Round(highIdleSpeed.Value, 0) + 0.49).ToList();
+            // speed plus 0.5, e.g. high idle 2150.3 allows up to 2150.49; a test without a high
+            // idle speed keeps them all.
+            List<double> distinctClosestValues = closestValues.Keys.Select(k => closestValues[k]).Where(x => x >= minSpeed && (highIdleSpeed == null || x <= Math.Round(highIdleSpeed.Value, 0) + 0.49)).ToList();
 
             // Speeds that round to the same whole number collapse to the first one, so the table
             // never prints two rows with one speed.
@@ -191,7 +191,7 @@ namespace CalleVik.ViewModels
 
             // note that the Key & Power, when the key is close to the high idle speed, are based on theses high idle power values and keys
             PrintDisplayData pd = new PrintDisplayData();
-            pd.SpeedInDisplayUnitsRounded = (decimal)Math.Round(highIdleSpeed.Value, 0);
+            pd.SpeedInDisplayUnitsRounded = highIdleSpeed == null ? (decimal?)null : (decimal)Math.Round(highIdleSpeed.Value, 0);
             pd.PowerInDisplayUnitsRounded = highIdlePower == null ? (decimal?)null : (decimal)Math.Round(highIdlePower.Value, 1);
             pd.TorqueInDisplayUnitsRounded = highIdleTorque == null ? (decimal?)null : (decimal)Math.Round(highIdleTorque.Value, 0);
 
@@ -201,7 +201,7 @@ namespace CalleVik.ViewModels
             if (programSteps.Count == 0)
             {
                 distinctClosestValues.Add(minSpeed);
-                rv.Add(pd);
+                if (highIdleSpeed != null) rv.Add(pd);
             }
 
             foreach (var key in sortedDistinctClosestValues)
