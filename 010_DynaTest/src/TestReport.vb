@@ -1923,7 +1923,7 @@ Public Class TestReport
                         End If
                     Else
                         If mbNormalReport Then
-                            If IsNothing(uLine(iItem).sValue0) Then
+                            If String.IsNullOrEmpty(uLine(iItem).sValue0) Then
                                 ' A row with no value still takes one line for its label.
                                 szfString = uTextSize.szfLabel
                             Else

@@ -150,6 +150,20 @@ Public Class SavedTestsTests
     End Sub
 
     <Fact>
+    Public Sub ReportResultsWithBlankPTOValuesPrintEachRowOnItsOwnLine()
+        Using frmMain As DynaTestMain = DataEntryFormTests.NewMainForm("update aTest set HighIdleRPM = 2100, HighIdlekW = 5, TestMode = 'iManualTest', PTOSpeed = 1000, PTORatedSpeed = 1000")
+            Using bmpPage As Bitmap = PreviewPage(frmMain)
+                ' Results, the fourth grey title bar, has seven rows (High Idle, PTO Speed, Rated
+                ' Power and Torque, Max Power and Torque, Torque Reserve) above the graph.
+                Dim lstBars As List(Of Integer()) = RowRuns(bmpPage, Function(clr) clr.ToArgb() = Color.LightGray.ToArgb(), bmpPage.Width \ 2)
+                Dim lstInk As List(Of Integer()) = RowRuns(bmpPage, Function(clr) CInt(clr.R) + clr.G + clr.B < 300)
+                Dim runGraph As Integer() = lstInk.First(Function(run) run(1) - run(0) > 100)
+                Assert.Equal(7, lstInk.Where(Function(run) run(0) > lstBars(3)(1) AndAlso run(1) < runGraph(0)).Count())
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PageSetupClosedWithOKKeepsTheMargins()
         Using frmMain As DynaTestMain = NewMainForm()
             Dim dlgPageSetup As PageSetupDialog = Field(frmMain, "mdlgPageSetup")
