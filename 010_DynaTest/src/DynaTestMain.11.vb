@@ -666,13 +666,14 @@ Partial Public Class DynaTestMain
     End Sub
 
     ''' <summary>
-    ''' Only an OK result loads the chosen customer. The selected item must have a CustomerId,
-    ''' because .Value is read without a check. The dialog is disposed by Using.
+    ''' Only an OK result with an item chosen (an empty list has none) loads the chosen customer.
+    ''' The selected item must have a CustomerId, because .Value is read without a check. The
+    ''' dialog is disposed by Using.
     ''' </summary>
     Private Sub SearchListCustomer(screenPurpose As frmListViewConfiguration.ScreenPurpose, isEditable As Boolean, initialFilter As String)
         Using clsFormList As New frmListView(frmListView.MasterDataType.Customer,
                                               Me._masterDataViewModel, screenPurpose, isEditable, _viewModel.TestType.IsEngineTestType(), initialFilter)
-            If clsFormList.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+            If clsFormList.ShowDialog = System.Windows.Forms.DialogResult.OK AndAlso clsFormList.CurrentItem IsNot Nothing Then
                 Dim currentCustomerDO As CustomerDO = DirectCast(clsFormList.CurrentItem, CustomerDO)
                 Dim selectedCustomerId As Integer = currentCustomerDO.CustomerId.Value
 
@@ -716,13 +717,14 @@ Partial Public Class DynaTestMain
     End Sub
 
     ''' <summary>
-    ''' Only an OK result loads the chosen customer tractor. Its CustTractorId must have a value.
+    ''' Only an OK result with an item chosen loads the chosen customer tractor. Its CustTractorId
+    ''' must have a value.
     ''' </summary>
     Private Sub SearchListCustTractor(screenPurpose As frmListViewConfiguration.ScreenPurpose, isEditable As Boolean, initialFilter As String)
         Using clsFormList As New frmListView(frmListView.MasterDataType.CustomerTractor,
                                               Me._masterDataViewModel, screenPurpose, isEditable, _viewModel.TestType.IsEngineTestType(), initialFilter)
 
-            If clsFormList.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+            If clsFormList.ShowDialog = System.Windows.Forms.DialogResult.OK AndAlso clsFormList.CurrentItem IsNot Nothing Then
                 Dim custTractorDO As CustomerTractorDO = DirectCast(clsFormList.CurrentItem, CustomerTractorDO)
                 Dim custTractorId As Integer = custTractorDO.CustTractorId.Value
 
@@ -753,13 +755,14 @@ Partial Public Class DynaTestMain
     End Sub
 
     ''' <summary>
-    ''' Only an OK result loads the chosen tractor model. Its TractorId must have a value.
+    ''' Only an OK result with an item chosen loads the chosen tractor model. Its TractorId must
+    ''' have a value.
     ''' </summary>
     Private Sub SearchListTractor(screenPurpose As frmListViewConfiguration.ScreenPurpose, isEditable As Boolean, initialFilter As String)
 
         Using clsFormList As New frmListView(frmListView.MasterDataType.Tractor,
                                               Me._masterDataViewModel, screenPurpose, isEditable, _viewModel.TestType.IsEngineTestType(), initialFilter)
-            If clsFormList.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+            If clsFormList.ShowDialog = System.Windows.Forms.DialogResult.OK AndAlso clsFormList.CurrentItem IsNot Nothing Then
                 Dim tractorDO As TractorDO = DirectCast(clsFormList.CurrentItem, TractorDO)
                 Dim tractorId As Integer = tractorDO.TractorId.Value
 

@@ -70,6 +70,25 @@ Public Class MasterDataFormTests
     End Sub
 
     <Fact>
+    Public Sub SelectOnAListFilteredToNothingLoadsNoCustomerTractorOrModel()
+        Dim sDb As String = Nothing
+        Using frmMain As DynaTestMain = NewMainForm(sDb)
+            ' The lists open on their first row, which the filter then takes away.
+            For Each sMenu As String In {"mnuSearchCustomer", "mnuSearchCustomerTractor", "mnuSearchTractorModel"}
+                Answering(Sub() DataEntryFormTests.Member(frmMain, sMenu).PerformClick(),
+                          Sub(frmList)
+                              Find(frmList, "txtSearch").Text = "no such row"
+                              Find(frmList, "btnSelect").PerformClick()
+                          End Sub)
+            Next
+
+            Assert.Equal("", DataEntryFormTests.Member(frmMain, "txtCustomerName").Text)
+            Assert.Equal("", DataEntryFormTests.Member(frmMain, "txtRegistration").Text)
+            Assert.Equal("", DataEntryFormTests.Member(frmMain, "txtModel").Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ATractorModelOfTheChosenMakeEditedInTheModelListIsSavedAndChosen()
         Dim sDb As String = Nothing
         Using frmMain As DynaTestMain = NewMainForm(sDb)

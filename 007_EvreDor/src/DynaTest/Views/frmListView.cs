@@ -204,8 +204,10 @@ namespace DynaTest.Views
 
 		private void setCurrentItem()
 		{
-			// With several selected rows the last one visited wins; with none selected the current
-			// item stays as it was.
+			// With several selected rows the last one visited wins; with none selected (an empty
+			// list) there is no current item, so Select does not return the one chosen before.
+			if (dgrdList2.SelectedRows.Count == 0)
+				CurrentItemWrapper = null;
 			foreach (DataGridViewRow row in dgrdList2.SelectedRows)
 			{
 				CurrentItemWrapper = row.DataBoundItem;
@@ -281,7 +283,7 @@ namespace DynaTest.Views
 				if (value != _currentItemWrapper)
 				{
 					_currentItemWrapper = value;
-					_viewConfiguration.CurrentItem = _currentItemWrapper.Object;
+					_viewConfiguration.CurrentItem = _currentItemWrapper?.Object;
 				}
             }
 		}
