@@ -793,6 +793,8 @@ Partial Public Class DynaTestMain
         txtContactMobNo.Text = mclsCustomer.CustomerDetail.sContactMobNo
         txtContactFaxNo.Text = mclsCustomer.CustomerDetail.sContactFaxNo
         txtContactEmail.Text = mclsCustomer.CustomerDetail.sContactEmail
+        ' GetScreenData takes only the typed fields; the saved test refers to this customer by its key.
+        muTestDetails.uCustomer.uCustomerID = mclsCustomer.CustomerNo
     End Sub
 
 #End Region
