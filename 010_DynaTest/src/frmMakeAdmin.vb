@@ -114,4 +114,12 @@ Public Class frmMakeAdmin
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Mono's DataGrid edits the cell it is entered on without adding the new row a click there
+    ''' adds, so the first make typed into an empty list was lost; setting the cell adds it.
+    ''' </summary>
+    Private Sub dgrdManufacturer_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgrdManufacturer.Enter
+        dgrdManufacturer.CurrentCell = dgrdManufacturer.CurrentCell
+    End Sub
+
 End Class

@@ -161,6 +161,29 @@ Public Class MasterDataFormTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The first make typed into the empty list, as the grid gets it: entered, a key typed into its
+    ''' cell and Enter (the next row).
+    ''' </summary>
+    <Fact>
+    Public Sub TheFirstMakeTypedIntoAnEmptyMakeListIsSaved()
+        Using frmMain As DynaTestMain = DataEntryFormTests.NewMainForm()
+            Dim sDb As String = DataEntryFormTests.Settings()("DatabaseLocation")
+            Answering(Sub() DataEntryFormTests.Member(frmMain, "mnuTractorMake").PerformClick(),
+                      Sub(frmMakes)
+                          Dim dgrdMakes As DataGrid = Find(frmMakes, "dgrdManufacturer")
+                          DataEntryFormTests.Raise(dgrdMakes, "OnEnter", EventArgs.Empty)
+                          Dim txtMake As DataGridTextBox = CType(dgrdMakes.TableStyles(0).GridColumnStyles(0), DataGridTextBoxColumn).TextBox
+                          DataEntryFormTests.Raise(txtMake, "OnKeyPress", New KeyPressEventArgs("C"c))
+                          txtMake.Text = "Claas"
+                          dgrdMakes.CurrentCell = New DataGridCell(1, 0)
+                          Find(frmMakes, "btnUpdate").PerformClick()
+                      End Sub)
+
+            Assert.Equal("Claas", DataLayerTests.Execute(sDb, "select group_concat(Make) from xManufacturer").ToString())
+        End Using
+    End Sub
+
     <Fact>
     Public Sub TestedByDetailsAndTheReportLogoAreSaved()
         Dim sDb As String = Nothing
