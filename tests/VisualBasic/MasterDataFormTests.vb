@@ -89,6 +89,19 @@ Public Class MasterDataFormTests
     End Sub
 
     <Fact>
+    Public Sub ACustomerChosenWithTheCustomerButtonIsTheSavedTestsCustomer()
+        ' The saved test's engine cylinders (0) are out of range; a blank box saves.
+        Using frmMain As DynaTestMain = DataEntryFormTests.NewMainForm("update aTest set EngineCylinders = null;" & csMasterData)
+            DataEntryFormTests.Member(frmMain, "txtCustomerName").Text = "jones"
+            Answering(Sub() DataEntryFormTests.Raise(DataEntryFormTests.Member(frmMain, "btnCustomer"), "OnClick", EventArgs.Empty),
+                      Sub(frmList) Find(frmList, "btnSelect").PerformClick())
+            Answering(Sub() DataEntryFormTests.Member(frmMain, "btnSaveTest").PerformClick())
+
+            Assert.Equal(2L, DataLayerTests.Execute(DataEntryFormTests.Settings()("DatabaseLocation"), "select CustomerID from aTest where CustomerName = 'Jones Ltd'"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ATractorModelOfTheChosenMakeEditedInTheModelListIsSavedAndChosen()
         Dim sDb As String = Nothing
         Using frmMain As DynaTestMain = NewMainForm(sDb)
@@ -164,6 +177,29 @@ Public Class MasterDataFormTests
             Dim viewModel As Object = Field(frmMain, "_masterDataViewModel")
             Assert.Equal({"Fendt", "Zetor"}, CType(viewModel.Tractors, IEnumerable).Cast(Of Object).Select(Function(t) CStr(t.Make)))
             Assert.Equal({1, 2}, CType(viewModel.CustomerTractors, IEnumerable).Cast(Of Object).Select(Function(t) CInt(t.TractorId)))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The first make typed into the empty list, as the grid gets it: entered, a key typed into its
+    ''' cell and Enter (the next row).
+    ''' </summary>
+    <Fact>
+    Public Sub TheFirstMakeTypedIntoAnEmptyMakeListIsSaved()
+        Using frmMain As DynaTestMain = DataEntryFormTests.NewMainForm()
+            Dim sDb As String = DataEntryFormTests.Settings()("DatabaseLocation")
+            Answering(Sub() DataEntryFormTests.Member(frmMain, "mnuTractorMake").PerformClick(),
+                      Sub(frmMakes)
+                          Dim dgrdMakes As DataGrid = Find(frmMakes, "dgrdManufacturer")
+                          DataEntryFormTests.Raise(dgrdMakes, "OnEnter", EventArgs.Empty)
+                          Dim txtMake As DataGridTextBox = CType(dgrdMakes.TableStyles(0).GridColumnStyles(0), DataGridTextBoxColumn).TextBox
+                          DataEntryFormTests.Raise(txtMake, "OnKeyPress", New KeyPressEventArgs("C"c))
+                          txtMake.Text = "Claas"
+                          dgrdMakes.CurrentCell = New DataGridCell(1, 0)
+                          Find(frmMakes, "btnUpdate").PerformClick()
+                      End Sub)
+
+            Assert.Equal("Claas", DataLayerTests.Execute(sDb, "select group_concat(Make) from xManufacturer").ToString())
         End Using
     End Sub
 
