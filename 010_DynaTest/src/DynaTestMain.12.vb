@@ -18,6 +18,8 @@ Partial Public Class DynaTestMain
         ' fall back to a non-null zero.
         ResetTractor()
         If mclsTractor.Retrieve(iTractorID) Then
+            ' GetScreenData takes only the typed fields; the saved test refers to this model by its key.
+            muTestDetails.uTractor.uTractorID = mclsTractor.TractorNo
             cboMake_SetValue(mclsTractor.TractorDetail.sMake)
             lblMake.Text = mclsTractor.TractorDetail.sMake
             txtModel.Text = mclsTractor.TractorDetail.sModel
@@ -82,6 +84,7 @@ Partial Public Class DynaTestMain
 
     Private Sub LoadCustTractor(ByVal iCustTractorID As Integer)
         If mclsCustTractor.Retrieve(iCustTractorID) Then
+            muTestDetails.uCustTractor.uCustTractorID = mclsCustTractor.CustomerTractorDetail.uCustTractorID
             If Not mclsCustTractor.CustomerTractorDetail.uCustomerID.IsNull Then
                 ' The customer is loaded before the tractor. LoadTractor resets only tractor
                 ' controls, so the customer fields stay.

@@ -89,15 +89,16 @@ Public Class MasterDataFormTests
     End Sub
 
     <Fact>
-    Public Sub ACustomerChosenWithTheCustomerButtonIsTheSavedTestsCustomer()
+    Public Sub ACustomerTractorChosenIsTheSavedTestsCustomerTractorAndModel()
         ' The saved test's engine cylinders (0) are out of range; a blank box saves.
         Using frmMain As DynaTestMain = DataEntryFormTests.NewMainForm("update aTest set EngineCylinders = null;" & csMasterData)
-            DataEntryFormTests.Member(frmMain, "txtCustomerName").Text = "jones"
-            Answering(Sub() DataEntryFormTests.Raise(DataEntryFormTests.Member(frmMain, "btnCustomer"), "OnClick", EventArgs.Empty),
+            DataEntryFormTests.Member(frmMain, "txtRegistration").Text = "cd34"
+            Answering(Sub() DataEntryFormTests.Raise(DataEntryFormTests.Member(frmMain, "btnTractorRegistrationSelect"), "OnClick", EventArgs.Empty),
                       Sub(frmList) Find(frmList, "btnSelect").PerformClick())
             Answering(Sub() DataEntryFormTests.Member(frmMain, "btnSaveTest").PerformClick())
 
-            Assert.Equal(2L, DataLayerTests.Execute(DataEntryFormTests.Settings()("DatabaseLocation"), "select CustomerID from aTest where CustomerName = 'Jones Ltd'"))
+            Assert.Equal("2 2 2", DataLayerTests.Execute(DataEntryFormTests.Settings()("DatabaseLocation"),
+                         "select CustomerID || ' ' || CustTractorID || ' ' || TractorID from aTest where CustomerName = 'Jones Ltd'"))
         End Using
     End Sub
 
