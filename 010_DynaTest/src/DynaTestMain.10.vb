@@ -434,11 +434,15 @@ Partial Public Class DynaTestMain
             mclsCustomer.Clear()
             mclsCustTractor.Clear()
             mclsTractor.Clear()
+            ' A new test starts from empty details, whose keys and values Clear nulls.
+            If eMode = ClearMode.All Then mclsTestInfoMain.TestDetail = Nothing
             ' The test info must be cleared before its default fuel density is copied into the
             ' text box below.
             mclsTestInfoMain.Clear()
 
             If eMode = ClearMode.All Then
+                ' The screen's test holds no key or hidden field of the test loaded before.
+                muTestDetails = mclsTestInfoMain.TestDetail
                 txtComments.Text = Nothing
 
                 txtAltitude.Text = Nothing

@@ -103,6 +103,20 @@ Public Class MasterDataFormTests
     End Sub
 
     <Fact>
+    Public Sub ANewTestAfterALoadedOneIsSavedWithoutTheLoadedTestsKeysAndDyno()
+        Using frmMain As DynaTestMain = DataEntryFormTests.NewMainForm("update aTest set EngineCylinders = null, CustomerID = 2, CustTractorID = 2, TractorID = 2, DynoSerialNo = 'D7';" & csMasterData)
+            DataEntryFormTests.Member(frmMain, "btnNewTest").PerformClick()
+            ' Start marks the run's test new so; there is no dyno here.
+            DataEntryFormTests.Member(frmMain, "mclsTestInfoMain").RecordState = OleDatabase.RecordStatus.NewItem
+            DataEntryFormTests.Member(frmMain, "txtComments").Text = "bench 4"
+            Answering(Sub() DataEntryFormTests.Member(frmMain, "btnSaveTest").PerformClick())
+
+            Assert.Equal("- - - -", DataLayerTests.Execute(DataEntryFormTests.Settings()("DatabaseLocation"),
+                         "select ifnull(CustomerID, '-') || ' ' || ifnull(CustTractorID, '-') || ' ' || ifnull(TractorID, '-') || ' ' || ifnull(DynoSerialNo, '-') from aTest where Comments = 'bench 4'"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ATractorModelOfTheChosenMakeEditedInTheModelListIsSavedAndChosen()
         Dim sDb As String = Nothing
         Using frmMain As DynaTestMain = NewMainForm(sDb)
