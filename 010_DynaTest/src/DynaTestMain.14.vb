@@ -729,6 +729,8 @@ Partial Public Class DynaTestMain
 
     Private Sub cboMake_SetValue(ByVal sMake As String)
         If String.IsNullOrEmpty(sMake) Then
+            ' Under Mono the bound list selects its first row again on the first -1; the second stays.
+            cboMake.SelectedIndex = -1
             cboMake.SelectedIndex = -1
             Return
         End If

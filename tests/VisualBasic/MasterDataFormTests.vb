@@ -117,6 +117,14 @@ Public Class MasterDataFormTests
     End Sub
 
     <Fact>
+    Public Sub NewShowsNoMakeAfterATestWithAMake()
+        Using frmMain As DynaTestMain = DataEntryFormTests.NewMainForm("update aTest set Make = 'Zetor';" & csMasterData)
+            DataEntryFormTests.Member(frmMain, "btnNewTest").PerformClick()
+            Assert.Equal("", DataEntryFormTests.Member(frmMain, "cboMake").Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ATractorModelOfTheChosenMakeEditedInTheModelListIsSavedAndChosen()
         Dim sDb As String = Nothing
         Using frmMain As DynaTestMain = NewMainForm(sDb)
