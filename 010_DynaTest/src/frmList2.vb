@@ -1102,7 +1102,8 @@ Public Class frmList2
         Dim iCounter As Integer
         Dim iKey As Integer
         ' If several rows are selected, the one with the highest index wins. If none are selected,
-        ' the result is 0.
+        ' the result is the key of the current row (Mono's grid selects none as it binds).
+        iKey = miKey
         For iCounter = 0 To dgrdList2.RowCount - 1
             If dgrdList2.Rows(iCounter).Selected Then
                 Select Case DataSetDisplayed

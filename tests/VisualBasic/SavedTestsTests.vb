@@ -173,4 +173,17 @@ Public Class SavedTestsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub SelectWithNoRowClickedLoadsTheTestTheSearchFound()
+        Using frmMain As DynaTestMain = NewMainForm()
+            Answering(Sub() DataEntryFormTests.Member(frmMain, "btnFindTest").PerformClick(),
+                      Sub(frmSearch)
+                          Find(frmSearch, "txtMake").Text = "Fendt"
+                          Find(frmSearch, "btnSearch").PerformClick()
+                      End Sub,
+                      Sub(frmList) Find(frmList, "btnSelect").PerformClick())
+            Assert.Equal(CStr(miFirst), DataEntryFormTests.Member(frmMain, "lblTestIDTestData").Text)
+        End Using
+    End Sub
+
 End Class
