@@ -1240,6 +1240,7 @@ Public Class frmList2
         ' Clear the current cell - if you do not then an error is thrown when you enter a prohibited character
         ' into the search (which triggers some form of exception even though I have been unable to catch it). 
         dgrdList2.CurrentCell = Nothing
+        LeaveCurrencyPosition()
         Dim iOrigRow As Integer = 0
         Dim iNewRow As Integer = 0
         Dim bFilterActive As Boolean = False
@@ -1301,7 +1302,6 @@ Public Class frmList2
         If bFilterActive OrElse drDeletedRowIDs IsNot Nothing Then
             'Total count = count of those visible and those NOT visible (ie deleted)
             If Not drDeletedRowIDs Is Nothing Then
-                LeaveCurrencyPosition()
                 For iCount = LBound(drDeletedRowIDs) To UBound(drDeletedRowIDs)
                     iOrigRow = 0
                     iNewRow = 0

@@ -288,4 +288,20 @@ Public Class MasterDataFormTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub TheSearchBoxOfADatabaseAdminListShowsTheRowsThatMatch()
+        Dim sDb As String = Nothing
+        Using frmMain As DynaTestMain = NewMainForm(sDb)
+            Answering(Sub() DataEntryFormTests.Member(frmMain, "mnuDBAdmin").PerformClick(),
+                      Sub(frmAdmin) Find(frmAdmin, "btnCustomers").PerformClick(),
+                      Sub(frmList)
+                          Find(frmList, "txtSearch").Text = "smith"
+                          Dim dgrdList As DataGridView = Find(frmList, "dgrdList2")
+                          Assert.Equal({"Smith Farm"}, dgrdList.Rows.Cast(Of DataGridViewRow).Where(Function(rowList) rowList.Visible).Select(Function(rowList) CStr(rowList.Cells("CustomerName").Value)))
+                          Find(frmList, "btnCancel").PerformClick()
+                      End Sub,
+                      Sub(frmAdmin) Find(frmAdmin, "btnCancel").PerformClick())
+        End Using
+    End Sub
+
 End Class
