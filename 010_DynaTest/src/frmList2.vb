@@ -1268,9 +1268,9 @@ Public Class frmList2
                     ' Enforce filter so only those recs that meet the search are allowed
                     Dim bRegNo As Boolean = (Not m_ManufacturerMode AndAlso CStr(dgrdList2.Rows(iCount).Cells("Registration").Value).ToLowerInvariant.Contains(sSearchText))
                     Dim bSerialNo As Boolean = (m_ManufacturerMode AndAlso (CStr(IIf(IsDBNull(dgrdList2.Rows(iCount).Cells("SerialNo").Value), "", dgrdList2.Rows(iCount).Cells("SerialNo").Value)).ToLowerInvariant.Contains(sSearchText)))
-                    Dim bCustomerName As Boolean = CStr(dgrdList2.Rows(iCount).Cells("CustomerName").Value).ToLowerInvariant.Contains(sSearchText)
-                    Dim bMake As Boolean = CStr(dgrdList2.Rows(iCount).Cells("Make").Value).ToLowerInvariant.Contains(sSearchText)
-                    Dim bModel As Boolean = CStr(dgrdList2.Rows(iCount).Cells("Model").Value).ToLowerInvariant.Contains(sSearchText)
+                    Dim bCustomerName As Boolean = CStr(IIf(IsDBNull(dgrdList2.Rows(iCount).Cells("CustomerName").Value), "", dgrdList2.Rows(iCount).Cells("CustomerName").Value)).ToLowerInvariant.Contains(sSearchText)
+                    Dim bMake As Boolean = CStr(IIf(IsDBNull(dgrdList2.Rows(iCount).Cells("Make").Value), "", dgrdList2.Rows(iCount).Cells("Make").Value)).ToLowerInvariant.Contains(sSearchText)
+                    Dim bModel As Boolean = CStr(IIf(IsDBNull(dgrdList2.Rows(iCount).Cells("Model").Value), "", dgrdList2.Rows(iCount).Cells("Model").Value)).ToLowerInvariant.Contains(sSearchText)
                     If bRegNo OrElse bSerialNo OrElse bCustomerName OrElse bMake OrElse bModel Then
                         dgrdList2.Rows(iCount).Visible = True
                         iNewRow = iNewRow + 1
@@ -1280,8 +1280,8 @@ Public Class frmList2
                     bFilterActive = True
                 Case DataSets.Tractor
                     ' Enforce filter so only those recs that meet the search are allowed
-                    Dim bMake As Boolean = CStr(dgrdList2.Rows(iCount).Cells("Make").Value).ToLowerInvariant.Contains(sSearchText)
-                    Dim bModel As Boolean = CStr(dgrdList2.Rows(iCount).Cells("Model").Value).ToLowerInvariant.Contains(sSearchText)
+                    Dim bMake As Boolean = CStr(IIf(IsDBNull(dgrdList2.Rows(iCount).Cells("Make").Value), "", dgrdList2.Rows(iCount).Cells("Make").Value)).ToLowerInvariant.Contains(sSearchText)
+                    Dim bModel As Boolean = CStr(IIf(IsDBNull(dgrdList2.Rows(iCount).Cells("Model").Value), "", dgrdList2.Rows(iCount).Cells("Model").Value)).ToLowerInvariant.Contains(sSearchText)
                     If bMake OrElse bModel Then
                         dgrdList2.Rows(iCount).Visible = True
                         iNewRow = iNewRow + 1

@@ -304,4 +304,21 @@ Public Class MasterDataFormTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub DatabaseAdminListsDeleteAModelWithoutAMakeAndATractorOfItWithoutACustomer()
+        Dim sDb As String = Nothing
+        Using frmMain As DynaTestMain = NewMainForm(sDb)
+            DataLayerTests.Execute(sDb, "insert into aTractor (Model) values ('Unknown'); insert into aCustomerTractor (TractorID, Registration) values (3, 'EF56 TUV')")
+            Answering(Sub() DataEntryFormTests.Member(frmMain, "mnuDBAdmin").PerformClick(),
+                      Sub(frmAdmin) Find(frmAdmin, "btnTractors").PerformClick(),
+                      Sub(frmList) DeleteRows(frmList, "CustTractorID", "btnSelect", 3),
+                      Sub(frmAdmin) Find(frmAdmin, "btnTractorModels").PerformClick(),
+                      Sub(frmList) DeleteRows(frmList, "TractorID", "btnSelect", 3),
+                      Sub(frmAdmin) Find(frmAdmin, "btnCancel").PerformClick())
+
+            Assert.Equal(2L, DataLayerTests.Execute(sDb, "select count(*) from aCustomerTractor"))
+            Assert.Equal(2L, DataLayerTests.Execute(sDb, "select count(*) from aTractor"))
+        End Using
+    End Sub
+
 End Class
