@@ -1102,7 +1102,8 @@ Public Class frmList2
         Dim iCounter As Integer
         Dim iKey As Integer
         ' If several rows are selected, the one with the highest index wins. If none are selected,
-        ' the result is 0.
+        ' the result is the key of the current row (Mono's grid selects none as it binds).
+        iKey = miKey
         For iCounter = 0 To dgrdList2.RowCount - 1
             If dgrdList2.Rows(iCounter).Selected Then
                 Select Case DataSetDisplayed
@@ -1239,6 +1240,7 @@ Public Class frmList2
         ' Clear the current cell - if you do not then an error is thrown when you enter a prohibited character
         ' into the search (which triggers some form of exception even though I have been unable to catch it). 
         dgrdList2.CurrentCell = Nothing
+        LeaveCurrencyPosition()
         Dim iOrigRow As Integer = 0
         Dim iNewRow As Integer = 0
         Dim bFilterActive As Boolean = False
@@ -1266,9 +1268,9 @@ Public Class frmList2
                     ' Enforce filter so only those recs that meet the search are allowed
                     Dim bRegNo As Boolean = (Not m_ManufacturerMode AndAlso CStr(dgrdList2.Rows(iCount).Cells("Registration").Value).ToLowerInvariant.Contains(sSearchText))
                     Dim bSerialNo As Boolean = (m_ManufacturerMode AndAlso (CStr(IIf(IsDBNull(dgrdList2.Rows(iCount).Cells("SerialNo").Value), "", dgrdList2.Rows(iCount).Cells("SerialNo").Value)).ToLowerInvariant.Contains(sSearchText)))
-                    Dim bCustomerName As Boolean = CStr(dgrdList2.Rows(iCount).Cells("CustomerName").Value).ToLowerInvariant.Contains(sSearchText)
-                    Dim bMake As Boolean = CStr(dgrdList2.Rows(iCount).Cells("Make").Value).ToLowerInvariant.Contains(sSearchText)
-                    Dim bModel As Boolean = CStr(dgrdList2.Rows(iCount).Cells("Model").Value).ToLowerInvariant.Contains(sSearchText)
+                    Dim bCustomerName As Boolean = CStr(IIf(IsDBNull(dgrdList2.Rows(iCount).Cells("CustomerName").Value), "", dgrdList2.Rows(iCount).Cells("CustomerName").Value)).ToLowerInvariant.Contains(sSearchText)
+                    Dim bMake As Boolean = CStr(IIf(IsDBNull(dgrdList2.Rows(iCount).Cells("Make").Value), "", dgrdList2.Rows(iCount).Cells("Make").Value)).ToLowerInvariant.Contains(sSearchText)
+                    Dim bModel As Boolean = CStr(IIf(IsDBNull(dgrdList2.Rows(iCount).Cells("Model").Value), "", dgrdList2.Rows(iCount).Cells("Model").Value)).ToLowerInvariant.Contains(sSearchText)
                     If bRegNo OrElse bSerialNo OrElse bCustomerName OrElse bMake OrElse bModel Then
                         dgrdList2.Rows(iCount).Visible = True
                         iNewRow = iNewRow + 1
@@ -1278,8 +1280,8 @@ Public Class frmList2
                     bFilterActive = True
                 Case DataSets.Tractor
                     ' Enforce filter so only those recs that meet the search are allowed
-                    Dim bMake As Boolean = CStr(dgrdList2.Rows(iCount).Cells("Make").Value).ToLowerInvariant.Contains(sSearchText)
-                    Dim bModel As Boolean = CStr(dgrdList2.Rows(iCount).Cells("Model").Value).ToLowerInvariant.Contains(sSearchText)
+                    Dim bMake As Boolean = CStr(IIf(IsDBNull(dgrdList2.Rows(iCount).Cells("Make").Value), "", dgrdList2.Rows(iCount).Cells("Make").Value)).ToLowerInvariant.Contains(sSearchText)
+                    Dim bModel As Boolean = CStr(IIf(IsDBNull(dgrdList2.Rows(iCount).Cells("Model").Value), "", dgrdList2.Rows(iCount).Cells("Model").Value)).ToLowerInvariant.Contains(sSearchText)
                     If bMake OrElse bModel Then
                         dgrdList2.Rows(iCount).Visible = True
                         iNewRow = iNewRow + 1
@@ -1300,7 +1302,6 @@ Public Class frmList2
         If bFilterActive OrElse drDeletedRowIDs IsNot Nothing Then
             'Total count = count of those visible and those NOT visible (ie deleted)
             If Not drDeletedRowIDs Is Nothing Then
-                LeaveCurrencyPosition()
                 For iCount = LBound(drDeletedRowIDs) To UBound(drDeletedRowIDs)
                     iOrigRow = 0
                     iNewRow = 0

@@ -310,4 +310,37 @@ Public Class MasterDataFormTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub TheSearchBoxOfADatabaseAdminListShowsTheRowsThatMatch()
+        Dim sDb As String = Nothing
+        Using frmMain As DynaTestMain = NewMainForm(sDb)
+            Answering(Sub() DataEntryFormTests.Member(frmMain, "mnuDBAdmin").PerformClick(),
+                      Sub(frmAdmin) Find(frmAdmin, "btnCustomers").PerformClick(),
+                      Sub(frmList)
+                          Find(frmList, "txtSearch").Text = "smith"
+                          Dim dgrdList As DataGridView = Find(frmList, "dgrdList2")
+                          Assert.Equal({"Smith Farm"}, dgrdList.Rows.Cast(Of DataGridViewRow).Where(Function(rowList) rowList.Visible).Select(Function(rowList) CStr(rowList.Cells("CustomerName").Value)))
+                          Find(frmList, "btnCancel").PerformClick()
+                      End Sub,
+                      Sub(frmAdmin) Find(frmAdmin, "btnCancel").PerformClick())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DatabaseAdminListsDeleteAModelWithoutAMakeAndATractorOfItWithoutACustomer()
+        Dim sDb As String = Nothing
+        Using frmMain As DynaTestMain = NewMainForm(sDb)
+            DataLayerTests.Execute(sDb, "insert into aTractor (Model) values ('Unknown'); insert into aCustomerTractor (TractorID, Registration) values (3, 'EF56 TUV')")
+            Answering(Sub() DataEntryFormTests.Member(frmMain, "mnuDBAdmin").PerformClick(),
+                      Sub(frmAdmin) Find(frmAdmin, "btnTractors").PerformClick(),
+                      Sub(frmList) DeleteRows(frmList, "CustTractorID", "btnSelect", 3),
+                      Sub(frmAdmin) Find(frmAdmin, "btnTractorModels").PerformClick(),
+                      Sub(frmList) DeleteRows(frmList, "TractorID", "btnSelect", 3),
+                      Sub(frmAdmin) Find(frmAdmin, "btnCancel").PerformClick())
+
+            Assert.Equal(2L, DataLayerTests.Execute(sDb, "select count(*) from aCustomerTractor"))
+            Assert.Equal(2L, DataLayerTests.Execute(sDb, "select count(*) from aTractor"))
+        End Using
+    End Sub
+
 End Class
