@@ -189,5 +189,9 @@ public class DynaMainViewModelTests : IDisposable
         Assert.Equal("", _vm["CurrentTestEnginePTORatedSpeedRatio"]);
         // Test 2 has no engine figures, so there is no next test to show.
         Assert.False(_vm.NavigateToNextTestCommand.CanExecute);
+
+        // A reading hovered on the graph is in the engine figures it shows.
+        _vm.AddDisplayValue(false, null, 1000, 1995.0, 100.0, 0.0, false, false, false, true);
+        Assert.Equal(new double?[] { 1995.0, 100.0 }, new[] { _vm.SpeedDialViewModel.CurrentOuterValueInDisplayUnits, _vm.PowerDialViewModel.CurrentOuterValueInDisplayUnits });
     }
 }

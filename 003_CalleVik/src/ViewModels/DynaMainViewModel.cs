@@ -561,7 +561,7 @@ namespace CalleVik.ViewModels
         public void AddDisplayValue(bool isCompareData, int? testId, int? tickCount, double? speedDisplay, double? powerDisplay, double? fieldExcitation, bool isStable, bool isTestRecording, bool isTestDisplayOnly, bool isValidForDials)
         {
             TestDataDisplayObjects data = isCompareData ? _alternateData : _currentData;
-            AddValue(isCompareData, data.ToDomainObject(testId, tickCount, false, speedDisplay, powerDisplay, fieldExcitation), isTestRecording || isTestDisplayOnly, isValidForDials);
+            AddValue(isCompareData, data.ToDomainObject(testId, tickCount, IsDerivedUnitMain, speedDisplay, powerDisplay, fieldExcitation), isTestRecording || isTestDisplayOnly, isValidForDials);
         }
 
         /// <summary>
