@@ -93,7 +93,7 @@ namespace DynoStandIn
                     }
                     // Without the program the load drops, and a frame goes out once a second only,
                     // since the pty keeps what no one reads for whoever opens the port next.
-                    byte[] status = model.Step(heard ? word : 0, setPoint, mciTickMs / 1000.0);
+                    byte[] status = model.Step(word, heard, setPoint, mciTickMs / 1000.0);
                     if (heard || Environment.TickCount - lastSent >= mciQuietMs)
                     {
                         byte[] frame = Frame(status);
@@ -216,21 +216,25 @@ namespace DynoStandIn
         private double mField, mSpeed = FreeSpeed, mPower;
         private double mMaxPower, mMaxPowerSpeed, mMaxTorque, mMaxTorqueSpeed;
         private double mIdleSpeed = FreeSpeed, mIdlePower;
-        private bool mEnabled, mLugged, mPrint;
+        private bool mAsked, mLugged, mPrint;
         private double mSweep, mPrinting;
 
         /// <summary>
         /// Mode word: bit 0 enable, bits 5..3 control mode (0 field, 1 speed, 2 power, 3 torque,
         /// 4 auto; others hold the field), bit 7 print. Set-point units are those of the status
         /// frame: field in 1/320 %, speed in 0.1 rpm, power in 0.01 kW. Returns the 29-byte status
-        /// packet.
+        /// packet. Unheard, the program's word counts as 0 (the load drops), but the maxima are
+        /// cleared only when the program itself enables a test again.
         /// </summary>
-        public byte[] Step(int modeWord, int setPoint, double seconds)
+        public byte[] Step(int modeWord, bool heard, int setPoint, double seconds)
         {
-            bool enabled = (modeWord & 1) != 0;
-            if (enabled && !mEnabled)
+            bool asked = (modeWord & 1) != 0;
+            if (asked && !mAsked)
                 mMaxPower = mMaxPowerSpeed = mMaxTorque = mMaxTorqueSpeed = 0;
-            mEnabled = enabled;
+            mAsked = asked;
+            if (!heard)
+                modeWord = 0;
+            bool enabled = (modeWord & 1) != 0;
             int mode = (modeWord >> 3) & 7;
             if (!enabled || mode != 4)
             {
