@@ -2,6 +2,7 @@ using System.Drawing;
 using System.Linq;
 using System.Windows.Forms;
 using CalleVik.DomainCollections;
+using CalleVik.DomainObjects;
 using CalleVik.Utils;
 using CalleVik.ViewModels;
 using DynaTest.DataAccess;
@@ -21,18 +22,24 @@ public class MasterDataViewTests
         public void LogMessage(string message, bool info = false, bool timeStamp = true) { }
     }
 
-    [Fact]
-    public void ListFiltersCustomersFromTheDatabaseAndReturnsTheSelectedOne()
+    // The view model on a new database holding these customers.
+    private static MasterDataViewModel NewViewModel(params CustomerDao[] customerDaos)
     {
         var location = new DatabaseLocation { DBLocation = TestDatabase.Create() };
         var customers = new CustomerRepository(location);
-        customers.SaveCustomer(new CustomerDao { CustomerName = "Smith Farm" });
-        customers.SaveCustomer(new CustomerDao { CustomerName = "Jones", ContactName = "Ann Smith" });
-        customers.SaveCustomer(new CustomerDao { CustomerName = "Brown" });
+        foreach (CustomerDao customer in customerDaos)
+            customers.SaveCustomer(customer);
         var resources = new Resources();
-        var viewModel = new MasterDataViewModel(resources, resources, resources,
+        return new MasterDataViewModel(resources, resources, resources,
             new CustomerTractorCollection(new CustomerTractorRepository(location)), new CustomerCollection(customers),
             new TractorCollection(new TractorRepository(location)), new ManufacturerCollection(new ManufacturerRepository(location)));
+    }
+
+    [Fact]
+    public void ListFiltersCustomersFromTheDatabaseAndReturnsTheSelectedOne()
+    {
+        var viewModel = NewViewModel(new CustomerDao { CustomerName = "Smith Farm" },
+            new CustomerDao { CustomerName = "Jones", ContactName = "Ann Smith" }, new CustomerDao { CustomerName = "Brown" });
 
         using (var form = new frmListView(frmListView.MasterDataType.Customer, viewModel, ScreenPurpose.Search, false, false, "smi"))
         {
@@ -47,6 +54,26 @@ public class MasterDataViewTests
 
             form.txtSearch.Text = "";
             Assert.Equal(3, grid.Rows.Count);
+        }
+    }
+
+    [Fact]
+    public void CancelInANewCustomerTractorWithACustomerChosenClosesItWithNoCustomer()
+    {
+        var viewModel = NewViewModel(new CustomerDao { CustomerName = "Smith Farm" });
+        CustomerTractorDO.CustomerCollection = viewModel.Customers;
+        viewModel.CurrentCustomerTractor = new CustomerTractorDO();
+
+        using (var form = new frmCustomerTractorView(viewModel, false))
+        {
+            form.Shown += (sender, e) =>
+            {
+                form.Controls.Find("cboCustomerName", true).OfType<ComboBox>().Single().SelectedIndex = 1;
+                Assert.NotNull(viewModel.CurrentCustomerTractor.CustomerId);
+                form.Controls.Find("btnCancel", true).OfType<Button>().Single().PerformClick();
+            };
+            Assert.Equal(DialogResult.Cancel, form.ShowDialog());
+            Assert.Null(viewModel.CurrentCustomerTractor.CustomerId);
         }
     }
 }

@@ -648,7 +648,12 @@ namespace DynaTest.Views
 				case "CustomerId":
 					// The value is compared first because setting SelectedValue fires
 					// cboCustomerName_SelectedIndexChanged, which writes CustomerId back.
-					if (_masterDataViewModel.CurrentCustomerTractor.CustomerId != (int?)cboCustomerName.SelectedValue)
+					// SelectedValue takes no null (CancelEdit of a new record), so no customer is selected.
+					if (_masterDataViewModel.CurrentCustomerTractor.CustomerId == null)
+					{
+						cboCustomerName.SelectedIndex = -1;
+					}
+					else if (_masterDataViewModel.CurrentCustomerTractor.CustomerId != (int?)cboCustomerName.SelectedValue)
 					{
 						cboCustomerName.SelectedValue = _masterDataViewModel.CurrentCustomerTractor.CustomerId;
 					}
