@@ -980,6 +980,8 @@ Public Class TestReport
     ''' Only the three alignments handled below draw anything.
     ''' </summary>
     Private Sub ScaleImageIsotropically(grfx As System.Drawing.Graphics, img As Image, rectf As System.Drawing.RectangleF, Optional eAlign As System.Drawing.ContentAlignment = ContentAlignment.MiddleRight)
+        ' Mono reads no resolution (0) from an image that stores none, where Windows reads 96 dpi.
+        If img.HorizontalResolution = 0 Then DirectCast(img, Bitmap).SetResolution(96, 96)
         Dim szfActual As SizeF = New SizeF(img.Width / img.HorizontalResolution, img.Height / img.VerticalResolution)
         'size the image
         Dim ratio As Single = Math.Min(rectf.Width / szfActual.Width, rectf.Height / szfActual.Height)

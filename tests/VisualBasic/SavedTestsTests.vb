@@ -173,4 +173,26 @@ Public Class SavedTestsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub AReportLogoWithoutAResolutionPrintsWithTheRestOfTestedBy()
+        ' Mono's new bitmap, and the JPEG it writes (JFIF density 1:1, no unit), hold no resolution.
+        Dim sLogo As String = IO.Path.Combine(IO.Path.GetTempPath(), "SavedTestsTests.jpg")
+        Using bmpLogo As New Bitmap(300, 100)
+            Graphics.FromImage(bmpLogo).Clear(Color.Navy)
+            bmpLogo.Save(sLogo, Imaging.ImageFormat.Jpeg)
+        End Using
+        Dim sLogoBefore As String = DataEntryFormTests.Settings()("RepLogoImage")
+        DataEntryFormTests.Settings()("RepLogoImage") = sLogo
+        Using frmMain As DynaTestMain = NewMainForm(), bmpPage As Bitmap = PreviewPage(frmMain)
+            ' Tested By, below the last grey title bar: the logo, then Comments, Signed and Date, and
+            ' the footer.
+            Dim lstBars As List(Of Integer()) = RowRuns(bmpPage, Function(clr) clr.ToArgb() = Color.LightGray.ToArgb(), bmpPage.Width \ 2)
+            Dim lstLogo As List(Of Integer()) = RowRuns(bmpPage, Function(clr) clr.B > 100 AndAlso CInt(clr.R) + clr.G < 60)
+            Dim lstInk As List(Of Integer()) = RowRuns(bmpPage, Function(clr) CInt(clr.R) + clr.G + clr.B < 300)
+            Assert.True(lstLogo.Last()(0) > lstBars.Last()(1))
+            Assert.Equal(3, lstInk.Where(Function(run) run(0) > lstLogo.Last()(1)).Count())
+        End Using
+        DataEntryFormTests.Settings()("RepLogoImage") = sLogoBefore
+    End Sub
+
 End Class
