@@ -118,6 +118,11 @@ Partial Public Class DynaTestMain
             _viewModel.ClearData()
             mclsTestInfoMain.ClearDataPoints()
             _viewModel.NewTestCommand.Execute(Me, New ExecuteCommandEventArgs())
+            ' The dyno gives the rated figures from the rated speed on screen (the PTO's when the
+            ' PTO is used), however it came there; none gives 0.
+            Dim uRatedSpeed As OleDatabase.DBinteger
+            OleDatabase.GetFormValue(uRatedSpeed, If(PTOUsed, txtPTORatedSpeed, txtEngineRatedSpeed).Text)
+            mclsDynoState.RatedSpeed = uRatedSpeed.iValue
 
             Select Case mclsDynoState.UserMode
                 Case DynoState.CtrlMode.AUTOMode

@@ -202,6 +202,30 @@ Public Class RecordingTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Start with a saved test's PTO rated speed on screen (not a cleared screen) tells the dyno
+    ''' that speed, from which DynoState takes the rated figures.
+    ''' </summary>
+    <Fact>
+    Public Sub StartTellsTheDynoTheRatedSpeedOnScreen()
+        DataLayerTests.SaveTest(msDb, "Fendt", New Date(2024, 5, 6, 7, 8, 0), "PTO")
+        DataLayerTests.Execute(msDb, "update aTest set PTORatedSpeed = 1000, CubicCapacity = null, EngineCylinders = null")
+        Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+        DataEntryFormTests.Settings()("DatabaseLocation") = msDb
+        Using frmMain As New DynaTestMain(New DatabaseLocation With {.DBLocation = msDb}, Nothing, Nothing)
+            Dim clsFormComms As SerialComms = Field(frmMain, "mclsComms")
+            clsFormComms.Port = mclsComms.Port
+            Assert.True(clsFormComms.Open())
+            mclsComms.Close()
+            SendStatus(1100, 0, 0, True, 500)
+            Assert.Equal("1000", DataEntryFormTests.Member(frmMain, "txtPTORatedSpeed").Text)
+            DataEntryFormTests.Member(frmMain, "radModeConst").Checked = True
+            Answering(Sub() DataEntryFormTests.Member(frmMain, "btnStart").PerformClick())
+            Assert.Equal(1000.0F, DirectCast(Field(frmMain, "_mclsDynoState"), DynoState).RatedSpeed)
+            clsFormComms.Close()
+        End Using
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         mclsComms.Close()
         mfsDevice.Dispose()
