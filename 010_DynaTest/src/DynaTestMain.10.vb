@@ -455,6 +455,9 @@ Partial Public Class DynaTestMain
                 txtRelativeHumidity.Text = Nothing
                 txtTemperature.Text = Nothing
                 txtTractorHoursRun.Text = Nothing
+                ' The loss goes from the box and, through its Validated, from the view model's test.
+                txtEnginePTOLoss.Text = Nothing
+                txtEnginePTOLoss_Validated(txtEnginePTOLoss, EventArgs.Empty)
 
                 ' get tester by name from current tester id
                 txtTestedBy.Text = mclsTester.TesterDetail.sTestedBy

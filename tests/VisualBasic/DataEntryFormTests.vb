@@ -169,4 +169,17 @@ Public Class DataEntryFormTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' File, New clears the loss of the test shown before, as it clears the tractor's other fields.
+    ''' </summary>
+    <Fact>
+    Public Sub NewClearsTheEnginePTOLossOfTheTestShown()
+        Using frmMain As DynaTestMain = NewMainForm("update aTest set EngineCylinders = null, EnginePTOLossPP10k = 850")
+            Assert.Equal("8.5", Member(frmMain, "txtEnginePTOLoss").Text)
+            Member(frmMain, "mnuNew").PerformClick()
+            Assert.Equal("", Member(frmMain, "txtEnginePTOLoss").Text)
+            Assert.Null(Field(frmMain, "_viewModel").CurrentTestEnginePTOLossPercent)
+        End Using
+    End Sub
+
 End Class
