@@ -544,8 +544,6 @@ namespace DynaTest.Controls
                 double cursor = valueAtStart + ((valueAtEnd - valueAtStart) * x) / PlotWidth;
                 if (_graphViewModel.IsTimeMode)
                 {
-                    // The time lookup fills nothing, so in time mode OverGraph stays false and no
-                    // cursor mark is ever set.
                     updateReadingToClosestByTime(ref result, cursor);
                     if (result.OverGraph)
                     {
@@ -594,7 +592,8 @@ namespace DynaTest.Controls
             for (int i = 0; i < count; i++)
             {
                 // p1 becomes the largest speed at or below the cursor and p2 the smallest at or
-                // above it. On ties, p1 takes the last such index and p2 the first.
+                // above it. On ties, p1 takes the last such index and p2 the first. An entry left
+                // off the plot holds NoValue, above any cursor, and is no bracket.
                 if (speedValues[i] <= xvalue)
                 {
                     if (p1 == null || speedValues[i] >= speedValues[p1.Value])
@@ -602,7 +601,7 @@ namespace DynaTest.Controls
                         p1 = i;
                     }
                 }
-                if (speedValues[i] >= xvalue)
+                if (speedValues[i] >= xvalue && speedValues[i] != _graphViewModel.NoValue)
                 {
                     if (p2 == null || speedValues[i] < speedValues[p2.Value])
                     {
@@ -630,8 +629,48 @@ namespace DynaTest.Controls
             }
         }
 
+        /// <summary>
+        /// Finds the objects for power, speed and torque based on the X value in the chart in time mode,
+        /// in the same way as by speed.
+        /// </summary>
         private void updateReadingToClosestByTime(ref GraphFindResults result, double xvalue)
         {
+            double[] timeValues = _graphViewModel.TimeInDisplayUnits;
+            double[] speedValues = _graphViewModel.SpeedInDisplayUnits;
+            double[] powerValues = _graphViewModel.PowerInDisplayUnits;
+            double[] torqueValues = _graphViewModel.TorqueInDisplayUnits;
+
+            int? p1 = null;
+            int? p2 = null;
+            int count = timeValues.Length;
+            for (int i = 0; i < count; i++)
+            {
+                if (timeValues[i] <= xvalue)
+                {
+                    if (p1 == null || timeValues[i] >= timeValues[p1.Value])
+                    {
+                        p1 = i;
+                    }
+                }
+                if (timeValues[i] >= xvalue && timeValues[i] != _graphViewModel.NoValue)
+                {
+                    if (p2 == null || timeValues[i] < timeValues[p2.Value])
+                    {
+                        p2 = i;
+                    }
+                }
+            }
+
+            if (p1 != null && p2 != null)
+            {
+                double span = timeValues[p2.Value] - timeValues[p1.Value];
+                double multiplier = (span != 0) ? (xvalue - timeValues[p1.Value]) / span : 0;
+
+                result.Speed = speedValues[p1.Value] + (multiplier * (speedValues[p2.Value] - speedValues[p1.Value]));
+                result.Power = powerValues[p1.Value] + (multiplier * (powerValues[p2.Value] - powerValues[p1.Value]));
+                result.Torque = torqueValues[p1.Value] + (multiplier * (torqueValues[p2.Value] - torqueValues[p1.Value]));
+                result.OverGraph = true;
+            }
         }
     }
 }

@@ -53,6 +53,39 @@ public class EvreDorControlsTests
         Assert.False(graph.FindReadingByPixel(new Point(x - plotWidth / 2, 200)).OverGraph);
     }
 
+    [Fact]
+    public void GraphFindsNothingRightOfTheCurvesLastPoint()
+    {
+        views.Current.Add(CalleVikTests.Reading(10, 800, 30));
+        views.Current.Add(CalleVikTests.Reading(20, 900, 36));
+        // The load taken off: a reading of no power is left off the plot as NoValue.
+        views.Current.Add(CalleVikTests.Reading(30, 1000, 0));
+        var graph = new DynaGraphRenderer("", views.Graph) { GraphSize = new Size(600, 400) };
+
+        // 1100 rpm, on an axis of 300 to 1300 rpm.
+        int plotWidth = 600 - views.Graph.XChartTopCorner - views.Graph.XChartPadding;
+        Assert.False(graph.FindReadingByPixel(new Point(views.Graph.XChartTopCorner + plotWidth * 800 / 1000, 200)).OverGraph);
+    }
+
+    [Fact]
+    public void GraphInTimeModeFindsTheReadingAtTheHoveredTime()
+    {
+        views.Current.Add(CalleVikTests.Reading(10, 800, 30));
+        views.Current.Add(CalleVikTests.Reading(20, 900, 34));
+        views.Current.Add(CalleVikTests.Reading(30, 1000, 38));
+        views.Graph.IsTimeMode = true;
+        var graph = new DynaGraphRenderer("", views.Graph) { GraphSize = new Size(600, 400) };
+
+        // 15 s after the first reading, half way between the other two (the first lies on the
+        // axis's edge, left off as NoValue), on an axis of 0 to 1 minute; then 30 s, past the last.
+        int plotWidth = 600 - views.Graph.XChartTopCorner - views.Graph.XChartPadding;
+        var found = graph.FindReadingByPixel(new Point(views.Graph.XChartTopCorner + plotWidth / 4, 200));
+        Assert.True(found.OverGraph);
+        Assert.InRange(found.Speed.Value, 945, 955);
+        Assert.Equal(36, found.Power.Value, 0);
+        Assert.False(graph.FindReadingByPixel(new Point(views.Graph.XChartTopCorner + plotWidth / 2, 200)).OverGraph);
+    }
+
     private static string Pixels(Bitmap image)
     {
         var text = new System.Text.StringBuilder();
