@@ -160,6 +160,7 @@ Partial Public Class DynaTestMain
             muTestReport.bTable = CType(IIf(My.Settings.PrnTab = "False", False, True), TriState)
             muTestReport.bTestedBy = CType(IIf(My.Settings.PrnTstBy = "False", False, True), TriState)
             muTestReport.bTractor = CType(IIf(My.Settings.PrnTractor = "False", False, True), TriState)
+            muTestReport.bNotes = CType(IIf(My.Settings.PrnNotes = "False", False, True), TriState)
             ' The program-step table is printed only for speed-program tests when the ProgramSteps
             ' setting is on.
             muTestReport.iProgramStep = CType(IIf(muTestDetails.sTestInfo = "iSpeedProgram" AndAlso My.Settings.ProgramSteps, True, False), TriState)

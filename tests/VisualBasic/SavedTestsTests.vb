@@ -208,4 +208,15 @@ Public Class SavedTestsTests
         DataEntryFormTests.Settings()("RepLogoImage") = sLogoBefore
     End Sub
 
+    <Fact>
+    Public Sub PrintPreviewShowsTheTractorNotesLine()
+        Using frmMain As DynaTestMain = DataEntryFormTests.NewMainForm("update aTest set Notes = 'Clutch slips'"), bmpPage As Bitmap = PreviewPage(frmMain)
+            ' Tractor, between the second and third grey title bars: Make, Engine Type, Cylinders
+            ' and Notes.
+            Dim lstBars As List(Of Integer()) = RowRuns(bmpPage, Function(clr) clr.ToArgb() = Color.LightGray.ToArgb(), bmpPage.Width \ 2)
+            Dim lstInk As List(Of Integer()) = RowRuns(bmpPage, Function(clr) CInt(clr.R) + clr.G + clr.B < 300)
+            Assert.Equal(4, lstInk.Where(Function(run) run(0) > lstBars(1)(1) AndAlso run(1) < lstBars(2)(0)).Count())
+        End Using
+    End Sub
+
 End Class
