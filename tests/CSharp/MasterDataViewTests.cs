@@ -76,4 +76,27 @@ public class MasterDataViewTests
             Assert.Null(viewModel.CurrentCustomerTractor.CustomerId);
         }
     }
+
+    [Fact]
+    public void LeavingAWrongFieldOfANewCustomerTractorAfterARefusedOKMovesTheFocusOn()
+    {
+        var viewModel = NewViewModel();
+        CustomerTractorDO.CustomerCollection = viewModel.Customers;
+        viewModel.CurrentCustomerTractor = new CustomerTractorDO();
+
+        using (var form = new frmCustomerTractorView(viewModel, false))
+        {
+            string focused = null;
+            form.Shown += (sender, e) =>
+            {
+                form.Controls.Find("btnOK", true).OfType<Button>().Single().PerformClick();
+                form.Controls.Find("cboModel", true).Single().Select();
+                form.Controls.Find("btnCancel", true).Single().Select();
+                focused = form.ActiveControl.Name;
+                form.Controls.Find("btnCancel", true).OfType<Button>().Single().PerformClick();
+            };
+            Assert.Equal(DialogResult.Cancel, form.ShowDialog());
+            Assert.Equal("btnCancel", focused);
+        }
+    }
 }

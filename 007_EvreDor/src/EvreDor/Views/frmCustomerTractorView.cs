@@ -64,9 +64,18 @@ namespace DynaTest.Views
 		/// </summary>
 		private bool _isValidationFired;
 
+		/// <summary>
+		/// The fields that ValidateChildren checks. Mono ignores AutoValidate and checks a field that
+		/// causes validation as the focus leaves it, holding the focus there while it is wrong (Cancel
+		/// included), so they cause validation only inside ValidateChildren.
+		/// </summary>
+		private readonly Control[] _validatedFields;
+
 		public frmCustomerTractorView(IMasterDataViewModel masterDataViewModel, bool isManufacturerMode)
 		{
 			InitializeComponent();
+			_validatedFields = new Control[] { txtRegistration, txtSerialNo, txtTractorYear, cboMake, cboModel, cboCustomerName };
+			Array.ForEach(_validatedFields, field => field.CausesValidation = false);
 
 			_masterDataViewModel = masterDataViewModel;
 			IsManufacturerMode = isManufacturerMode;
@@ -741,6 +750,23 @@ namespace DynaTest.Views
 				DialogResult = DialogResult.OK;
 				Close();
 			}
+		}
+
+		/// <summary>
+		/// Checks each field in turn, as on Windows, where all wrong fields show their icons; Mono's
+		/// ValidateChildren stops at the first.
+		/// </summary>
+		public override bool ValidateChildren(ValidationConstraints validationConstraints)
+		{
+			bool isValid = true;
+			foreach (Control field in _validatedFields)
+			{
+				field.CausesValidation = true;
+				isValid &= base.ValidateChildren(validationConstraints);
+				field.CausesValidation = false;
+			}
+
+			return isValid;
 		}
 
 		/// <summary>

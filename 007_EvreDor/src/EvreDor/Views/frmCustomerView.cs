@@ -18,6 +18,13 @@ namespace DynaTest.Views
         /// </summary>
         bool _isValidationFired;
 
+        /// <summary>
+        /// The fields that ValidateChildren checks. Mono ignores AutoValidate and checks a field that
+        /// causes validation as the focus leaves it, holding the focus there while it is wrong (Cancel
+        /// included), so they cause validation only inside ValidateChildren.
+        /// </summary>
+        System.Windows.Forms.Control[] _validatedFields;
+
         #region General
 
         public frmCustomerView(
@@ -27,6 +34,9 @@ namespace DynaTest.Views
         {
             // Must run before DoSetupScreen, which writes into the controls created here.
             this.InitializeComponent();
+            this._validatedFields = new System.Windows.Forms.Control[] { this.txtCustomerName, this.txtContactName, this.txtAddress, this.txtPostCode,
+                this.txtContactTelNo, this.txtContactMobNo, this.txtContactFaxNo, this.txtContactEmail };
+            System.Array.ForEach(this._validatedFields, field => field.CausesValidation = false);
 
             // Assigned before DoSetupScreen, which reads strings, icons and the customer through
             // it. A null view model fails there.
@@ -506,6 +516,23 @@ namespace DynaTest.Views
                 this.DialogResult = System.Windows.Forms.DialogResult.OK;
                 this.Close();
             }
+        }
+
+        /// <summary>
+        /// Checks each field in turn, as on Windows, where all wrong fields show their marks; Mono's
+        /// ValidateChildren stops at the first.
+        /// </summary>
+        public override bool ValidateChildren(System.Windows.Forms.ValidationConstraints validationConstraints)
+        {
+            var valid = true;
+            foreach (var field in this._validatedFields)
+            {
+                field.CausesValidation = true;
+                valid &= base.ValidateChildren(validationConstraints);
+                field.CausesValidation = false;
+            }
+
+            return valid;
         }
 
         /// <summary>
