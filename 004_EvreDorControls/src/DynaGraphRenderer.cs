@@ -580,6 +580,22 @@ namespace DynaTest.Controls
         /// </summary>
         private void updateReadingToClosestBySpeed(ref GraphFindResults result, double xvalue)
         {
+            updateReadingToClosest(ref result, xvalue, _graphViewModel.SpeedInDisplayUnits);
+        }
+
+        /// <summary>
+        /// Finds the objects for power, speed and torque based on the X value in the chart in time mode.
+        /// </summary>
+        private void updateReadingToClosestByTime(ref GraphFindResults result, double xvalue)
+        {
+            updateReadingToClosest(ref result, xvalue, _graphViewModel.TimeInDisplayUnits);
+        }
+
+        /// <summary>
+        /// Finds the readings at the X value in the chart from the readings' X values, speeds or times.
+        /// </summary>
+        private void updateReadingToClosest(ref GraphFindResults result, double xvalue, double[] xValues)
+        {
             // The three arrays are indexed together, so power and torque must be at least as long
             // as speed. The speed values need not be sorted, because the loop scans every entry.
             double[] speedValues = _graphViewModel.SpeedInDisplayUnits;
@@ -588,84 +604,40 @@ namespace DynaTest.Controls
 
             int? p1 = null;
             int? p2 = null;
-            int count = speedValues.Length;
+            int count = xValues.Length;
             for (int i = 0; i < count; i++)
             {
-                // p1 becomes the largest speed at or below the cursor and p2 the smallest at or
+                // p1 becomes the largest X at or below the cursor and p2 the smallest at or
                 // above it. On ties, p1 takes the last such index and p2 the first. An entry left
                 // off the plot holds NoValue, above any cursor, and is no bracket.
-                if (speedValues[i] <= xvalue)
+                if (xValues[i] <= xvalue)
                 {
-                    if (p1 == null || speedValues[i] >= speedValues[p1.Value])
+                    if (p1 == null || xValues[i] >= xValues[p1.Value])
                     {
                         p1 = i;
                     }
                 }
-                if (speedValues[i] >= xvalue && speedValues[i] != _graphViewModel.NoValue)
+                if (xValues[i] >= xvalue && xValues[i] != _graphViewModel.NoValue)
                 {
-                    if (p2 == null || speedValues[i] < speedValues[p2.Value])
+                    if (p2 == null || xValues[i] < xValues[p2.Value])
                     {
                         p2 = i;
                     }
                 }
             }
 
-            // If the cursor lies outside the recorded speed range, one bracket is missing and
+            // If the cursor lies outside the recorded range, one bracket is missing and
             // nothing is returned, so OverGraph stays false.
             if (p1 != null && p2 != null)
             {
-                double span = speedValues[p2.Value] - speedValues[p1.Value];
+                double span = xValues[p2.Value] - xValues[p1.Value];
                 // Equal bracketing speeds, such as an exact hit, give a multiplier of 0 and return
                 // p1's readings. Otherwise the value is a linear blend. For example, speeds 40 and
                 // 60 with the cursor at 45 give a multiplier of 0.25, so the power is P1 +
                 // 0.25*(P2 - P1).
-                double multiplier = (span != 0) ? (xvalue - speedValues[p1.Value]) / span : 0;
+                double multiplier = (span != 0) ? (xvalue - xValues[p1.Value]) / span : 0;
 
                 // The interpolated speed equals the cursor value whenever the span is nonzero.
-                result.Speed = speedValues[p1.Value] + (multiplier * (speedValues[p2.Value] - speedValues[p1.Value]));
-                result.Power = powerValues[p1.Value] + (multiplier * (powerValues[p2.Value] - powerValues[p1.Value]));
-                result.Torque = torqueValues[p1.Value] + (multiplier * (torqueValues[p2.Value] - torqueValues[p1.Value]));
-                result.OverGraph = true;
-            }
-        }
-
-        /// <summary>
-        /// Finds the objects for power, speed and torque based on the X value in the chart in time mode,
-        /// in the same way as by speed.
-        /// </summary>
-        private void updateReadingToClosestByTime(ref GraphFindResults result, double xvalue)
-        {
-            double[] timeValues = _graphViewModel.TimeInDisplayUnits;
-            double[] speedValues = _graphViewModel.SpeedInDisplayUnits;
-            double[] powerValues = _graphViewModel.PowerInDisplayUnits;
-            double[] torqueValues = _graphViewModel.TorqueInDisplayUnits;
-
-            int? p1 = null;
-            int? p2 = null;
-            int count = timeValues.Length;
-            for (int i = 0; i < count; i++)
-            {
-                if (timeValues[i] <= xvalue)
-                {
-                    if (p1 == null || timeValues[i] >= timeValues[p1.Value])
-                    {
-                        p1 = i;
-                    }
-                }
-                if (timeValues[i] >= xvalue && timeValues[i] != _graphViewModel.NoValue)
-                {
-                    if (p2 == null || timeValues[i] < timeValues[p2.Value])
-                    {
-                        p2 = i;
-                    }
-                }
-            }
-
-            if (p1 != null && p2 != null)
-            {
-                double span = timeValues[p2.Value] - timeValues[p1.Value];
-                double multiplier = (span != 0) ? (xvalue - timeValues[p1.Value]) / span : 0;
-
                 result.Speed = speedValues[p1.Value] + (multiplier * (speedValues[p2.Value] - speedValues[p1.Value]));
                 result.Power = powerValues[p1.Value] + (multiplier * (powerValues[p2.Value] - powerValues[p1.Value]));
                 result.Torque = torqueValues[p1.Value] + (multiplier * (torqueValues[p2.Value] - torqueValues[p1.Value]));
