@@ -296,6 +296,7 @@ namespace DynaTest.Views
 			// 
 			this.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Inherit;
 			this.AutoValidate = System.Windows.Forms.AutoValidate.Disable;
+			this.CancelButton = this.btnCancel;
 			this.ClientSize = new System.Drawing.Size(378, 296);
 			this.Controls.Add(this.grpCustomer);
 			this.Controls.Add(this.grpTractor);

@@ -792,6 +792,7 @@ namespace DynaTest.Views
             this.Name = "frmCustomerView";
             this.Text = "frmCustomerView";
             this.AutoValidate = System.Windows.Forms.AutoValidate.Disable;
+            this.CancelButton = this.btnCancel;
             this.panBottom.ResumeLayout(false);
             this.panButtons.ResumeLayout(false);
             this.ResumeLayout(false);
