@@ -99,4 +99,25 @@ public class MasterDataViewTests
             Assert.Equal("btnCancel", focused);
         }
     }
+
+    [Fact]
+    public void LeavingAnEmptyModelOfANewTractorModelMovesTheFocusOn()
+    {
+        var viewModel = NewViewModel();
+        viewModel.CurrentTractor = new TractorDO();
+
+        using (var form = new frmTractorModelView(viewModel))
+        {
+            string focused = null;
+            form.Shown += (sender, e) =>
+            {
+                form.Controls.Find("txtModel", true).Single().Select();
+                form.Controls.Find("txtEngineType", true).Single().Select();
+                focused = form.ActiveControl.Name;
+                form.Controls.Find("btnCancel", true).OfType<Button>().Single().PerformClick();
+            };
+            Assert.Equal(DialogResult.Cancel, form.ShowDialog());
+            Assert.Equal("txtEngineType", focused);
+        }
+    }
 }

@@ -24,12 +24,24 @@ namespace DynaTest.Views
         /// so each error icon clears as soon as its field is corrected. Cancel resets it.
         /// </summary>
         private bool _isValidationFired = false;
+        /// <summary>
+        /// The fields that ValidateChildren checks. Mono ignores AutoValidate and holds the focus in a
+        /// field that is wrong as the focus leaves it (Cancel included), so they cause validation only
+        /// inside ValidateChildren, which a field's Leave runs for that field alone.
+        /// </summary>
+        private readonly Control[] _validatedFields;
 
         public frmTractorModelView(IMasterDataViewModel masterDataViewModel)
         {
             // Designer controls must exist before the view model is stored and the screen is set
             // up from it.
             InitializeComponent();
+            _validatedFields = new Control[] { txtModel, txtEngineRatedSpeed, txtPTORatedSpeed, txtEngineType, txtEngineCylinders, txtCubicCapacity, txtNotes };
+            foreach (var field in _validatedFields)
+            {
+                field.CausesValidation = false;
+                field.Leave += (sender, e) => ValidateField(field, ValidationConstraints.Selectable);
+            }
             _masterDataViewModel = masterDataViewModel;
             _errorProvider = new ErrorProvider();
             DoSetupScreen();
@@ -288,8 +300,8 @@ namespace DynaTest.Views
             if (!string.IsNullOrEmpty(message))
             {
                 _errorProvider.SetError(txtModel, message);
-                // Because AutoValidate is EnableAllowFocusChange, this does not trap focus. It
-                // only marks the field invalid, which makes ValidateChildren return false.
+                // The field causes validation only inside ValidateChildren, so this does not trap
+                // focus. It only marks the field invalid, which makes ValidateChildren return false.
                 e.Cancel = true;
             }
         }
@@ -586,6 +598,31 @@ namespace DynaTest.Views
                 DialogResult = DialogResult.OK;
                 Close();
             }
+        }
+
+        //**************************************************
+
+        /// <summary>
+        /// Checks each field in turn, as on Windows, where all wrong fields show their icons; Mono's
+        /// ValidateChildren stops at the first.
+        /// </summary>
+        public override bool ValidateChildren(ValidationConstraints validationConstraints)
+        {
+            bool isValid = true;
+            foreach (Control field in _validatedFields)
+            {
+                isValid &= ValidateField(field, validationConstraints);
+            }
+
+            return isValid;
+        }
+
+        private bool ValidateField(Control field, ValidationConstraints validationConstraints)
+        {
+            field.CausesValidation = true;
+            bool isValid = base.ValidateChildren(validationConstraints);
+            field.CausesValidation = false;
+            return isValid;
         }
 
         //**************************************************
