@@ -194,4 +194,16 @@ public class DynaMainViewModelTests : IDisposable
         _vm.AddDisplayValue(false, null, 1000, 1995.0, 100.0, 0.0, false, false, false, true);
         Assert.Equal(new double?[] { 1995.0, 100.0 }, new[] { _vm.SpeedDialViewModel.CurrentOuterValueInDisplayUnits, _vm.PowerDialViewModel.CurrentOuterValueInDisplayUnits });
     }
+
+    [Fact]
+    public void ALiveRunsTimeWindowLeavesOutTheDynosReadingFromBeforeTheStart()
+    {
+        _vm.IsTimeMode = true;
+        // As the form hands them over at Start: the dyno's reading from before the test's zero
+        // point, with the raw tick count (ms since the machine started), then the run's, for 17 s.
+        _vm.AddCookedValue(false, null, 1671882, 1100.0, 0.0, 0.0, true, true, false, true);
+        for (int tick = 300; tick <= 17100; tick += 300)
+            _vm.AddCookedValue(false, null, tick, 900.0, 60.0, 45.0, true, true, false, true);
+        Assert.Equal(new[] { 0.0, 1.0 }, new[] { _vm.GraphViewModel.TimeMinValueInDisplayUnits, _vm.GraphViewModel.TimeMaxValueInDisplayUnits });
+    }
 }

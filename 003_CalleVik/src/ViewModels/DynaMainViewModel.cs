@@ -553,9 +553,14 @@ namespace CalleVik.ViewModels
             AddValue(isCompareData, new TestDataDO(testId, tickCount, speedTenthsRpm, powerdaW, fieldExcitationRaw), isSaveable, isValidForDials);
         }
 
+        /// <summary>
+        /// As DynaGraph.AddValue, a run's first point is taken only with a tick count under 30 s:
+        /// the dyno's reading from before the test's zero point has the raw tick count.
+        /// </summary>
         public void AddCookedValue(bool isCompareData, int? testId, int? tickCount, double? speedRpm, double? powerkW, double? fieldExcitation, bool isStable, bool isTestRecording, bool isTestDisplayOnly, bool isValidForDials)
         {
-            AddValue(isCompareData, new TestDataDO(testId, tickCount, speedRpm, powerkW, fieldExcitation), isTestRecording || isTestDisplayOnly, isValidForDials);
+            bool isTickOfTheRun = (isCompareData ? _alternateData : _currentData).Count > 0 || tickCount < 30000;
+            AddValue(isCompareData, new TestDataDO(testId, tickCount, speedRpm, powerkW, fieldExcitation), (isTestRecording || isTestDisplayOnly) && isTickOfTheRun, isValidForDials);
         }
 
         public void AddDisplayValue(bool isCompareData, int? testId, int? tickCount, double? speedDisplay, double? powerDisplay, double? fieldExcitation, bool isStable, bool isTestRecording, bool isTestDisplayOnly, bool isValidForDials)
