@@ -65,9 +65,7 @@ namespace DynaTest.Views
 		private bool _isValidationFired;
 
 		/// <summary>
-		/// The fields that ValidateChildren checks. Mono ignores AutoValidate and checks a field that
-		/// causes validation as the focus leaves it, holding the focus there while it is wrong (Cancel
-		/// included), so they cause validation only inside ValidateChildren.
+		/// The fields that ValidateChildren checks, each only then (FieldValidation).
 		/// </summary>
 		private readonly Control[] _validatedFields;
 
@@ -753,20 +751,11 @@ namespace DynaTest.Views
 		}
 
 		/// <summary>
-		/// Checks each field in turn, as on Windows, where all wrong fields show their icons; Mono's
-		/// ValidateChildren stops at the first.
+		/// Checks each field in turn, as on Windows, where all wrong fields show their icons.
 		/// </summary>
 		public override bool ValidateChildren(ValidationConstraints validationConstraints)
 		{
-			bool isValid = true;
-			foreach (Control field in _validatedFields)
-			{
-				field.CausesValidation = true;
-				isValid &= base.ValidateChildren(validationConstraints);
-				field.CausesValidation = false;
-			}
-
-			return isValid;
+			return FieldValidation.ValidateEach(_validatedFields, base.ValidateChildren, validationConstraints);
 		}
 
 		/// <summary>

@@ -19,9 +19,7 @@ namespace DynaTest.Views
         bool _isValidationFired;
 
         /// <summary>
-        /// The fields that ValidateChildren checks. Mono ignores AutoValidate and checks a field that
-        /// causes validation as the focus leaves it, holding the focus there while it is wrong (Cancel
-        /// included), so they cause validation only inside ValidateChildren.
+        /// The fields that ValidateChildren checks, each only then (FieldValidation).
         /// </summary>
         System.Windows.Forms.Control[] _validatedFields;
 
@@ -519,20 +517,11 @@ namespace DynaTest.Views
         }
 
         /// <summary>
-        /// Checks each field in turn, as on Windows, where all wrong fields show their marks; Mono's
-        /// ValidateChildren stops at the first.
+        /// Checks each field in turn, as on Windows, where all wrong fields show their marks.
         /// </summary>
         public override bool ValidateChildren(System.Windows.Forms.ValidationConstraints validationConstraints)
         {
-            var valid = true;
-            foreach (var field in this._validatedFields)
-            {
-                field.CausesValidation = true;
-                valid &= base.ValidateChildren(validationConstraints);
-                field.CausesValidation = false;
-            }
-
-            return valid;
+            return FieldValidation.ValidateEach(this._validatedFields, base.ValidateChildren, validationConstraints);
         }
 
         /// <summary>

@@ -25,9 +25,8 @@ namespace DynaTest.Views
         /// </summary>
         private bool _isValidationFired = false;
         /// <summary>
-        /// The fields that ValidateChildren checks. Mono ignores AutoValidate and holds the focus in a
-        /// field that is wrong as the focus leaves it (Cancel included), so they cause validation only
-        /// inside ValidateChildren, which a field's Leave runs for that field alone.
+        /// The fields that ValidateChildren checks, each only then or, for that field alone, as the
+        /// focus leaves it (FieldValidation).
         /// </summary>
         private readonly Control[] _validatedFields;
 
@@ -40,7 +39,7 @@ namespace DynaTest.Views
             foreach (var field in _validatedFields)
             {
                 field.CausesValidation = false;
-                field.Leave += (sender, e) => ValidateField(field, ValidationConstraints.Selectable);
+                field.Leave += (sender, e) => FieldValidation.ValidateField(field, base.ValidateChildren, ValidationConstraints.Selectable);
             }
             _masterDataViewModel = masterDataViewModel;
             _errorProvider = new ErrorProvider();
@@ -603,26 +602,11 @@ namespace DynaTest.Views
         //**************************************************
 
         /// <summary>
-        /// Checks each field in turn, as on Windows, where all wrong fields show their icons; Mono's
-        /// ValidateChildren stops at the first.
+        /// Checks each field in turn, as on Windows, where all wrong fields show their icons.
         /// </summary>
         public override bool ValidateChildren(ValidationConstraints validationConstraints)
         {
-            bool isValid = true;
-            foreach (Control field in _validatedFields)
-            {
-                isValid &= ValidateField(field, validationConstraints);
-            }
-
-            return isValid;
-        }
-
-        private bool ValidateField(Control field, ValidationConstraints validationConstraints)
-        {
-            field.CausesValidation = true;
-            bool isValid = base.ValidateChildren(validationConstraints);
-            field.CausesValidation = false;
-            return isValid;
+            return FieldValidation.ValidateEach(_validatedFields, base.ValidateChildren, validationConstraints);
         }
 
         //**************************************************
