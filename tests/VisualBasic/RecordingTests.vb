@@ -84,6 +84,22 @@ Public Class RecordingTests
     End Function
 
     ''' <summary>
+    ''' The main form on the fixture's database, its own link on the fixture's pty (taken before the
+    ''' fixture's link leaves it, so socat stays), with the dyno idle at 1100 rpm heard.
+    ''' </summary>
+    Private Function NewLinkedMainForm() As DynaTestMain
+        Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+        DataEntryFormTests.Settings()("DatabaseLocation") = msDb
+        Dim frmMain As New DynaTestMain(New DatabaseLocation With {.DBLocation = msDb}, Nothing, Nothing)
+        Dim clsFormComms As SerialComms = Field(frmMain, "mclsComms")
+        clsFormComms.Port = mclsComms.Port
+        Assert.True(clsFormComms.Open())
+        mclsComms.Close()
+        SendStatus(1100, 0, 0, True, 500)
+        Return frmMain
+    End Function
+
+    ''' <summary>
     ''' Start, a loaded run and Stop, as the Start and Stop handlers drive them in constant speed.
     ''' </summary>
     Private Sub RecordRun()
@@ -178,15 +194,7 @@ Public Class RecordingTests
     Public Sub RatedSpeedTypedAfterARunTakesTheRunsOwnPoints()
         DataLayerTests.SaveTest(msDb, "Fendt", New Date(2024, 5, 6, 7, 8, 0), "PTO")
         DataLayerTests.Execute(msDb, "update aTest set CubicCapacity = null, EngineCylinders = null")
-        Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
-        DataEntryFormTests.Settings()("DatabaseLocation") = msDb
-        Using frmMain As New DynaTestMain(New DatabaseLocation With {.DBLocation = msDb}, Nothing, Nothing)
-            ' The form's own link takes the pty before the fixture's leaves it, so socat stays.
-            Dim clsFormComms As SerialComms = Field(frmMain, "mclsComms")
-            clsFormComms.Port = mclsComms.Port
-            Assert.True(clsFormComms.Open())
-            mclsComms.Close()
-            SendStatus(1100, 0, 0, True, 500)
+        Using frmMain As DynaTestMain = NewLinkedMainForm()
             DataEntryFormTests.Member(frmMain, "radModeConst").Checked = True
             DataEntryFormTests.Member(frmMain, "btnStart").PerformClick()
             SendStatus(1000, 50, 45, True, 1500)
@@ -198,7 +206,7 @@ Public Class RecordingTests
             Assert.Equal({"50", "1000", "22.2"}, {"txtRatedPowerkW", "txtRatedPowerRPM", "txtTorqueReserveTrans"}.Select(Function(s) DataEntryFormTests.Member(frmMain, s).Text))
             Answering(Sub() DataEntryFormTests.Member(frmMain, "btnSaveTest").PerformClick())
             Assert.Equal("50.0 1000.0", DataLayerTests.Execute(msDb, "select RatedPowerkW || ' ' || RatedPowerRPM from aTest order by TestID desc"))
-            clsFormComms.Close()
+            DirectCast(Field(frmMain, "mclsComms"), SerialComms).Close()
         End Using
     End Sub
 
@@ -210,19 +218,12 @@ Public Class RecordingTests
     Public Sub StartTellsTheDynoTheRatedSpeedOnScreen()
         DataLayerTests.SaveTest(msDb, "Fendt", New Date(2024, 5, 6, 7, 8, 0), "PTO")
         DataLayerTests.Execute(msDb, "update aTest set PTORatedSpeed = 1000, CubicCapacity = null, EngineCylinders = null")
-        Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
-        DataEntryFormTests.Settings()("DatabaseLocation") = msDb
-        Using frmMain As New DynaTestMain(New DatabaseLocation With {.DBLocation = msDb}, Nothing, Nothing)
-            Dim clsFormComms As SerialComms = Field(frmMain, "mclsComms")
-            clsFormComms.Port = mclsComms.Port
-            Assert.True(clsFormComms.Open())
-            mclsComms.Close()
-            SendStatus(1100, 0, 0, True, 500)
+        Using frmMain As DynaTestMain = NewLinkedMainForm()
             Assert.Equal("1000", DataEntryFormTests.Member(frmMain, "txtPTORatedSpeed").Text)
             DataEntryFormTests.Member(frmMain, "radModeConst").Checked = True
             Answering(Sub() DataEntryFormTests.Member(frmMain, "btnStart").PerformClick())
             Assert.Equal(1000.0F, DirectCast(Field(frmMain, "_mclsDynoState"), DynoState).RatedSpeed)
-            clsFormComms.Close()
+            DirectCast(Field(frmMain, "mclsComms"), SerialComms).Close()
         End Using
     End Sub
 
