@@ -199,6 +199,8 @@ Partial Public Class DynaTestMain
                 If mclsTestInfoMain.Search(dsTP, Nothing) > 0 Then
                     dsTest.Clear()
                     dsTest.Merge(dsTP)
+                    ' Every test is listed again, so the arrows no longer keep to a Find's tests.
+                    _viewModel.FilterToTestIds = Nothing
                     ' Len of Nothing is 0, so no argument selects the last test. "first" selects
                     ' position 0. Any other value must be a numeric test ID; non-numeric text
                     ' throws and is rethrown as an ApplicationException.

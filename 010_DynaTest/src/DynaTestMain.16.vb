@@ -73,7 +73,7 @@ Partial Public Class DynaTestMain
     Private Sub RangeField_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles _
             txtEngineRatedSpeed.Validated, txtPTORatedSpeed.Validated, txtEngineCylinders.Validated, txtTractorYear.Validated,
             txtAltitude.Validated, txtBarometricPressure.Validated, txtRelativeHumidity.Validated, txtTemperature.Validated,
-            txtFuelTemperature.Validated, txtCubicCapacity.Validated
+            txtFuelTemperature.Validated, txtCubicCapacity.Validated, txtFuelDensity.Validated, txtFuelFlow.Validated
         DataValidCheck()
         AccessControls()
     End Sub

@@ -182,4 +182,24 @@ Public Class DataEntryFormTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Save follows the fuel density and flow boxes as they are left, as it follows the other
+    ''' checked fields.
+    ''' </summary>
+    <Fact>
+    Public Sub FuelBoxesLeftOutOfRangeAndBackTurnSaveOffAndOn()
+        Using frmMain As DynaTestMain = NewMainForm("update aTest set EngineCylinders = null")
+            Dim btnSave As ToolStripButton = Member(frmMain, "btnSaveTest")
+            For Each txtFuel As TextBox In {Member(frmMain, "txtFuelDensity"), Member(frmMain, "txtFuelFlow")}
+                Dim sBefore As String = txtFuel.Text
+                txtFuel.Text = "9999"
+                Raise(txtFuel, "OnValidated", EventArgs.Empty)
+                Assert.False(btnSave.Enabled)
+                txtFuel.Text = sBefore
+                Raise(txtFuel, "OnValidated", EventArgs.Empty)
+                Assert.True(btnSave.Enabled)
+            Next
+        End Using
+    End Sub
+
 End Class

@@ -227,6 +227,34 @@ Public Class RecordingTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A Find keeps the arrows to the tests it found; a run saved after it lists every test again,
+    ''' and the arrows reach them all.
+    ''' </summary>
+    <Fact>
+    Public Sub ARunSavedAfterAFindIsReachedWithTheArrows()
+        Dim iFendt As Integer = DataLayerTests.SaveTest(msDb, "Fendt", New Date(2024, 5, 6, 7, 8, 0), "PTO")
+        DataLayerTests.SaveTest(msDb, "Zetor", New Date(2024, 6, 7, 8, 9, 0), "PTO")
+        DataLayerTests.Execute(msDb, "update aTest set CubicCapacity = null, EngineCylinders = null")
+        Using frmMain As DynaTestMain = NewLinkedMainForm()
+            Dim ShowLast = Function()
+                               DataEntryFormTests.Member(frmMain, "btnNavLast").PerformClick()
+                               Return DataEntryFormTests.Member(frmMain, "lblTestIDTestData").Text
+                           End Function
+            SavedTestsTests.FindMake(frmMain, "Fendt")
+            Assert.Equal(CStr(iFendt), ShowLast())
+
+            DataEntryFormTests.Member(frmMain, "radModeConst").Checked = True
+            Answering(Sub() DataEntryFormTests.Member(frmMain, "btnStart").PerformClick())
+            SendStatus(900, 55, 45, True, 1500)
+            DataEntryFormTests.Member(frmMain, "btnStop").PerformClick()
+            Answering(Sub() DataEntryFormTests.Member(frmMain, "btnSaveTest").PerformClick())
+            DataEntryFormTests.Member(frmMain, "btnNavFirst").PerformClick()
+            Assert.Equal(CStr(DataLayerTests.Execute(msDb, "select max(TestID) from aTest")), ShowLast())
+            DirectCast(Field(frmMain, "mclsComms"), SerialComms).Close()
+        End Using
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         mclsComms.Close()
         mfsDevice.Dispose()

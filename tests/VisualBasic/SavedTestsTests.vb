@@ -173,15 +173,22 @@ Public Class SavedTestsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Find for the tests of a make, and Select with no row clicked.
+    ''' </summary>
+    Friend Shared Sub FindMake(ByVal frmMain As DynaTestMain, ByVal sMake As String)
+        Answering(Sub() DataEntryFormTests.Member(frmMain, "btnFindTest").PerformClick(),
+                  Sub(frmSearch)
+                      Find(frmSearch, "txtMake").Text = sMake
+                      Find(frmSearch, "btnSearch").PerformClick()
+                  End Sub,
+                  Sub(frmList) Find(frmList, "btnSelect").PerformClick())
+    End Sub
+
     <Fact>
     Public Sub SelectWithNoRowClickedLoadsTheTestTheSearchFound()
         Using frmMain As DynaTestMain = NewMainForm()
-            Answering(Sub() DataEntryFormTests.Member(frmMain, "btnFindTest").PerformClick(),
-                      Sub(frmSearch)
-                          Find(frmSearch, "txtMake").Text = "Fendt"
-                          Find(frmSearch, "btnSearch").PerformClick()
-                      End Sub,
-                      Sub(frmList) Find(frmList, "btnSelect").PerformClick())
+            FindMake(frmMain, "Fendt")
             Assert.Equal(CStr(miFirst), DataEntryFormTests.Member(frmMain, "lblTestIDTestData").Text)
         End Using
     End Sub
