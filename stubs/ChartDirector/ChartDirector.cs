@@ -1,7 +1,8 @@
 // Stand-in for ChartDirector, the charting and meter library that 004's renderers and 010's
 // DynaGraph/DynaDial call and that can't be had here. Only the members they call; makeImage draws
 // plainly with System.Drawing: backgrounds, rings, zones, ticks, text, the meter pointer and the
-// data series as lines. Colours are ints 0xTTRRGGBB, TT being transparency (0 opaque, FF clear).
+// data series as lines with each point drawn as its layer's symbol. Colours are ints 0xTTRRGGBB,
+// TT being transparency (0 opaque, FF clear).
 using System;
 using System.Collections.Generic;
 using System.Drawing;
@@ -220,13 +221,13 @@ namespace ChartDirector
     public class ScatterLayer
     {
         internal double[] X, Y;
-        internal int Color;
+        internal int Color, Symbol, SymbolSize;
         internal Axis YAxis;
         private readonly XYChart _chart;
 
-        internal ScatterLayer(XYChart chart, double[] x, double[] y, int color)
+        internal ScatterLayer(XYChart chart, double[] x, double[] y, int symbol, int symbolSize, int color)
         {
-            _chart = chart; X = x; Y = y; Color = color; YAxis = chart.yAxis();
+            _chart = chart; X = x; Y = y; Symbol = symbol; SymbolSize = symbolSize; Color = color; YAxis = chart.yAxis();
         }
 
         public void setUseYAxis2() { YAxis = _chart.yAxis2(); }
@@ -257,7 +258,7 @@ namespace ChartDirector
 
         public ScatterLayer addScatterLayer(double[] xData, double[] yData, string name, int symbol, int symbolSize, int fillColor, int edgeColor)
         {
-            var layer = new ScatterLayer(this, xData, yData, fillColor);
+            var layer = new ScatterLayer(this, xData, yData, symbol, symbolSize, fillColor);
             _layers.Add(layer);
             return layer;
         }
@@ -279,12 +280,18 @@ namespace ChartDirector
             foreach (var layer in _layers)
             {
                 PointF? last = null;
+                float size = layer.SymbolSize;
                 using (var p = new Pen(Chart.ToColor(layer.Color), 2))
+                using (var b = new SolidBrush(Chart.ToColor(layer.Color)))
                     for (int i = 0; i < Math.Min(layer.X.Length, layer.Y.Length); i++)
                     {
                         PointF? point = Map(layer.X[i], layer.Y[i], layer.YAxis);
                         if (point != null && last != null)
                             g.DrawLine(p, last.Value, point.Value);
+                        if (point != null && layer.Symbol == Chart.CircleShape)
+                            g.FillEllipse(b, point.Value.X - size / 2, point.Value.Y - size / 2, size, size);
+                        else if (point != null)
+                            g.FillRectangle(b, point.Value.X - size / 2, point.Value.Y - size / 2, size, size);
                         last = point;
                     }
             }
