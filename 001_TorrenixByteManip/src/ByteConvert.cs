@@ -223,7 +223,7 @@ namespace Torrenix.ByteManip
 
             int offset = ValueDefinition.ByteOffset + ExtraByteOffset;
 
-            // Lengths not listed here, including 64, leave value at 0.
+            // Lengths not listed here leave value at 0.
             switch (ValueDefinition.BitLength)
             {
                 case 1:
@@ -257,6 +257,9 @@ namespace Torrenix.ByteManip
                         value = ToInt(Packet, offset, 4);
                     else
                         value = ToUint(Packet, offset, 4);
+                    break;
+                case 64:
+                    value = ((long)ToUint(Packet, offset, 4) << 32) | ToUint(Packet, offset + 4, 4);
                     break;
             }
 
