@@ -15,9 +15,9 @@ namespace CalleVik.DomainCollections
         public CustomerCollection(ICustomerRepository customerRepository)
         {
             _customerRepository = customerRepository;
-            // A repository reload calls Load without forcing it, so once this list has loaded it
-            // keeps its old items after the reload.
-            customerRepository.RepositoryReloaded += (sender, e) => Load();
+            // A repository reload marks this list as not loaded and calls Load, so the list is
+            // refilled from the reloaded repository.
+            customerRepository.RepositoryReloaded += (sender, e) => { _isLoaded = false; Load(); };
         }
 
         public void Load(bool forceReload = false)
