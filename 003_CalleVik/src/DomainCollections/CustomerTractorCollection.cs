@@ -46,8 +46,8 @@ namespace CalleVik.DomainCollections
             var customerTractorDao = item.ToDao();
             _customerTractorRepository.SaveCustomerTractor(customerTractorDao);
             item.Update(customerTractorDao);
-            // Returns false even after a save that did not throw.
-            return false;
+            // Returns true after a save that did not throw.
+            return true;
         }
     }
 }
