@@ -48,8 +48,8 @@ namespace CalleVik.DomainCollections
             var tractorDao = item.ToDao();
             _tractorRepository.SaveTractor(tractorDao);
             item.Update(tractorDao);
-            // Returns false even after a save that did not throw.
-            return false;
+            // Returns true after a save that did not throw.
+            return true;
         }
 
         PropertyDescriptorCollection ITypedList.GetItemProperties(PropertyDescriptor[] listAccessors)
