@@ -813,7 +813,6 @@ namespace CalleVik.DomainObjects
         {
             if (_isEditing)
             {   // now we have values that can be used
-                this.HasChanges = _hasChangesBeforeEdit;
                 // Restoring CustomerId and TractorId fires the self-subscribed handler, which
                 // reloads the dependent customer and tractor fields.
                 this.CustTractorId = _custTractorIdOld;
@@ -823,6 +822,7 @@ namespace CalleVik.DomainObjects
                 this.SerialNo = _serialNoOld;
                 this.TractorYear = _tractorYearOld;
                 this.UpdatedAt = _updatedAtOld;
+                this.HasChanges = _hasChangesBeforeEdit;
             }
 
             _isEditing = false;
