@@ -86,17 +86,36 @@ namespace CalleVik.DomainObjects
         {
             get { return _gearBoxModeString; }
             // Private so the mode changes only through GearBoxMode or a copy. It also raises
-            // GearBoxMode because that property is read from this string. It sets none of the
-            // ratio flags, although all three ratios depend on the mode.
+            // GearBoxMode because that property is read from this string. All three ratios depend
+            // on the mode, so each is compared and flagged here.
             private set
             {
                 if (_gearBoxModeString != value)
                 {
+                    var old_enginePTORatedSpeedRatio = EnginePTORatedSpeedRatio;
+                    var old_enginePTORatedTorqueRatio = EnginePTORatedTorqueRatio;
+                    var old_enginePowerRatio = EnginePowerRatio;
                     _gearBoxModeString = value;
+                    if (old_enginePTORatedSpeedRatio != EnginePTORatedSpeedRatio) _enginePTORatedSpeedRatioChanged = true;
+                    if (old_enginePTORatedTorqueRatio != EnginePTORatedTorqueRatio) _enginePTORatedTorqueRatioChanged = true;
+                    if (old_enginePowerRatio != EnginePowerRatio) _enginePowerRatioChanged = true;
                     HasChanges = true;
                     _propertiesChanged.Add("GearBoxModeString");
                     OnPropertyChanged("GearBoxModeString");
                     OnPropertyChanged("GearBoxMode");
+                    OnPropertyChanged("PTORatedSpeedRpm");
+                    OnPropertyChanged("EngineHighIdlePowerkW");
+                    OnPropertyChanged("EngineHighIdleRpm");
+                    OnPropertyChanged("EnginePTOSpeedPowerkW");
+                    OnPropertyChanged("EnginePTOSpeedPowerRpm");
+                    OnPropertyChanged("EngineRatedPowerkW");
+                    OnPropertyChanged("EngineRatedPowerRpm");
+                    OnPropertyChanged("EngineRatedTorqueNm");
+                    OnPropertyChanged("EngineRatedTorqueRpm");
+                    OnPropertyChanged("EngineMaxPowerkW");
+                    OnPropertyChanged("EngineMaxPowerRpm");
+                    OnPropertyChanged("EngineMaxTorqueNm");
+                    OnPropertyChanged("EngineMaxTorqueRpm");
                 }
             }
         }
@@ -944,9 +963,8 @@ namespace CalleVik.DomainObjects
         {
             beginSuspendPropertyChangedEvents();
 
-            // The speed ratio also depends on the mode, and the mode's setter sets no ratio flag,
-            // so the ratio is compared across the whole copy. The torque and power ratios get no
-            // such check here.
+            // The speed ratio is also compared across the whole copy. The torque and power ratios
+            // get no such check here.
             var oldenginePTORatedSpeedRatio = EnginePTORatedSpeedRatio;
             TestId = dao.TestId;
             PTOSpeedRpm = dao.PTOSpeedRpm;
