@@ -162,6 +162,10 @@ public class DynaMainViewModelTests : IDisposable
 
         _vm.AddCookedValue(false, null, 2000, 1800.0, 60.0, 0.0, true, true, false, false);
         Assert.Equal(45.0, _vm.PowerDialViewModel.CurrentOuterValueInDisplayUnits);
+
+        // 36.3 kW is 3630 daW, although 36.3 * 100 comes out just under 3630.
+        _vm.AddCookedValue(false, null, 3000, 1500.0, 36.3, 0.0, true, false, false, true);
+        Assert.Equal(36.3, _vm.PowerDialViewModel.CurrentOuterValueInDisplayUnits.Value, 2);
     }
 
     [Fact]

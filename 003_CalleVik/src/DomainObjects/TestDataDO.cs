@@ -177,7 +177,7 @@ namespace CalleVik.DomainObjects
 
 			set
 			{
-				PowerdaW = value != null ? (int?)((value.Value * 100.0)) : null;
+				PowerdaW = value != null ? (int?)(Math.Round(value.Value * 100.0)) : null;
 			}
 		}
 
