@@ -424,6 +424,14 @@ namespace CalleVik.DomainObjects
             mnfComsumptionDP.NumberGroupSizes = new int[1] { 0 };
             mnfComsumptionDP.NumberDecimalDigits = 1;
 
+            // Re-apply the current unit system's digit counts to the new format objects.
+            if (meUnit.HasValue)
+            {
+                Units leUnit = meUnit.Value;
+                meUnit = null;
+                Unit = leUnit;
+            }
+
         }
     }
 }
