@@ -105,13 +105,15 @@ namespace CalleVik.ViewModels
         public void ClearState()
         {
             double? oldValue = _currentValueInDisplayUnits;
+            double? oldDerivedValue = _currentDerivedValueInDisplayUnits;
 
             _currentValueInDisplayUnits = null;
+            _currentDerivedValueInDisplayUnits = null;
             _maxValue = 0.0;
 
-            // This is a lifted comparison on nullables, so the event fires only if a main value
-            // was present before.
-            if (oldValue != _currentValueInDisplayUnits)
+            // These are lifted comparisons on nullables, so the event fires only if a main or
+            // derived value was present before.
+            if (oldValue != _currentValueInDisplayUnits || oldDerivedValue != _currentDerivedValueInDisplayUnits)
             {
                 OnCurrentValueChanged();
             }
