@@ -855,6 +855,7 @@ namespace CalleVik.ViewModels
 
 					// replace storage with new value
 					_data = value;
+					this.ClearDataCache("CurrentTest");
 
 					// remove old event handler from old data
 					if (oldValue != null)
@@ -899,6 +900,7 @@ namespace CalleVik.ViewModels
 
 					// replace storage with new value
 					_compareData = value;
+					this.ClearDataCache("AlternateTest");
 
 					// remove old event handler from old data
 					if (oldValue != null)
@@ -1116,7 +1118,7 @@ namespace CalleVik.ViewModels
 	                // if investing in time many values should not be plotted
 	                // need to work out if any values dont need to be plotted,
 	                // and hence need to be excoluded
-					double origin = Data.DurationSecondsMinimum ?? 0.0;
+					double origin = data.DurationSecondsMinimum ?? 0.0;
 					// The ×60 turns the axis limits into seconds, offset by the earliest duration
 					// in the data. Example: axis 0 to 10 with an origin of 30 s gives a window of
 					// 30 s to 630 s.
