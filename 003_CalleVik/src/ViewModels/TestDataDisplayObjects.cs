@@ -331,12 +331,12 @@ namespace CalleVik.ViewModels
 
         public bool Contains(object value)
         {
-            return _l.Contains((TestDataDO)value);
+            return _l.Contains(value is TestDataDisplayObject ? ((TestDataDisplayObject)value).Source : (TestDataDO)value);
         }
 
         public int IndexOf(object value)
         {
-            return _l.IndexOf((TestDataDO)value);
+            return _l.IndexOf(value is TestDataDisplayObject ? ((TestDataDisplayObject)value).Source : (TestDataDO)value);
         }
 
         public void Insert(int index, object value)
