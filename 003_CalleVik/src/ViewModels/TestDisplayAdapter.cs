@@ -118,7 +118,7 @@ namespace CalleVik.ViewModels
             }
             set
             {
-                _src.PTOSpeedRpm = value;
+                _src.PTOSpeedRpm = value == null ? null : (Int32?)Math.Round(value.Value / (Double)Unit.ConvertSpeed);
             }
         }
 
@@ -190,7 +190,7 @@ namespace CalleVik.ViewModels
             }
             set
             {
-                _src.EngineRatedSpeedRpm = value;
+                _src.EngineRatedSpeedRpm = value == null ? null : (Int32?)Math.Round(value.Value / (Double)Unit.ConvertSpeed);
             }
         }
 
@@ -349,11 +349,11 @@ namespace CalleVik.ViewModels
             {
                 if (this.IsDerivedUnitMain == true)
                 {
-                    _src.EngineHighIdlePowerkW = value;
+                    _src.EngineHighIdlePowerkW = value / Unit.ConvertPower;
                 }
                 else
                 {
-                    _src.HighIdlePowerkW = value;
+                    _src.HighIdlePowerkW = value / Unit.ConvertPower;
                 }
             }
         }
@@ -437,11 +437,11 @@ namespace CalleVik.ViewModels
             {
                 if (this.IsDerivedUnitMain == true)
                 {
-                    _src.EngineHighIdleRpm = value;
+                    _src.EngineHighIdleRpm = value / Unit.ConvertSpeed;
                 }
                 else
                 {
-                    _src.HighIdleRpm = value;
+                    _src.HighIdleRpm = value / Unit.ConvertSpeed;
                 }
             }
         }
@@ -512,11 +512,11 @@ namespace CalleVik.ViewModels
             {
                 if (this.IsDerivedUnitMain == true)
                 {
-                    _src.EnginePTOSpeedPowerkW = value;
+                    _src.EnginePTOSpeedPowerkW = value / Unit.ConvertPower;
                 }
                 else
                 {
-                    _src.PTOSpeedPowerkW = value;
+                    _src.PTOSpeedPowerkW = value / Unit.ConvertPower;
                 }
             }
         }
@@ -669,11 +669,11 @@ namespace CalleVik.ViewModels
             {
                 if (this.IsDerivedUnitMain == true)
                 {
-                    _src.EngineRatedPowerkW = value;
+                    _src.EngineRatedPowerkW = value / Unit.ConvertPower;
                 }
                 else
                 {
-                    _src.RatedPowerkW = value;
+                    _src.RatedPowerkW = value / Unit.ConvertPower;
                 }
             }
         }
@@ -828,11 +828,11 @@ namespace CalleVik.ViewModels
             {
                 if (this.IsDerivedUnitMain == true)
                 {
-                    _src.EngineRatedTorqueNm = value;
+                    _src.EngineRatedTorqueNm = value / Unit.ConvertTorque;
                 }
                 else
                 {
-                    _src.RatedTorqueNm = value;
+                    _src.RatedTorqueNm = value / Unit.ConvertTorque;
                 }
             }
         }
@@ -985,11 +985,11 @@ namespace CalleVik.ViewModels
             {
                 if (this.IsDerivedUnitMain == true)
                 {
-                    _src.EngineMaxPowerkW = value;
+                    _src.EngineMaxPowerkW = value / Unit.ConvertPower;
                 }
                 else
                 {
-                    _src.MaxPowerkW = value;
+                    _src.MaxPowerkW = value / Unit.ConvertPower;
                 }
             }
         }
@@ -1141,11 +1141,11 @@ namespace CalleVik.ViewModels
             {
                 if (this.IsDerivedUnitMain == true)
                 {
-                    _src.EngineMaxTorqueNm = value;
+                    _src.EngineMaxTorqueNm = value / Unit.ConvertTorque;
                 }
                 else
                 {
-                    _src.MaxTorqueNm = value;
+                    _src.MaxTorqueNm = value / Unit.ConvertTorque;
                 }
             }
         }
@@ -1310,6 +1310,8 @@ namespace CalleVik.ViewModels
                 case "EngineHighIdlePowerkW":
                     OnPropertyChanged("HighIdlePowerInDisplayUnits");
                     OnPropertyChanged("HighIdlePowerInDisplayUnitsRounded");
+                    OnPropertyChanged("HighIdleSpeedInDisplayUnits");
+                    OnPropertyChanged("HighIdleSpeedInDisplayUnitsRounded");
                     break;
                 case "HighIdleRpm":
                 case "EngineHighIdleRpm":
