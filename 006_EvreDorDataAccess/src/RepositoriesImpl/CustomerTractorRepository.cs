@@ -60,6 +60,7 @@ namespace DynaTest.DataAccess.RepositoriesImpl
             if (!dao.CustTractorId.HasValue)
             {
               insert(dao);
+              InvalidateCache();
               return res;
             }
 
