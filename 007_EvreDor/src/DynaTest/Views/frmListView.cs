@@ -376,7 +376,11 @@ namespace DynaTest.Views
 			int? indexOfItemInDataSource = GetIndexOfWrappedItemInDataSource(CurrentItemWrapper);
 
 			if (dialogResult != DialogResult.OK)
+			{
+				dgrdList2.ShowCellErrors = saveShowCellErrors;
+				dgrdList2.ShowRowErrors = saveShowRowErrors;
 				return;
+			}
 
 			setCurrentItem(CurrentItemWrapper);
 			_viewConfiguration.SaveCurrentItem();
