@@ -157,6 +157,7 @@ Public Class MasterDataFormTests
                       End Sub,
                       Sub(frmCustTractor) Find(frmCustTractor, "btnCust").PerformClick(),
                       Sub(frmCustomers)
+                          Assert.Equal("Smith Farm", Find(frmCustomers, "txtSearch").Text)
                           Find(frmCustomers, "txtSearch").Text = "jones"
                           Find(frmCustomers, "btnSelect").PerformClick()
                       End Sub,

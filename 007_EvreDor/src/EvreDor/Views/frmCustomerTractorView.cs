@@ -720,6 +720,8 @@ namespace DynaTest.Views
 		/// </summary>
 		private void frmCustomerTractorView_FormClosed(object sender, FormClosedEventArgs e)
 		{
+			_masterDataViewModel.CurrentCustomerTractor.PropertyChanged -= CurrentCustomerTractor_PropertyChanged;
+
 			if (DialogResult == DialogResult.OK)
 			{
 				_masterDataViewModel.CurrentCustomerTractor.EndEdit();
@@ -770,7 +772,7 @@ namespace DynaTest.Views
 		private void btnCust_Click(object sender, EventArgs e)
 		{
 			string filter = null;
-			CustomerDO filterCustomer = (CustomerDO)(cboCustomerName.SelectedItem as CustomerDO);
+			CustomerDO filterCustomer = cboCustomerName.SelectedItem is ObjectView<CustomerDO> ? ((ObjectView<CustomerDO>)cboCustomerName.SelectedItem).Object : null;
 			if (filterCustomer != null)
 			{
 				filter = filterCustomer.CustomerName;
@@ -790,7 +792,7 @@ namespace DynaTest.Views
 					CustomerDO cust = frm.CurrentItem as CustomerDO;
 					if (cust != null)
 					{
-						cboCustomerName.SelectedItem = cust;
+						cboCustomerName.SelectedValue = cust.CustomerId;
 					}
 				}
 			}
