@@ -488,6 +488,10 @@ namespace DynaTest.Views
         {
             if (this._masterDataViewModel.CurrentCustomer != null)
             {
+                this._masterDataViewModel.CurrentCustomer.PropertyChanged -= new System.ComponentModel.PropertyChangedEventHandler(
+                    this.CurrentCustomer_PropertyChanged
+                    );
+
                 if (this.DialogResult == System.Windows.Forms.DialogResult.OK)
                 {
                     this._masterDataViewModel.CurrentCustomer.EndEdit();
