@@ -184,6 +184,10 @@ namespace DynaTest.Views.frmListViewConfiguration
             // Both counters start at -1, which no Count can equal, so the first call always raises
             // the event. After that, the event fires only when the total or the visible count
             // really changes, not on every edit of an item.
+            if (_view == null)
+            {
+                return;
+            }
             if (_lastDataSourceItemCount != this.DataSourceItemCount ||
                 _lastDataSourceVisibleItemCount != this.DataSourceVisibleItemCount)
             {
