@@ -292,8 +292,9 @@ namespace DynaTest.Views.frmListViewConfiguration
         /// </summary>
         public override int DataSourceVisibleItemCount
         {
-            // This reads _view, which exists only once DataSource has been read.
-            get { return _view.Count; }
+            // This reads _view, which exists only once DataSource has been read. Until then no
+            // filter exists, so every item counts as visible.
+            get { return _view == null ? this.DataSourceItemCount : _view.Count; }
         }
         
         /// <summary>
