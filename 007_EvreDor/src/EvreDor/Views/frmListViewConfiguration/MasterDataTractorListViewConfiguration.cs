@@ -257,8 +257,8 @@ namespace DynaTest.Views.frmListViewConfiguration
         /// </summary>
         public override int DataSourceVisibleItemCount
         {
-            // This reads _view, which exists only once DataSource has been read.
-            get { return _view.Count; }
+            // This reads the view through DataSource, which creates it when needed.
+            get { return this.DataSource.Count; }
         }
 
         /// <summary>
