@@ -55,7 +55,7 @@ namespace DynaTest.Views
             DoSetupTooltips();
             DoSetupComboBoxes();
             // This must follow DoSetupComboBoxes, because FindStringExact needs the bound list,
-            // and its SelectedIndexChanged handler is already hooked when the index is set.
+            // and its SelectedIndexChanged handler is unhooked while the index is set.
             DoSetupTractorModel();
             DoSetupErrorProvider();
         }
@@ -153,7 +153,9 @@ namespace DynaTest.Views
             {
                 // FindStringExact returns -1 when the make is not in the filtered list, which
                 // leaves the combo box with no selection.
+                cboMake.SelectedIndexChanged -= cboMake_SelectedIndexChanged;
                 cboMake.SelectedIndex = cboMake.FindStringExact(_masterDataViewModel.CurrentTractor.Make);
+                cboMake.SelectedIndexChanged += cboMake_SelectedIndexChanged;
             }
             if (_masterDataViewModel.CurrentTractor.Model != null)
             {
@@ -622,6 +624,7 @@ namespace DynaTest.Views
 
         private void frmTractorModelView_FormClosed(object sender, FormClosedEventArgs e)
         {
+            _masterDataViewModel.CurrentTractor.PropertyChanged -= CurrentTractor_PropertyChanged;
             // Only an OK close commits. Cancel, the title-bar close button or any other close
             // discards the changes.
             if (DialogResult == DialogResult.OK)
