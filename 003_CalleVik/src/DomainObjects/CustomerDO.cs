@@ -366,7 +366,6 @@ namespace CalleVik.DomainObjects
         {
             if (_isEditing)
             {
-                this.HasChanges = _hasChangesBeforeEdit;
                 
 				// Values are restored through the public setters, so each reverted field raises
 				// PropertyChanged.
@@ -380,6 +379,7 @@ namespace CalleVik.DomainObjects
                 this.ContactFaxNo = _contactFaxNoOld;
                 this.ContactEmail = _contactEmailOld;
                 this.UpdatedAt = _updatedAtOld;
+                this.HasChanges = _hasChangesBeforeEdit;
             }
             // Calling this without a prior BeginEdit changes nothing.
             _isEditing = false;

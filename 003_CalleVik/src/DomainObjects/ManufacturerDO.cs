@@ -237,11 +237,11 @@ namespace CalleVik.DomainObjects
         {
             if (_isEditing)
             {   // now we have values that can be used
-                this.HasChanges = _hasChangesBeforeEdit;
                 this.MakeId = _makeIdOld;
                 this.Make = _makeOld;
                 // Restoring through the private setter also raises the IsEngineManufacturer event.
                 this.EngineManufacturerNumeric = _engineManufacturerNumericOld;
+                this.HasChanges = _hasChangesBeforeEdit;
 
             }
 

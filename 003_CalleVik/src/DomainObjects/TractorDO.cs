@@ -434,7 +434,6 @@ namespace CalleVik.DomainObjects
         {
             if (_isEditing)
             {
-                HasChanges = _hasChangesBeforeEdit;
                 
                 TractorId = _tractorIdOld;
 
@@ -452,6 +451,7 @@ namespace CalleVik.DomainObjects
                 
                 Notes = _notesOld;
                 UpdatedAt = _updatedAtOld;
+                HasChanges = _hasChangesBeforeEdit;
             }
             _isEditing = false;
         }
