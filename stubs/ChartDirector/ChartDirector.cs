@@ -1,4 +1,4 @@
-// Stand-in for ChartDirector, the charting and meter library that 004's renderers and 010's
+// Stand-in for ChartDirector, the charting and meter library that EvreDorControls's renderers and DynaTest's
 // DynaGraph/DynaDial call and that can't be had here. Only the members they call; makeImage draws
 // plainly with System.Drawing: backgrounds, rings, zones, ticks, text, the meter pointer and the
 // data series as lines with each point drawn as its layer's symbol. Colours are ints 0xTTRRGGBB,

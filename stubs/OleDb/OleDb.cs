@@ -1,7 +1,7 @@
 // Stand-in for System.Data.OleDb with the Jet 4.0 provider (Microsoft Access .mdb files), which Mono
 // does not implement: its OleDb classes throw NotImplementedException, even in the finalizer.
-// This C# copy is compiled into 006_EvreDorDataAccess (the project's own types win over the
-// framework's, hence warning CS0436) and holds only the members 006 calls. It hands on to SQLite
+// This C# copy is compiled into EvreDorDataAccess (the project's own types win over the
+// framework's, hence warning CS0436) and holds only the members EvreDorDataAccess calls. It hands on to SQLite
 // through Mono.Data.Sqlite: "Data Source=X.mdb" opens X.mdb as a SQLite file.
 // What it maps, as the Jet provider behaved:
 //   - placeholders: every "?" and every "@Name" outside quotes is one positional parameter; the

@@ -1,8 +1,8 @@
 ' Stand-in for System.Data.OleDb with the Microsoft Jet 4.0 provider (the Access .mdb database),
-' which Mono does not implement. This is the Visual Basic copy, compiled into 010 (DynaTest):
+' which Mono does not implement. This is the Visual Basic copy, compiled into DynaTest:
 ' a type compiled in the project wins over the framework's type of the same name. It holds only
-' the members 010 calls and hands every call on to SQLite through Mono.Data.Sqlite;
-' "Data Source=X.mdb" opens X.mdb as a SQLite file. JetSql rewrites the Jet-only SQL that 010
+' the members DynaTest calls and hands every call on to SQLite through Mono.Data.Sqlite;
+' "Data Source=X.mdb" opens X.mdb as a SQLite file. JetSql rewrites the Jet-only SQL that DynaTest
 ' issues; [brackets], LONGTEXT, TINYINT, ALTER TABLE ... ADD without COLUMN and parenthesised
 ' LEFT JOINs are SQLite syntax as they stand. Values are bound as the parameter's OleDbType
 ' asks, and integers come back as Jet's 32-bit Integer.
@@ -326,7 +326,7 @@ Namespace Global.System.Data.OleDb
     End Class
 
     ''' <summary>
-    ''' The Jet SQL that 010 issues, in SQLite's dialect.
+    ''' The Jet SQL that DynaTest issues, in SQLite's dialect.
     ''' </summary>
     Friend NotInheritable Class JetSql
         Public Shared Function ToSqlite(ByVal sSql As String) As String

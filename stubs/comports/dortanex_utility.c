@@ -1,7 +1,7 @@
 /*
  * Stand-in for the native COM-port utility DLL that DynaTest's NativeMethods calls
  * (dortanex_utility_get_comport, dortanex_utility_get_serial_enum); the real DLL is a Windows
- * library that can't be had. Built by 010's project with gcc into libdortanex_utility.so beside
+ * library that can't be had. Built by DynaTest's project with gcc into libdortanex_utility.so beside
  * DynaTest.exe, the name Mono looks for.
  *
  * It lists the serial devices under /dev as COM ports: /dev/ttySi is COM(i+1), the port that

@@ -2,7 +2,7 @@
 // which can't be had here. It makes a socat pty pair, links the program's end at /dev/ttyS(n-1)
 // so that COMn reaches it, enters COMn in the serial device map while it runs (the registry's
 // HARDWARE\DEVICEMAP\SERIALCOMM, where Windows lists the ports present and the program's
-// Tools, Serial Port menu reads them), and speaks the frame protocol of 002's CommDynoBase and 010's
+// Tools, Serial Port menu reads them), and speaks the frame protocol of TorrenixCommBase's CommDynoBase and DynaTest's
 // DynoState on its own end: the 0x11 status frame (29 bytes) on its own clock, and the 0x11
 // control packet (13 bytes) that the program sends back. Speed, power and field follow the
 // control mode and set-point with a plain first-order lag; in auto mode the dyno sweeps the load

@@ -37,7 +37,7 @@ Public Class DataEntryFormTests
     End Function
 
     ''' <summary>
-    ''' My.Settings is Friend to 010; its settings are reached through ApplicationSettingsBase.
+    ''' My.Settings is Friend to DynaTest; its settings are reached through ApplicationSettingsBase.
     ''' </summary>
     Friend Shared Function Settings() As ApplicationSettingsBase
         Return GetType(DynaTestMain).Assembly.GetType("DynaTest.My.MySettings").GetProperty("Default").GetValue(Nothing)

@@ -5,10 +5,10 @@ Imports Mono.Data.Sqlite
 Imports Xunit
 
 ''' <summary>
-''' 010's data layer on a database made from the shipped schema (010_DynaTest/src/SigmaDynaTestBlank.sql).
-''' The test project needs a ProjectReference to 010_DynaTest/src/DynaTest.vbproj and References to
+''' DynaTest's data layer on a database made from the shipped schema (DynaTest/SigmaDynaTestBlank.sql).
+''' The test project needs a ProjectReference to DynaTest/DynaTest.vbproj and References to
 ''' System.Data.DataSetExtensions and Mono.Data.Sqlite. System.Data.OleDb names are ambiguous here
-''' (010 carries its own copy), so the set-up talks to SQLite directly.
+''' (DynaTest carries its own copy), so the set-up talks to SQLite directly.
 ''' </summary>
 Public Class DataLayerTests
     ''' <summary>
@@ -19,10 +19,10 @@ Public Class DataLayerTests
 
     Friend Shared Function NewDatabase() As String
         Dim sDir As String = AppContext.BaseDirectory
-        Do Until IO.File.Exists(IO.Path.Combine(sDir, "010_DynaTest", "src", "SigmaDynaTestBlank.sql"))
+        Do Until IO.File.Exists(IO.Path.Combine(sDir, "DynaTest", "SigmaDynaTestBlank.sql"))
             sDir = IO.Path.GetDirectoryName(sDir.TrimEnd(IO.Path.DirectorySeparatorChar))
         Loop
-        Return NewDatabase(IO.File.ReadAllText(IO.Path.Combine(sDir, "010_DynaTest", "src", "SigmaDynaTestBlank.sql")))
+        Return NewDatabase(IO.File.ReadAllText(IO.Path.Combine(sDir, "DynaTest", "SigmaDynaTestBlank.sql")))
     End Function
 
     Private Shared Function NewDatabase(ByVal sSql As String) As String

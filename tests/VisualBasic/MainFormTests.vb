@@ -6,7 +6,7 @@ Imports DynaTest.DataAccess
 Imports Xunit
 
 ''' <summary>
-''' 010's start on a new machine (010's project copies SigmaDynaTestBlank.mdb beside the tests).
+''' DynaTest's start on a new machine (DynaTest's project copies SigmaDynaTestBlank.mdb beside the tests).
 ''' The form is built but not shown, so the trial message of its Load does not come up.
 ''' </summary>
 <Collection("WinForms")>
