@@ -10,7 +10,7 @@ Imports DynaTest.DataAccess
 Imports Xunit
 
 ''' <summary>
-''' The main form's data entry and display (DynaTestMain.16.vb). The form is built on a new database
+''' The main form's data entry and display (DynaTestMain.DataEntry.vb). The form is built on a new database
 ''' holding one saved test, shown on start, but not shown; its controls are Friend, so they are
 ''' reached by name. The saved test is a PTO one, as only a PTO test has an engine to PTO ratio.
 ''' </summary>
