@@ -1057,12 +1057,12 @@ namespace CalleVik.ViewModels
                     // If derived, then derived units, in metric become outer dial display and standard become inner dial
                     if ((double)ratio != 0)
                     {
-                        value = (double?)outerValue / (double?)ratio;
+                        value = outerValue / ratio;
                     }
                 }
                 else
                 {
-                    value = (double?)outerValue * (double?)ratio;
+                    value = outerValue * ratio;
                 }
             }
 

@@ -109,12 +109,11 @@ namespace CalleVik.ViewModels
                 // Int32? converts implicitly to Single?, and a null reading stays null through the
                 // multiplication.
                 Single? v = ptoSpeedRpm;
-                Single sc2 = sc;
                 // The product is computed in single precision, and the cast to Int32? truncates
                 // toward zero instead of rounding. For example, 1999 rpm with a factor of 0.5
                 // gives 999.5, which is shown as 999. Whole rpm values above 16,777,216 cannot all
                 // be held exactly in a Single. A null reading stays null.
-                return v == null ? null : (Int32?)(v * sc2);
+                return v == null ? null : (Int32?)(v * sc);
             }
             set
             {
@@ -183,10 +182,9 @@ namespace CalleVik.ViewModels
                 float sc = Unit.ConvertSpeed;
 
                 Single? v = ratedSpeedRpm;
-                Single sc2 = sc;
                 // The same single-precision truncation applies as for PTOSpeedInDisplayUnits, so
                 // the fraction of the converted rated speed is dropped.
-                return v == null ? null : (Int32?)(v * sc2);
+                return v == null ? null : (Int32?)(v * sc);
             }
             set
             {
@@ -242,9 +240,8 @@ namespace CalleVik.ViewModels
                 float sc = Unit.ConvertSpeed;
 
                 Single? v = ratedSpeedRpm;
-                Single sc2 = sc;
                 // The same truncation toward zero applies to the PTO rated speed.
-                return v == null ? null : (Int32?)(v * sc2);
+                return v == null ? null : (Int32?)(v * sc);
             }
             set
             {
