@@ -15,9 +15,8 @@ namespace CalleVik.DomainCollections
         public CustomerCollection(ICustomerRepository customerRepository)
         {
             _customerRepository = customerRepository;
-            // A repository reload marks this list as not loaded and calls Load, so the list is
-            // refilled from the reloaded repository.
-            customerRepository.RepositoryReloaded += (sender, e) => { _isLoaded = false; Load(); };
+            // Forcing the reload refills the list from the reloaded repository.
+            customerRepository.RepositoryReloaded += (sender, e) => Load(true);
         }
 
         public void Load(bool forceReload = false)
