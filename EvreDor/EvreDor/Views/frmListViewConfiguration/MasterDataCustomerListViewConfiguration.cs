@@ -184,10 +184,6 @@ namespace DynaTest.Views.frmListViewConfiguration
             // Both counters start at -1, which no Count can equal, so the first call always raises
             // the event. After that, the event fires only when the total or the visible count
             // really changes, not on every edit of an item.
-            if (_view == null)
-            {
-                return;
-            }
             if (_lastDataSourceItemCount != this.DataSourceItemCount ||
                 _lastDataSourceVisibleItemCount != this.DataSourceVisibleItemCount)
             {
@@ -211,8 +207,9 @@ namespace DynaTest.Views.frmListViewConfiguration
         /// </summary>
         public override int DataSourceVisibleItemCount
         {
-            // This reads _view, which exists only once DataSource has been read.
-            get { return _view.Count; }
+            // This reads _view, which exists only once DataSource has been read. Until then no
+            // filter exists, so every item counts as visible.
+            get { return _view == null ? this.DataSourceItemCount : _view.Count; }
         }
 
         /// <summary>

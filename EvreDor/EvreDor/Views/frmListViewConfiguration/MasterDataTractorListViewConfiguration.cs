@@ -257,8 +257,9 @@ namespace DynaTest.Views.frmListViewConfiguration
         /// </summary>
         public override int DataSourceVisibleItemCount
         {
-            // This reads the view through DataSource, which creates it when needed.
-            get { return this.DataSource.Count; }
+            // This reads _view, which exists only once DataSource has been read. Until then no
+            // filter exists, so every item counts as visible.
+            get { return _view == null ? this.DataSourceItemCount : _view.Count; }
         }
 
         /// <summary>
