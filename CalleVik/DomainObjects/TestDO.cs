@@ -104,18 +104,7 @@ namespace CalleVik.DomainObjects
                     OnPropertyChanged("GearBoxModeString");
                     OnPropertyChanged("GearBoxMode");
                     OnPropertyChanged("PTORatedSpeedRpm");
-                    OnPropertyChanged("EngineHighIdlePowerkW");
-                    OnPropertyChanged("EngineHighIdleRpm");
-                    OnPropertyChanged("EnginePTOSpeedPowerkW");
-                    OnPropertyChanged("EnginePTOSpeedPowerRpm");
-                    OnPropertyChanged("EngineRatedPowerkW");
-                    OnPropertyChanged("EngineRatedPowerRpm");
-                    OnPropertyChanged("EngineRatedTorqueNm");
-                    OnPropertyChanged("EngineRatedTorqueRpm");
-                    OnPropertyChanged("EngineMaxPowerkW");
-                    OnPropertyChanged("EngineMaxPowerRpm");
-                    OnPropertyChanged("EngineMaxTorqueNm");
-                    OnPropertyChanged("EngineMaxTorqueRpm");
+                    OnEngineFiguresChanged();
                 }
             }
         }
@@ -140,20 +129,7 @@ namespace CalleVik.DomainObjects
                     HasChanges = true;
                     _propertiesChanged.Add("EngineRatedSpeedRpm");
                     OnPropertyChanged("EngineRatedSpeedRpm");
-                    // Every Engine* property that uses a speed-dependent ratio must be raised
-                    // here, or bound views keep showing old engine figures.
-                    OnPropertyChanged("EngineHighIdlePowerkW");
-                    OnPropertyChanged("EngineHighIdleRpm");
-                    OnPropertyChanged("EnginePTOSpeedPowerkW");
-                    OnPropertyChanged("EnginePTOSpeedPowerRpm");
-                    OnPropertyChanged("EngineRatedPowerkW");
-                    OnPropertyChanged("EngineRatedPowerRpm");
-                    OnPropertyChanged("EngineRatedTorqueNm");
-                    OnPropertyChanged("EngineRatedTorqueRpm");
-                    OnPropertyChanged("EngineMaxPowerkW");
-                    OnPropertyChanged("EngineMaxPowerRpm");
-                    OnPropertyChanged("EngineMaxTorqueNm");
-                    OnPropertyChanged("EngineMaxTorqueRpm");
+                    OnEngineFiguresChanged();
                 }
             }
         }
@@ -181,18 +157,7 @@ namespace CalleVik.DomainObjects
                     HasChanges = true;
                     _propertiesChanged.Add("PTORatedSpeedRpm");
                     OnPropertyChanged("PTORatedSpeedRpm");
-                    OnPropertyChanged("EngineHighIdlePowerkW");
-                    OnPropertyChanged("EngineHighIdleRpm");
-                    OnPropertyChanged("EnginePTOSpeedPowerkW");
-                    OnPropertyChanged("EnginePTOSpeedPowerRpm");
-                    OnPropertyChanged("EngineRatedPowerkW");
-                    OnPropertyChanged("EngineRatedPowerRpm");
-                    OnPropertyChanged("EngineRatedTorqueNm");
-                    OnPropertyChanged("EngineRatedTorqueRpm");
-                    OnPropertyChanged("EngineMaxPowerkW");
-                    OnPropertyChanged("EngineMaxPowerRpm");
-                    OnPropertyChanged("EngineMaxTorqueNm");
-                    OnPropertyChanged("EngineMaxTorqueRpm");
+                    OnEngineFiguresChanged();
                 }
             }
         }
@@ -849,6 +814,26 @@ namespace CalleVik.DomainObjects
             {
                 OnPropertyChanged(e);
             }
+        }
+
+        /// <summary>
+        /// Every Engine* property that uses a speed-dependent ratio must be raised when the engine or
+        /// PTO rated speed or the mode changes, or bound views keep showing old engine figures.
+        /// </summary>
+        private void OnEngineFiguresChanged()
+        {
+            OnPropertyChanged("EngineHighIdlePowerkW");
+            OnPropertyChanged("EngineHighIdleRpm");
+            OnPropertyChanged("EnginePTOSpeedPowerkW");
+            OnPropertyChanged("EnginePTOSpeedPowerRpm");
+            OnPropertyChanged("EngineRatedPowerkW");
+            OnPropertyChanged("EngineRatedPowerRpm");
+            OnPropertyChanged("EngineRatedTorqueNm");
+            OnPropertyChanged("EngineRatedTorqueRpm");
+            OnPropertyChanged("EngineMaxPowerkW");
+            OnPropertyChanged("EngineMaxPowerRpm");
+            OnPropertyChanged("EngineMaxTorqueNm");
+            OnPropertyChanged("EngineMaxTorqueRpm");
         }
 
         /// <summary>
