@@ -68,7 +68,9 @@ Public Class torrenixRegistry
         Dim success As Boolean = False
 
         Try
-            Registry.LocalMachine.OpenSubKey(RegistryLocation & subKeyName, True).DeleteValue(valueName)
+            Using key As RegistryKey = Registry.LocalMachine.OpenSubKey(RegistryLocation & subKeyName, True)
+                key.DeleteValue(valueName)
+            End Using
             success = True
         Catch ex As Exception
             Console.WriteLine(ex.Message)
@@ -83,7 +85,9 @@ Public Class torrenixRegistry
         Try
             ' DeleteSubKey throws if the subkey has children, so this returns False for any
             ' non-empty subkey.
-            Registry.LocalMachine.OpenSubKey(RegistryLocation & parentSubKeyName, True).DeleteSubKey(subKeyName)
+            Using key As RegistryKey = Registry.LocalMachine.OpenSubKey(RegistryLocation & parentSubKeyName, True)
+                key.DeleteSubKey(subKeyName)
+            End Using
             success = True
         Catch ex As Exception
             Console.WriteLine(ex.Message)
@@ -131,6 +135,8 @@ Public Class torrenixRegistry
 
                 regKey = regKey.OpenSubKey(m_subKeyName)
 
+                Using regKey
+
                 Dim valueNames() As String = regKey.GetValueNames()
 
                 If Not IsNothing(valueNames) AndAlso Not valueNames.Length = 0 Then
@@ -150,6 +156,7 @@ Public Class torrenixRegistry
                     ' an empty array.
                     Return Nothing
                 End If
+                End Using
 
             Catch ex As Exception
                 Return Nothing
@@ -170,7 +177,9 @@ Public Class torrenixRegistry
         Else
             regKey = Registry.LocalMachine.CreateSubKey(m_subKeyName)
         End If
-        regKey.SetValue(m_valueName, msVal)
+        Using regKey
+            regKey.SetValue(m_valueName, msVal)
+        End Using
 
     End Sub
 
@@ -191,7 +200,9 @@ Public Class torrenixRegistry
 
             regKey = regKey.OpenSubKey(subKeyName)
 
-            Return regKey.GetValue(valueName)
+            Using regKey
+                Return regKey.GetValue(valueName)
+            End Using
         Catch
             ' Any failure returns "", including a missing key, because OpenSubKey then returns
             ' Nothing and GetValue throws. A missing value in an existing key returns Nothing
