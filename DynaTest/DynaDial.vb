@@ -386,8 +386,8 @@ Friend Class DynaDial
 
 		' Redraw the dial if the value is outside the 
 		' predefined variance.
-		If m_value + m_valueVariance < value OrElse _
-		m_value - m_valueVariance > value Then
+		If m_value + m_valueVariance < fConvertedValue OrElse _
+		m_value - m_valueVariance > fConvertedValue Then
 			' Return if the value is not valid.
 
 			If value < 0 Then
