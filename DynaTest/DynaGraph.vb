@@ -443,7 +443,7 @@ Public Class DynaGraph
             If Not m_timeMode Then
                 FindReadingByPixel.Reading = FindClosestBySpeed(minValue, maxValue, locRatio)
             Else
-                Dim xValue As Single = CSng(maxValue * locRatio)
+                Dim xValue As Single = CSng((((maxValue - minValue) * locRatio) + minValue) * 60)
                 If m_lastRawDataIndex = -1 Then
                     FindReadingByPixel.Reading = FindClosestByTime(True, 0, location, xValue)
                 Else
@@ -456,7 +456,7 @@ Public Class DynaGraph
                         FindReadingByPixel.Reading = FindClosestByTime(False, m_lastRawDataIndex, location, xValue)
                     End If
                 End If
-                m_crossCursorValue = xValue
+                m_crossCursorValue = xValue / 60
             End If
             FindReadingByPixel.OverGraph = True
         Else
@@ -1075,13 +1075,13 @@ Public Class DynaGraph
         GraphPowerTorqueScale = GraphPowerTorqueMinScale
     End Sub
     ''' <summary>
-    ''' When either maximum is exceeded, both stored maxima are replaced by this point's values.
+    ''' When either maximum is exceeded, each stored maximum keeps the larger of its value and this point's.
     ''' </summary>
     Private Function RescalePowerTorque(ByVal maxPowerkW As Single, ByVal maxTorqueNm As Single) As Boolean
         RescalePowerTorque = False
         If m_maxPowerKw < maxPowerkW OrElse m_maxTorqueNm < maxTorqueNm Then
-            m_maxPowerKw = maxPowerkW
-            m_maxTorqueNm = maxTorqueNm
+            m_maxPowerKw = Math.Max(m_maxPowerKw, maxPowerkW)
+            m_maxTorqueNm = Math.Max(m_maxTorqueNm, maxTorqueNm)
             RescalePowerTorque = RescalePowerTorque()
         End If
     End Function
