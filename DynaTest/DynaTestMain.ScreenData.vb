@@ -312,6 +312,8 @@ Partial Public Class DynaTestMain
                                     ' With no refresh wanted, only the test id is recorded, so the
                                     ' caller can reload it later.
                                     If Not bNoAutoRefresh Then RefreshTest(mclsTestInfoMain.TestNo.ToString) Else miTestID = mclsTestInfoMain.TestNo
+                                Else
+                                    bResult = True
                                 End If
 
                             ' OK from the invalid-data prompt and No from the save prompt both
@@ -336,12 +338,13 @@ Partial Public Class DynaTestMain
                                     End Try
                                 End If
 
-                            ' This is the only path that makes CheckSave return False.
+                            ' This is the only user choice that makes CheckSave return False.
                             Case MsgBoxResult.Cancel
                                 bResult = True
                         End Select
                     End If
                 Catch Excep As Exception
+                    bResult = True
                     Excep.Source = "DynaTestMain:CheckSave:"
                     gclsLog.LogMessage(Excep.Message, False, True)
                     gclsLog.LogException(Excep, Excep.Source, True, True)
@@ -353,7 +356,7 @@ Partial Public Class DynaTestMain
         End If
 
         ' Callers get True when it is fine to go on (saved, discarded, or nothing to save), and
-        ' False only when the user picked Cancel.
+        ' False when the user picked Cancel or the save or discard failed.
         Return Not bResult
 
     End Function
@@ -626,6 +629,7 @@ Partial Public Class DynaTestMain
         OleDatabase.GetFormValue(uRatedSpeed, ptxtRated.Text)
 
         bIsRatedSpeed = Not uRatedSpeed.IsNull
+        RatedPowerProcess = uOriginalValue
 
         Try
             ' check for a change in the rated speed, if not there, then just exit
@@ -687,7 +691,7 @@ Partial Public Class DynaTestMain
                 txtRatedTorqueRPM.Text = OleDatabase.PutFormValue(mclsTestInfoMain.TestDetail.uRatedTorqueRPM)
                 ' The torque reserve text is only shown once the dyno holds data.
                 txtTorqueReserveTrans.Text = IIf(mclsDynoState.Data, mclsTestInfoMain.TestDetail.sTorqueReserve, Nothing)
-                txtTorqueReserve.Text = mclsTestInfoMain.TestDetail.uTorqueReserve.fValue.ToString()
+                txtTorqueReserve.Text = OleDatabase.PutFormValue(mclsTestInfoMain.TestDetail.uTorqueReserve)
                 txtFuelConsumption.Text = mclsTestInfoMain.FuelConsumption(Unit)
 
                 ' Null database values become Nothing in the view model, not zero.
