@@ -544,6 +544,7 @@ Partial Public Class DynaTestMain
                     Throw New ApplicationException(mresStrings.GetString("eOccurred"), ex)
                 Finally
                     If Not IsNothing(frmList2) Then
+                        frmList2.Dispose()
                         frmList2 = Nothing
                     End If
                 End Try '</Form Disposal>
@@ -554,6 +555,7 @@ Partial Public Class DynaTestMain
             ApplicationErrorDisplay(ex, MsgBoxStyle.Exclamation, ex.Message, mresStrings.GetString("tError"), False)
         Finally
             If Not IsNothing(frmSearch) Then
+                frmSearch.Dispose()
                 frmSearch = Nothing
             End If
         End Try
