@@ -355,11 +355,11 @@ Partial Public Class DynaTestMain
                 uMode.bRunningOK = False
                 uMode.enGearBoxMode = DynoState.GearBoxMode.PTO
                 If DynoWarning OrElse
-                    Not DynoMode.Equals(cdData.uMode) OrElse
+                    Not DynoMode.Equals(uMode) OrElse
                     DynoError OrElse
                     bLastComms Then
                     DynoWarning = False
-                    DynoMode = cdData.uMode
+                    DynoMode = uMode
                     DynoError = False
                     bOverspeedMessage = True
                 End If
@@ -594,6 +594,7 @@ Partial Public Class DynaTestMain
         If mclsDynoState.TestState = DynoState.TestStatus.SpeedProgramInProgress Then
             ' The text is rewritten only when the step changes. The step number is shown 1-based.
             If mclsDynoState.StepCount <> iLastCnt Then
+                iCnt = mclsDynoState.StepCount
                 sText = String.Format(mresStrings.GetString("iSpeedProgramText"), mclsDynoState.StepCount + 1,
                                               mclsDynoState.CurrentStepSetPoint.ToString("N", mnfiZeroDp),
                                               mresStrings.GetString("iSpeedUnit"),
