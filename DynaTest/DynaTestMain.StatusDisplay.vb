@@ -55,7 +55,7 @@ Partial Public Class DynaTestMain
 								If mclsDynoState.UserMode = DynoState.CtrlMode.AUTOMode Then
 									If mclsDynoState.AutoTestTypeSelected = DynoState.AutoTestType.BedInByPower OrElse mclsDynoState.AutoTestTypeSelected = DynoState.AutoTestType.BedInBySpeed Then
 										Dim psSetPoint As String = String.Format(mresStrings.GetString("iDurationFormat"), _
-																								mclsDynoState.CurrentStepDuration.Minute + mclsDynoState.CurrentStepDuration.Hour * mciMenuWidth, _
+																								mclsDynoState.CurrentStepDuration.Minute + mclsDynoState.CurrentStepDuration.Hour * 60, _
 																								mresStrings.GetString("iMinutes"))
 										If mclsDynoState.AutoTestTypeSelected = DynoState.AutoTestType.BedInByPower Then
 											' StepCount is shown one-based: a StepCount of 0
@@ -380,6 +380,7 @@ Partial Public Class DynaTestMain
 		' This is a Static local, so it keeps its value between calls. The overspeed popup is
 		' shown once per continuous overspeed spell and can show again after the warning clears.
 		Static bDisplayed As Boolean = False
+		Static bPTODisplayed As Boolean = False
 
 		'----- Update all messages
 		Dim psError As String = String.Empty
@@ -400,9 +401,14 @@ Partial Public Class DynaTestMain
 
 		If ManufacturerMode Then
 			' In manufacturer mode, any nonzero gearbox mode other than ENGINE raises the PTO
-			' popup.
+			' popup, once per spell as the overspeed popup.
 			If CByte(uDynoData.uMode.enGearBoxMode) > 0 AndAlso uDynoData.uMode.enGearBoxMode <> DynoState.GearBoxMode.ENGINE Then '' GO THRU PTO CASES)
-				DisplayMessage(PopupType.PTOMode, True)
+				If Not bPTODisplayed Then
+					bPTODisplayed = True
+					DisplayMessage(PopupType.PTOMode, True)
+				End If
+			Else
+				bPTODisplayed = False
 			End If
 		End If
 
@@ -527,6 +533,7 @@ Partial Public Class DynaTestMain
 
 					mfrmPTOModeWarning.Location = New Point(CInt(Me.Location.X + Me.Width / 2 - mfrmCommsError.Width / 2), _
 																									 CInt(Me.Location.Y + mfrmCommsError.Height / 2))
+					mfrmPTOModeWarning.Show()
 					mfrmPTOModeWarning.Dismissable = True
 				End If
 
