@@ -403,6 +403,7 @@ Partial Public Class DynaTestMain
                         panStateEx.Visible = True
                         StatusProgressBarPadding.Visible = False
                         StatusProgressBar.Visible = False
+                        RemoveHandler mclsTestInfoMain.ImportProgress, AddressOf ImportProgressChanged
                         AccessControls()
                         Me.Cursor = Cursors.Default
                     End Try
@@ -444,7 +445,7 @@ Partial Public Class DynaTestMain
             ValidateChildren()
 
         Catch ex As Exception
-            ApplicationErrorDisplay(ex, MsgBoxStyle.Exclamation, "eOccurred", "tWarn", False)
+            ApplicationErrorDisplay(ex, MsgBoxStyle.Exclamation, mresStrings.GetString("eOccurred"), mresStrings.GetString("tWarn"), False)
         End Try
 
     End Sub
@@ -492,6 +493,7 @@ Partial Public Class DynaTestMain
             SetAutoLabel()
 
         End If
+        dialog.Dispose()
 
     End Sub
 
