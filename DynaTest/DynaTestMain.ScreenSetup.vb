@@ -323,8 +323,6 @@ Partial Public Class DynaTestMain
 
                 ' Setup ends showing the most recent test.
                 _viewModel.NavigateToLastTestCommand.Execute(Me, New ExecuteCommandEventArgs())
-
-                Me.ResumeLayout()
             End If
 
             CompareSetup(False)
@@ -340,13 +338,14 @@ Partial Public Class DynaTestMain
             Return False
         Catch esx As SystemException
             ' Exit if SystemException
-            ApplicationErrorDisplay(Nothing, MsgBoxStyle.Critical, mresStrings.GetString(esx.Message), mresStrings.GetString("tError"), True)
+            ApplicationErrorDisplay(Nothing, MsgBoxStyle.Critical, esx.Message, mresStrings.GetString("tError"), True)
             Return False
         Catch ex As Exception
             ex.Source = "DynaTestMain:SetupScreen:"
             ApplicationErrorDisplay(ex, MsgBoxStyle.Exclamation, mresStrings.GetString("eScreenLoad") & ":" & Me.Text, mresStrings.GetString("tError"), True)
             Return True
         Finally
+            Me.ResumeLayout()
             Me.Cursor = Cursors.Default
         End Try
     End Function
