@@ -19,6 +19,8 @@ Imports CommonCsLib
 Partial Public Class DynaTestMain
     Inherits System.Windows.Forms.Form
 
+    Private mtiiScreenToolTip As System.Windows.Forms.ToolTip
+
     ''' <summary>
     ''' This builds the dial and graph renderers, their chart viewers and event handlers, the menus
     ''' and pop-ups, the field error markers and printing. The viewers are filled with the
@@ -250,7 +252,11 @@ Partial Public Class DynaTestMain
         Dim tiiTI As System.Windows.Forms.ToolTip
         Dim mnbuItem As System.Windows.Forms.ToolStripMenuItem
 
+        If mtiiScreenToolTip IsNot Nothing Then
+            mtiiScreenToolTip.Dispose()
+        End If
         tiiTI = New System.Windows.Forms.ToolTip()
+        mtiiScreenToolTip = tiiTI
 
         ' The loop variable is typed ToolStripMenuItem, so every entry under mnuLanguages must be
         ' one. A separator or other item type would throw InvalidCastException.
