@@ -124,6 +124,7 @@ Partial Public Class DynaTestMain
                             Thread.Sleep(100)
                         End If
                     Next
+                    If CommsOnline Then Exit For
                 Next comm
                 ' The empty exception only routes to the shared handler, so the eOpenComm warning
                 ' shows with the current CommPort.
@@ -519,7 +520,7 @@ Partial Public Class DynaTestMain
         btnSearchCustomerTractor.ToolTipText = mresStrings.GetString(IIf(_viewModel.TestType.IsEngineTestType(), "tFindCustEngine", "tFindCustTractor"))
         btnSearchTractorModel.ToolTipText = mresStrings.GetString(IIf(_viewModel.TestType.IsEngineTestType(), "ttEditEngineModel", "ttEditTractorModel"))
         mnuSearchCustomerTractor.Text = mresStrings.GetString(IIf(_viewModel.TestType.IsEngineTestType(), "tFindCustEngine", "tFindCustTractor")) + "..."
-        mnuSearchTractorModel.Text = mresStrings.GetString(IIf(_viewModel.TestType.IsEngineTestType(), "ttEditEngineModel", "tFindTractor")) + "..."
+        mnuSearchTractorModel.Text = mresStrings.GetString(IIf(_viewModel.TestType.IsEngineTestType(), "tFindEngine", "tFindTractor")) + "..."
     End Sub
 
     Private Sub SetupColourMenus()
