@@ -469,10 +469,10 @@ Partial Public Class DynaTestMain
             AddCompareRow(lvwCompareRow, iLineCount, Me.lvwCompare.BackColor, mresStrings.GetString("iPostCode"), pclsMain.TestDetail.uCustomer.sPostCode, pclsCompare.TestDetail.uCustomer.sPostCode)
         End If
         If Len(pclsMain.TestDetail.uCustomer.sContactTelNo) > 0 OrElse Len(pclsCompare.TestDetail.uCustomer.sContactTelNo) > 0 Then
-            AddCompareRow(lvwCompareRow, iLineCount, Me.lvwCompare.BackColor, mresStrings.GetString("iContactMobNo"), pclsMain.TestDetail.uCustomer.sContactTelNo, pclsCompare.TestDetail.uCustomer.sContactTelNo)
+            AddCompareRow(lvwCompareRow, iLineCount, Me.lvwCompare.BackColor, mresStrings.GetString("iContactTelNo"), pclsMain.TestDetail.uCustomer.sContactTelNo, pclsCompare.TestDetail.uCustomer.sContactTelNo)
         End If
         If Len(pclsMain.TestDetail.uCustomer.sContactMobNo) > 0 OrElse Len(pclsCompare.TestDetail.uCustomer.sContactMobNo) > 0 Then
-            AddCompareRow(lvwCompareRow, iLineCount, Me.lvwCompare.BackColor, mresStrings.GetString("iContactTelNo"), pclsMain.TestDetail.uCustomer.sContactMobNo, pclsCompare.TestDetail.uCustomer.sContactMobNo)
+            AddCompareRow(lvwCompareRow, iLineCount, Me.lvwCompare.BackColor, mresStrings.GetString("iContactMobNo"), pclsMain.TestDetail.uCustomer.sContactMobNo, pclsCompare.TestDetail.uCustomer.sContactMobNo)
         End If
         If Len(pclsMain.TestDetail.uCustomer.sContactFaxNo) > 0 OrElse Len(pclsCompare.TestDetail.uCustomer.sContactFaxNo) > 0 Then
             AddCompareRow(lvwCompareRow, iLineCount, Me.lvwCompare.BackColor, mresStrings.GetString("iContactFaxNo"), pclsMain.TestDetail.uCustomer.sContactFaxNo, pclsCompare.TestDetail.uCustomer.sContactFaxNo)

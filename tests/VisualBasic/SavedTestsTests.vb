@@ -97,6 +97,7 @@ Public Class SavedTestsTests
     <Fact>
     Public Sub CompareShowsBothCurvesAndTheCompareList()
         Using frmMain As DynaTestMain = NewMainForm()
+            DataLayerTests.Execute(DataEntryFormTests.Settings()("DatabaseLocation"), "update aTest set ContactTelNo = '01234 567890' where TestID = " & miFirst)
             Answering(Sub() DataEntryFormTests.Member(frmMain, "btnCompareTest").PerformClick(), AddressOf PickFirstTest)
             Dim graph As Object = Field(frmMain, "_viewModel").GraphViewModel
             Assert.Equal(3, graph.PowerInDisplayUnits.Length)
@@ -104,6 +105,9 @@ Public Class SavedTestsTests
             Dim lvwCompare As ListView = DataEntryFormTests.Member(frmMain, "lvwCompare")
             Assert.Equal(CStr(miSecond), lvwCompare.Columns(1).Text)
             Assert.Contains(lvwCompare.Items.Cast(Of ListViewItem), Function(itm) itm.SubItems(2).Text.StartsWith("06/05/2024"))
+            ' The compared test's customer telephone number sits under the telephone label.
+            Dim resDyno As New Resources.ResourceManager("DynaTest.Dyno", GetType(DynaTestMain).Assembly)
+            Assert.Equal(resDyno.GetString("iContactTelNo"), lvwCompare.Items.Cast(Of ListViewItem).Single(Function(itm) itm.SubItems(2).Text = "01234 567890").Text)
         End Using
     End Sub
 
