@@ -333,6 +333,7 @@ Public Class DynoState
                     If warmUpPeriod = WarmUpPeriod.Off Then
                         ' do not run the warmup function and start the test here
                         mclsDynoInfo.ChangeTestState(True, DynoState.TestStatus.TestStartAuto)
+                        success = True
                     Else
                         ' Convert the warm up period to milliseconds
                         SetAutomaticWarmUpPeriod(warmUpPeriod)
@@ -377,6 +378,7 @@ Public Class DynoState
             RealMode = CtrlMode.SPEED
             mclsDynoInfo.SetPoint = LastDynoData.fSpeed
             ClearTestCounters()
+            mclsDynoAsync.TestType = AutoTestType.None
             If speedprogram IsNot Nothing Then
                 m_cookedSpeedProgramDetails = speedprogram
             Else
@@ -632,9 +634,11 @@ Public Class DynoState
             ' Ignore events that do not change the state of the print Command
             If mclsDynoInfo.Print <> Value Then
 
-                ' Only a real change starts the print timer, so repeated sets of the same
-                ' value leave it alone.
-                mtmrPrintDyno.Start()
+                ' Only a real change to True starts the print timer, so repeated sets of the
+                ' same value and the reset to False leave it alone.
+                If Value Then
+                    mtmrPrintDyno.Start()
+                End If
                 mclsDynoInfo.Print = Value
             End If
         End Set
@@ -1989,7 +1993,7 @@ Public Class DynoState
                         ' StepSecsfromStart returns the Environment tick difference from this
                         ' point, in milliseconds.
                         clsDynoInfo.StepStartEnvTick = Environment.TickCount
-                        If Not SetAndWait((TestType = AutoTestType.BedInByPower),
+                        If Not SetAndWait(False,
                                            CookedSpeedProgramDetails.SpeedProgram(i).Duration, setPoint, stableRange, unStableRange, activeSteps) Then
                             ' Exit on Abort.
                             success = False
