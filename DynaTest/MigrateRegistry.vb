@@ -94,7 +94,7 @@ Public Class MigrateRegistry
                     .DatabaseLocation = objDataLoc.Value()
                     .LogFileName = objLogName.Value()
                     Dim upspeed As Integer = .FormUpdateSpeed
-                    Integer.TryParse(objUpdateSpeed.Value(), upspeed)
+                    If Integer.TryParse(objUpdateSpeed.Value(), upspeed) Then .UpdateSpeed = upspeed
 
                     ' A failed TryParse writes 0 into AutoWarmUp through the ByRef property, so
                     ' the default of 1 must follow it.
