@@ -605,7 +605,7 @@ Public Class OleDatabase
         End If
     End Sub
     Protected Friend Sub AddParameter(ByRef pdbCom As OleDbCommand, ByVal iParamNo As Integer, ByVal dParam As Date)
-        If IsDate(dParam) Then
+        If dParam <> Date.MinValue Then
             pdbCom.Parameters.Item(iParamNo).Value = dParam
         Else
             pdbCom.Parameters.Item(iParamNo).Value = DBNull.Value

@@ -137,6 +137,10 @@ Public Class DataLayerTests
         Assert.Equal({2000.0F, 1500.0F, 1000.0F}, clsRead.TestDataUnique.Select(Function(p) p.fSpeed))
         Assert.Equal(40.0F, clsRead.MaximumPower.Value)
         Assert.Equal(0L, Execute(sDb, "select count(*) from tTestData"))
+
+        ' A test with no start date stores none, not year one.
+        Dim iUndated As Integer = SaveTest(sDb, "Fendt", Nothing)
+        Assert.Equal(DBNull.Value, Execute(sDb, "select StartDate from aTest where TestID = " & iUndated))
     End Sub
 
     <Fact>
