@@ -265,8 +265,7 @@ Public Class TestReport
                             ppea.HasMorePages = True
                         End If
                     Catch ex As Exception
-                        mclsLog.LogException(ex, "PrintCustomer", True, False)
-                        muReportSections.bCustomer = TriState.UseDefault
+                        mclsLog.LogException(ex, "PrintCompareTest", True, False)
                     End Try
                 End If
             End If
@@ -382,7 +381,8 @@ Public Class TestReport
                 ' The speed list comes from the program XML saved with the test, and only when the
                 ' report asks for program steps and the XML names clsSpeedProgram. An empty list
                 ' is passed otherwise. XmlSerializer throws on malformed XML. Here that reaches
-                ' the outer Catch, which logs it and leaves the rest of this page unprinted.
+                ' the outer Catch, which logs it, leaves the rest of this page unprinted and ends
+                ' the job.
                 If muReportSections.iProgramStep <> DynaTestMain.ReportStyle.ProgramStepsUsed.None _
                 AndAlso muTestDetail.sProgramXml IsNot Nothing AndAlso muTestDetail.sProgramXml.Contains("clsSpeedProgram") Then
                     'create SpeedProgram-object from sProgramXml
@@ -405,7 +405,7 @@ Public Class TestReport
 
                         If ResizeArea(pntlStart, rectlSection, fSectionHeight) Then
                             ' All rows are placed, so the table is done. The index goes back to 0
-                            ' for the next print job, because ResetPrintStart does not clear it.
+                            ' for the next print job.
                             If iStartTableRow >= displayData.Count Then
                                 muReportSections.bTable = TriState.False
                                 _dataTableCurrentIndex = 0
@@ -456,6 +456,8 @@ Public Class TestReport
             End If
         Catch ex As Exception
             mclsLog.LogException(ex, "PrintError", True, False)
+            ppea.HasMorePages = False
+            ResetPrintStart()
         Finally
             If Not IsNothing(fntNormalFont) Then fntNormalFont.Dispose()
             If Not IsNothing(fntHeadingFont) Then fntHeadingFont.Dispose()
@@ -829,13 +831,13 @@ Public Class TestReport
     End Structure
     ''' <summary>
     ''' Used at construction and after the last page: all section flags are restored from
-    ''' muReportSecOrig and the job restarts at page 1. _dataTableCurrentIndex is cleared only when
-    ''' a table finishes.
+    ''' muReportSecOrig and the job restarts at page 1, with the table from its first row.
     ''' </summary>
     Private Sub ResetPrintStart()
         muReportSections = muReportSecOrig
         miPageNo = 1
         miTabRowNo = 0
+        _dataTableCurrentIndex = 0
     End Sub
     ''' <summary>
     ''' Moves the section start down by fHeight plus one unit and shrinks the area by the same
@@ -962,17 +964,23 @@ Public Class TestReport
                 imgReportHeader.Dispose()
                 grfstf.Alignment = StringAlignment.Near
                 grfstf.LineAlignment = StringAlignment.Center
-                grfx.DrawString(resStrings.GetString("iReportHeader"), New Font(FontFamily.GenericSansSerif, mcfFontSizeHeading, FontStyle.Bold), Brushes.Black, rectf, grfstf)
+                Using fntHeader As New Font(FontFamily.GenericSansSerif, mcfFontSizeHeading, FontStyle.Bold)
+                    grfx.DrawString(resStrings.GetString("iReportHeader"), fntHeader, Brushes.Black, rectf, grfstf)
+                End Using
             Else
                 PrintReportImageDefault(grfx, rectf, resStrings, grfstf)
             End If
         Catch ex As Exception
             PrintReportImageDefault(grfx, rectf, resStrings, grfstf)
+        Finally
+            grfstf.Dispose()
         End Try
     End Sub
     Private Sub PrintReportImageDefault(grfx As System.Drawing.Graphics, rectf As System.Drawing.RectangleF, resStrings As System.Resources.ResourceManager, strfmt As StringFormat)
         strfmt.Alignment = StringAlignment.Center
-        grfx.DrawString(resStrings.GetString("iDefaultReportHeader"), New Font(FontFamily.GenericSansSerif, mcfFontSizeTitle), Brushes.Blue, rectf, strfmt)
+        Using fntTitle As New Font(FontFamily.GenericSansSerif, mcfFontSizeTitle)
+            grfx.DrawString(resStrings.GetString("iDefaultReportHeader"), fntTitle, Brushes.Blue, rectf, strfmt)
+        End Using
     End Sub
     ''' <summary>
     ''' Fits the image inside rectf without changing its aspect ratio. Example: 300 × 100 px at 100
