@@ -56,7 +56,7 @@ Public Class clsBinaryConvert
                 Else
                     iTotal = 1
                 End If
-                If byPacket.Length >= (iOffset + iTotal - 1) Then
+                If byPacket.Length >= (iOffset + iTotal) Then
                     'Get as many bytes as required
                     For i As Integer = 0 To (iTotal - 1)
                         ' Big-endian: the byte at iOffset becomes the high byte, e.g. {&H12, &H34}
@@ -155,7 +155,7 @@ Public Class clsBinaryConvert
         Try
             ' Bits are read downward from iOffset, and the first one read becomes the most
             ' significant. For example, bit 3 = 1 and bit 2 = 0 with iCount 2 give 2.
-            If (Not IsNothing(bitList)) AndAlso (bitList.Length >= (iOffset + iCount - 1)) Then
+            If (Not IsNothing(bitList)) AndAlso (bitList.Length > iOffset) AndAlso (iOffset >= (iCount - 1)) Then
                 'There are sufficient bits
                 For i As Integer = 0 To (iCount - 1)
                     'Shift by one bit
@@ -199,6 +199,7 @@ Public Class clsBinaryConvert
                         Console.Write(Chr(9) & alist(iIndex).ToString)
                     Next
                     Console.WriteLine()
+                    Array.Clear(alist, 0, alist.Length)
                 End If
                 ' The group buffer is reused. A group is printed when the next element arrives,
                 ' and the last group is printed after the loop.
