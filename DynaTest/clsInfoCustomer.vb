@@ -239,7 +239,7 @@ Public Class clsInfoCustomer
 
         Finally
             ' close the database
-            mdsCustomer.EnforceConstraints = True
+            If mdsCustomer IsNot Nothing Then mdsCustomer.EnforceConstraints = True
             OleDBConnect.Close()
 
         End Try
@@ -314,6 +314,8 @@ Public Class clsInfoCustomer
                 If mdbComUpdCustomer.ExecuteNonQuery > 0 Then
                     ' no error so changed is false
                     muCustomerNo = uDBCustomerNo
+                    muCustomer.uCustomerID = uDBCustomerNo
+                    puCustomer = muCustomer
                     Changed = False
                     RecordState = RecordStatus.Existing
                     Save = True
@@ -344,6 +346,7 @@ Public Class clsInfoCustomer
                     If dbTrans.Connection IsNot Nothing Then
                         Throw New Exception("eDBError", exError2)
                     End If
+                    Throw New ApplicationException(csEFailedSaveCustomer, exError)
                 End Try
 
             Finally
@@ -512,6 +515,7 @@ Public Class clsInfoCustomer
                 If dbTrans.Connection IsNot Nothing Then
                     Throw New Exception("eDBError", exError2)
                 End If
+                Throw New ApplicationException(csEFailedDelCustomer, ex)
             End Try
 
         Finally
@@ -587,7 +591,7 @@ Public Class clsInfoCustomer
         Catch e As Exception
             Throw New Exception(csEGetCustomerNo, e)
         Finally
-            oReader.Close()
+            If oReader IsNot Nothing Then oReader.Close()
         End Try
     End Function
 
