@@ -68,7 +68,7 @@ Public Class clsInfoMake : Inherits OleDatabase
             exError.Source = "clsInfoTractorModel:GetTractor:Details:" + exError.Source
             Throw exError
         Finally
-            dsMakeDetail.EnforceConstraints = True
+            If dsMakeDetail IsNot Nothing Then dsMakeDetail.EnforceConstraints = True
             OleDBConnect.Close()
         End Try
 
@@ -91,7 +91,7 @@ Public Class clsInfoMake : Inherits OleDatabase
         dsChanges = pdsManufacturer.GetChanges(DataRowState.Added)
         If Not IsNothing(dsChanges) Then
             For Each rManufacturer In dsChanges.xManufacturer.Rows
-                If Not rManufacturer.IsNull("Make") OrElse Len(rManufacturer("Make")) > 0 Then
+                If Not rManufacturer.IsNull("Make") AndAlso Len(rManufacturer("Make")) > 0 Then
                     sMake = rManufacturer("Make")
 
                     'Do a dupe check.
@@ -128,7 +128,7 @@ Public Class clsInfoMake : Inherits OleDatabase
         'If there are no tests linked to this make, then delete the 'empty' make
 
         'Deal with the blank rows
-        For Each rCurManufacturer In pdsManufacturer.xManufacturer.Rows
+        For Each rCurManufacturer In pdsManufacturer.xManufacturer.Select()
             ' Blank rows are deleted before updates and deletes are collected, so a blanked
             ' existing row goes out as a delete rather than an update, and a blank added row
             ' simply drops out.
@@ -220,7 +220,7 @@ Public Class clsInfoMake : Inherits OleDatabase
             Try
                 ' The transaction is rolled back before the error is rethrown as an
                 ' ApplicationException.
-                dbTrans.Rollback()
+                If Not dbTrans Is Nothing Then dbTrans.Rollback()
                 If DbErrors(exError) Then
                     Throw New ApplicationException(mresStrings.GetString("eDBError") & vbCrLf & _
                                         String.Format(mresStrings.GetString(Me.ErrorMessage), csTableName), exError)
@@ -229,9 +229,11 @@ Public Class clsInfoMake : Inherits OleDatabase
                 End If
             Catch exOleDBError As OleDb.OleDbException
                 If Not (dbTrans.Connection Is Nothing) Then
-                    ' An OleDb error from the rollback is rethrown only while the transaction
-                    ' still has a connection.
+                    ' An OleDb error from the rollback is rethrown while the transaction
+                    ' still has a connection; otherwise the original error is rethrown.
                     Throw New Exception("eDBError", exOleDBError)
+                Else
+                    Throw New Exception("eDBError", exError)
                 End If
             End Try
         Finally
@@ -411,8 +413,8 @@ Public Class clsInfoMake : Inherits OleDatabase
             mdbComSearch.CommandText = String.Format(sSql, " where lcase(Make) like ?")
             mdbComSearch.Parameters.Add(New OleDbParameter("Make", OleDbType.VarWChar, 40, ParameterDirection.Input, True, CType(0, Byte), CType(0, Byte), "Make", DataRowVersion.Original, "%" & LCase(sFilter) & "%"))
         Else
-            ' Formatting with Nothing leaves the placeholder empty, giving an unfiltered query.
-            mdbComSearch.CommandText = String.Format(sSql, Nothing)
+            ' Formatting with an empty string leaves the placeholder empty, giving an unfiltered query.
+            mdbComSearch.CommandText = String.Format(sSql, String.Empty)
         End If
 
     End Sub

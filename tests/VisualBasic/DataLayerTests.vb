@@ -114,6 +114,10 @@ Public Class DataLayerTests
         Dim clsMake As New clsInfoMake(sDb)
         Dim dsMake As New xManufacturer
         clsMake.LoadMake(dsMake)
+        ' A blank row added alongside drops out; the rest is still saved.
+        Dim rBlank As xManufacturer.xManufacturerRow = dsMake.xManufacturer.NewxManufacturerRow()
+        rBlank.Make = ""
+        dsMake.xManufacturer.AddxManufacturerRow(rBlank)
         Dim rMake As xManufacturer.xManufacturerRow = dsMake.xManufacturer.NewxManufacturerRow()
         rMake.Make = "Zetor Crystal"
         dsMake.xManufacturer.AddxManufacturerRow(rMake)
@@ -122,6 +126,7 @@ Public Class DataLayerTests
         Dim dsRead As New xManufacturer
         clsMake.LoadMake(dsRead)
         Assert.Contains("Zetor Crystal", dsRead.bv.Select(Function(r) r.Make))
+        Assert.DoesNotContain("", dsRead.bv.Select(Function(r) r.Make))
     End Sub
 
     <Fact>
