@@ -42,6 +42,10 @@ Public Class clsInfoTest
     ''' Fuel density given to a cleared test.
     ''' </summary>
     Const cfFuelDensityDefault As Single = 0.85
+    ''' <summary>
+    ''' {0} is replaced with a comma-separated TestID list in Delete.
+    ''' </summary>
+    Const csDelTestData As String = "delete from aTestData WHERE (TestID in ({0}))"
 
     Public Event ImportProgress As ImportProgressEventHandler
 
@@ -892,7 +896,7 @@ Public Class clsInfoTest
             mdbComSelTestDataUnique.Parameters.Add(New OleDb.OleDbParameter("TestID", OleDb.OleDbType.Integer, 0, ParameterDirection.Input, False, CType(0, Byte), CType(0, Byte), "TestID", DataRowVersion.Original, Nothing))
 
             ' {0} is replaced with a comma-separated TestID list in Delete.
-            mdbComDelTestData.CommandText = "delete from aTestData WHERE (TestID in ({0}))"
+            mdbComDelTestData.CommandText = csDelTestData
             ' Command is used for diagnostic purposes only
             mdbComAltaTest.CommandText = "ALTER TABLE aTest ADD ProgramXML LONGTEXT;"
             mdbComDelTestDataTmp.CommandText = csClearTestData
@@ -1312,8 +1316,6 @@ Public Class clsInfoTest
     ''' changed.
     ''' </summary>
     Private Function ExportDB(ByVal sFileName As String, ByRef uTester As clsInfoTester.TesterDetails) As Boolean
-        ' create a new file stream and use xml serialization to store it
-        Dim fsQuoteStream As System.IO.FileStream = File.Create(sFileName)
         Dim sAppendComment As String
 
         Dim testEntityDataSet As TestEntityDataSet = TestGetFullDetails()
@@ -1332,6 +1334,8 @@ Public Class clsInfoTest
             dr.Comments += sAppendComment
         End If
 
+        ' create a new file stream and use xml serialization to store it
+        Dim fsQuoteStream As System.IO.FileStream = File.Create(sFileName)
         Try
             ' serialize the test and save to the stream
             Dim s As New XmlSerializer(testEntityDataSet.GetType())
@@ -1351,8 +1355,6 @@ Public Class clsInfoTest
     ''' As ExportDB, for several tests in one file.
     ''' </summary>
     Private Function ExportDBMultiple(ByVal sFileName As String, ByRef uTester As clsInfoTester.TesterDetails, ByRef testids() As Int32) As Boolean
-        ' create a new file stream and use xml serialization to store it
-        Dim fsQuoteStream As System.IO.FileStream = File.Create(sFileName)
         Dim sAppendComment As String
 
         Dim iTest As Integer
@@ -1376,6 +1378,8 @@ Public Class clsInfoTest
         Next
         ' Lets the UI handle pending messages before the serialization runs.
         Application.DoEvents()
+        ' create a new file stream and use xml serialization to store it
+        Dim fsQuoteStream As System.IO.FileStream = File.Create(sFileName)
         Try
             ' serialize the test and save to the stream
             Dim s As New XmlSerializer(testEntityDataSet.GetType())
@@ -1879,7 +1883,7 @@ Public Class clsInfoTest
                 ' failing.
                 Try
                     ' Rollback changes
-                    dbTrans.Rollback()
+                    If Not dbTrans Is Nothing Then dbTrans.Rollback()
 
                     If DbErrors(ex) Then
                         Throw New ApplicationException(mresStrings.GetString(csEFailedSaveTest) & _
@@ -1893,6 +1897,8 @@ Public Class clsInfoTest
 
                     If Not dbTrans.Connection Is Nothing Then
                         Throw New Exception("eDBError", dbSaveException)
+                    Else
+                        Throw New ApplicationException(csEFailedSaveTest, ex)
                     End If
                 End Try
             Finally
@@ -2054,7 +2060,7 @@ Public Class clsInfoTest
                     mdbComDelTestData.Transaction = dbTrans
                     ' Points are deleted first, in the same transaction, so a failed header delete
                     ' leaves them in place.
-                    mdbComDelTestData.CommandText = String.Format(mdbComDelTestData.CommandText, String.Join(",", sDeleted))
+                    mdbComDelTestData.CommandText = String.Format(csDelTestData, String.Join(",", sDeleted))
                     iRecordsAffected = mdbComDelTestData.ExecuteNonQuery()
                 End If
 
@@ -2070,7 +2076,7 @@ Public Class clsInfoTest
             End If
         Catch ex As Exception
             Try
-                dbTrans.Rollback()
+                If Not dbTrans Is Nothing Then dbTrans.Rollback()
 
                 If DbErrors(ex) Then
                     Throw New ApplicationException(mresStrings.GetString(csEFailedDelTest) & _
@@ -2084,6 +2090,8 @@ Public Class clsInfoTest
 
                 If Not dbTrans.Connection Is Nothing Then
                     Throw New Exception("eDBError", dbDeleteException)
+                Else
+                    Throw New ApplicationException(csEFailedDelTest, ex)
                 End If
             End Try
         Finally
@@ -2306,7 +2314,7 @@ Public Class clsInfoTest
     Public Function ClearDataPoints() As Boolean
         Dim blResult As Boolean
 
-        ClearDataPoints(OleDBConnect)
+        blResult = ClearDataPoints(OleDBConnect)
 
         If OleDBConnect.State = ConnectionState.Open Then
             OleDBConnect.Close()
