@@ -183,7 +183,7 @@ Public Class clsInfoTractor
             Throw e
 
         Finally
-            mdsCustomerTractor.EnforceConstraints = True
+            If mdsCustomerTractor IsNot Nothing Then mdsCustomerTractor.EnforceConstraints = True
             Call OleDBConnect.Close()
         End Try
     End Function
@@ -286,7 +286,7 @@ Public Class clsInfoTractor
                     ' inner Catch.
                     Try
                         ' Rollback the data transaction.
-                        Call dbTrans.Rollback()
+                        If dbTrans IsNot Nothing Then Call dbTrans.Rollback()
                         If DbErrors(e) Then
                             Throw New ApplicationException(mresStrings.GetString(csEFailedSaveCustomerTractor) & vbCrLf & mresStrings.GetString("eDBError") & vbCrLf & String.Format(mresStrings.GetString(ErrorMessage), csTableName), e)
                         Else
@@ -294,9 +294,11 @@ Public Class clsInfoTractor
                         End If
                     Catch ed As OleDb.OleDbException
                         ' An OleDbException raised by the rollback itself is rethrown as eDBError
-                        ' only while the transaction still has a connection.
+                        ' while the transaction still has a connection; otherwise the save's error is.
                         If dbTrans.Connection IsNot Nothing Then
                             Throw New Exception("eDBError", ed)
+                        Else
+                            Throw New ApplicationException(csEFailedSaveCustomerTractor, e)
                         End If
 
                     End Try
@@ -491,7 +493,7 @@ Public Class clsInfoTractor
             Throw New Exception(csEGetCustomerTractorNo, e)
 
         Finally
-            dbRead.Close()
+            If dbRead IsNot Nothing Then dbRead.Close()
 
         End Try
 
@@ -731,7 +733,7 @@ Public Class clsInfoTractor
         End If
 
         ' Are they allowed to update.
-        grid.ReadOnly = Not l_Editable
+        grid.ReadOnly = Not l_Editable OrElse mode = OleDatabase.Mode.Maintanence
 
         DataViewGridFormat = 0
 
