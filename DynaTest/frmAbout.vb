@@ -52,7 +52,7 @@ Public Class frmAbout
             ' With ControlBox off and no OK button, the user cannot close a splash, so the caller
             ' must close it.
             btnOk.Visible = False
-            lblStatusInfo.Visible = False
+            lblStatusInfo.Visible = True
         Else
             btnOk.Visible = True
             lblStatusInfo.Visible = False
