@@ -105,12 +105,14 @@ Public Class frmMakeAdmin
         'Revisions: 19/06/06 Multi-Language Code added
 
         Try
-            ' The button's DialogResult is OK, so the dialog closes after this handler even when
+            ' The button's DialogResult is OK, so the dialog closes after this handler unless
             ' the update fails and the error is shown.
             mclsMake.UpdateDataSet(mdsManufacturer)
         Catch Exp As Exception
             'Display error message
             ApplicationErrorDisplay(Exp, MsgBoxStyle.Exclamation, mresStrings.GetString("eDbUpdateFail"), mresStrings.GetString("tError"), False)
+            'Keep the dialog open so the failed update is not reported as OK
+            Me.DialogResult = DialogResult.None
         End Try
     End Sub
 
