@@ -353,7 +353,8 @@ Public Class frmManualPortSetup
 
         If txtCommNo.Text.Length > 0 Then
 
-            Dim iPort As Integer = Integer.Parse(txtCommNo.Text)
+            Dim iPort As Integer
+            If Not Integer.TryParse(txtCommNo.Text, iPort) Then Return
 
             If Not malCommPorts.Contains(iPort) Then
                 malCommPorts.Add(iPort)
@@ -363,7 +364,7 @@ Public Class frmManualPortSetup
                 LoadSelected()
 
                 ' The remainder list only covers 1 to CommPortScanLimit.
-                If iPort < My.Settings.CommPortScanLimit Then
+                If iPort <= My.Settings.CommPortScanLimit Then
                     LoadRemainder()
                 End If
 
@@ -510,7 +511,8 @@ Public Class frmManualPortSetup
 
         If txtCommNo.Text.Length > 0 Then
 
-            Dim iPort As Integer = Integer.Parse(txtCommNo.Text)
+            Dim iPort As Integer
+            If Not Integer.TryParse(txtCommNo.Text, iPort) Then Return
 
             ' MaxLength 4 keeps the text within Integer range before the clamp.
             If iPort > 1024 Then
