@@ -4,6 +4,7 @@ Public Class frmMessage
     Private picbox As New PictureBoxPlus
     Sub New()
         InitializeComponent()
+        btnOK.Enabled = mbDismissable
         ' SetupScreen needs panPicBox, which InitializeComponent creates, so it must run second.
         SetupScreen()
     End Sub
@@ -22,7 +23,9 @@ Public Class frmMessage
     Public Sub SetIcon(ByRef newIcon As Icon)
         Try
             ' A Nothing icon throws here and is logged, and the old image stays.
+            Dim oldImage As Image = picbox.Image
             picbox.Image = newIcon.ToBitmap
+            If oldImage IsNot Nothing Then oldImage.Dispose()
             Me.Refresh()
         Catch ex As Exception
             ex.Source = "frmMessage:IconImage:"
