@@ -237,6 +237,7 @@ Partial Public Class frmSearch
         Dim filters(10) As OleDatabase.Filter
         Dim iFilter As Integer = 0
         Dim dtFrom, dtTo As Date
+        msDisplayCols = Nothing
 
         Try
 
