@@ -262,74 +262,74 @@ Public Class frmSpeedProgram
 
     Dim timeDuration As String = "1:30:00"
     Dim secondsDuration As Integer = 0
-    Select Case sender.ToString
-      Case dtpSpeed1.ToString
+    Select Case True
+      Case sender Is dtpSpeed1
         secondsDuration = (CalcSecondsFromDate(dtpSpeed1.Value))
         If secondsDuration > MAXDURATION Then
           dtpSpeed1.Text = timeDuration
           Exit Select
         End If
-      Case dtpSpeed2.ToString
+      Case sender Is dtpSpeed2
         secondsDuration = (CalcSecondsFromDate(dtpSpeed2.Value))
         If secondsDuration > MAXDURATION Then
           dtpSpeed2.Text = timeDuration
           Exit Select
         End If
-      Case dtpSpeed3.ToString
+      Case sender Is dtpSpeed3
         secondsDuration = (CalcSecondsFromDate(dtpSpeed3.Value))
         If secondsDuration > MAXDURATION Then
           dtpSpeed3.Text = timeDuration
           Exit Select
         End If
-      Case dtpSpeed4.ToString
+      Case sender Is dtpSpeed4
         secondsDuration = (CalcSecondsFromDate(dtpSpeed4.Value))
         If secondsDuration > MAXDURATION Then
           dtpSpeed4.Text = timeDuration
           Exit Select
         End If
-      Case dtpSpeed5.ToString
+      Case sender Is dtpSpeed5
         secondsDuration = (CalcSecondsFromDate(dtpSpeed5.Value))
         If secondsDuration > MAXDURATION Then
           dtpSpeed5.Text = timeDuration
           Exit Select
         End If
-      Case dtpSpeed6.ToString
+      Case sender Is dtpSpeed6
         secondsDuration = (CalcSecondsFromDate(dtpSpeed6.Value))
         If secondsDuration > MAXDURATION Then
           dtpSpeed6.Text = timeDuration
           Exit Select
         End If
-      Case dtpSpeed7.ToString
+      Case sender Is dtpSpeed7
         secondsDuration = (CalcSecondsFromDate(dtpSpeed7.Value))
         If secondsDuration > MAXDURATION Then
           dtpSpeed7.Text = timeDuration
           Exit Select
         End If
-      Case dtpSpeed8.ToString
+      Case sender Is dtpSpeed8
         secondsDuration = (CalcSecondsFromDate(dtpSpeed8.Value))
         If secondsDuration > MAXDURATION Then
           dtpSpeed8.Text = timeDuration
           Exit Select
         End If
-      Case dtpSpeed9.ToString
+      Case sender Is dtpSpeed9
         secondsDuration = (CalcSecondsFromDate(dtpSpeed9.Value))
         If secondsDuration > MAXDURATION Then
           dtpSpeed9.Text = timeDuration
           Exit Select
         End If
-      Case dtpSpeed10.ToString
+      Case sender Is dtpSpeed10
         secondsDuration = (CalcSecondsFromDate(dtpSpeed10.Value))
         If secondsDuration > MAXDURATION Then
           dtpSpeed10.Text = timeDuration
           Exit Select
         End If
-      Case dtpSpeed11.ToString
+      Case sender Is dtpSpeed11
         secondsDuration = (CalcSecondsFromDate(dtpSpeed11.Value))
         If secondsDuration > MAXDURATION Then
           dtpSpeed11.Text = timeDuration
           Exit Select
         End If
-      Case dtpSpeed12.ToString
+      Case sender Is dtpSpeed12
         secondsDuration = (CalcSecondsFromDate(dtpSpeed12.Value))
         If secondsDuration > MAXDURATION Then
           dtpSpeed12.Text = timeDuration
