@@ -39,7 +39,11 @@ Public Class frmTestedBy
         End Get
         Set(ByVal Value As Image)
             Try
+                Dim imgOld As Image = picReportLogo.Image
                 picReportLogo.Image = Value
+                If imgOld IsNot Nothing AndAlso imgOld IsNot Value Then
+                    imgOld.Dispose()
+                End If
                 Me.Refresh()
             Catch ex As Exception
                 DynoMain.ApplicationErrorDisplay(ex, MsgBoxStyle.Exclamation, _
@@ -133,8 +137,8 @@ Public Class frmTestedBy
                 Else
                     radImage.Checked = True
                     ' The image is loaded before the path is set. If the file cannot be read, the
-                    ' path is never set to it, and the catch below puts the eNoImage message in
-                    ' its place.
+                    ' path is never set to it, and the catch below keeps the saved path and shows
+                    ' the eNoImage message in the text box instead.
                     Me.LogoImage = Image.FromFile(My.Settings.RepLogoImage)
                     Me.LogoPath = My.Settings.RepLogoImage
                 End If
@@ -145,7 +149,8 @@ Public Class frmTestedBy
 
         Catch ex As Exception
             'Can't find the logo image
-            Me.LogoPath = mresStrings.GetString("eNoImage")
+            msPath = My.Settings.RepLogoImage
+            txtLogoPath.Text = mresStrings.GetString("eNoImage")
         End Try
 
         'Set up the file info

@@ -246,6 +246,14 @@ Public Class MasterDataFormTests
             Assert.Equal(sLogo, DataEntryFormTests.Settings()("RepLogoImage"))
             Dim clsTester As clsInfoTester = Field(frmMain, "mclsTester")
             Assert.Equal("Tom Baker", clsTester.TesterDetail.sTestedBy)
+
+            ' A saved logo file gone when Tested By opens: OK keeps its path, not the message shown.
+            Dim sGone As String = IO.Path.Combine(IO.Path.GetTempPath(), "MasterDataFormTests-gone.png")
+            IO.File.Delete(sGone)
+            DataEntryFormTests.Settings()("RepLogoImage") = sGone
+            Answering(Sub() DataEntryFormTests.Member(frmMain, "mnuTested").PerformClick(),
+                      Sub(frmTested) Find(frmTested, "btnOK").PerformClick())
+            Assert.Equal(sGone, DataEntryFormTests.Settings()("RepLogoImage"))
         End Using
         DataEntryFormTests.Settings()("RepLogoImage") = sLogoBefore
     End Sub
