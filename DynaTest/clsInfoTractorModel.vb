@@ -220,7 +220,7 @@ Public Class clsInfoTractorModel
             Throw Excep
 
         Finally
-            dsTractorDetail.EnforceConstraints = True
+            If dsTractorDetail IsNot Nothing Then dsTractorDetail.EnforceConstraints = True
 
             Me.OleDBConnect.Close()
         End Try
@@ -295,7 +295,7 @@ Public Class clsInfoTractorModel
                 Try
 
                     ' Rolling back also removes the placeholder row of a new item.
-                    dbTransaction.Rollback()
+                    If dbTransaction IsNot Nothing Then dbTransaction.Rollback()
 
                     ' When DbErrors recognises the failure, the message is built from localised
                     ' strings and Me.ErrorMessage, with the table name formatted in.
@@ -312,9 +312,11 @@ Public Class clsInfoTractorModel
                     'Error rolling back - presumably already done
                     If (dbTransaction.Connection Is Nothing) = False Then
                         ' The ApplicationException above is not an OleDbException, so it passes
-                        ' straight out. A failed rollback on a transaction whose connection is
-                        ' already gone is dropped, and Save then returns False.
+                        ' straight out. After a failed rollback on a transaction whose connection
+                        ' is already gone, the save's own error is thrown.
                         Throw New Exception("eDBError", DBexcep)
+                    Else
+                        Throw New ApplicationException(csEFailedSaveTractor, Excep)
                     End If
                 End Try
 
@@ -463,7 +465,7 @@ Public Class clsInfoTractorModel
         Catch Excep As Exception
             Throw New Exception(csEGetTractorNo, Excep)
         Finally
-            dbReader.Close()
+            If dbReader IsNot Nothing Then dbReader.Close()
         End Try
     End Function
 
