@@ -1993,7 +1993,7 @@ Public Class DynoState
                         ' StepSecsfromStart returns the Environment tick difference from this
                         ' point, in milliseconds.
                         clsDynoInfo.StepStartEnvTick = Environment.TickCount
-                        If Not SetAndWait(False,
+                        If Not SetAndWait((TestType = AutoTestType.BedInByPower),
                                            CookedSpeedProgramDetails.SpeedProgram(i).Duration, setPoint, stableRange, unStableRange, activeSteps) Then
                             ' Exit on Abort.
                             success = False
