@@ -233,7 +233,7 @@ Public Class clsInfoMake : Inherits OleDatabase
                     ' still has a connection; otherwise the original error is rethrown.
                     Throw New Exception("eDBError", exOleDBError)
                 Else
-                    Throw New Exception("eDBError", exError)
+                    Throw New ApplicationException("eDBError", exError)
                 End If
             End Try
         Finally
