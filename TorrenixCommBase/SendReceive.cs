@@ -99,16 +99,22 @@ namespace Torrenix.CommBase
                 waiting = false;
             }
             /// <summary>
-            /// Returns true only when OnRx pulses within iTimeout milliseconds. A pulse sent before
-            /// this call starts waiting is not remembered.
+            /// Called before the send, so a reply that comes before RxWait starts is kept.
+            /// </summary>
+            internal void Expect()
+            {
+                lock (lockToken) waiting = true;
+            }
+            /// <summary>
+            /// Returns true when OnRx has come since Expect, at once or within iTimeout
+            /// milliseconds.
             /// </summary>
             virtual internal bool RxWait(int iTimeout)
             {
                 bool fStatus = false;
                 lock (lockToken)
                 {
-                    waiting = true;
-                    if (Monitor.Wait(lockToken, iTimeout))
+                    if (!waiting || Monitor.Wait(lockToken, iTimeout))
                     {       //  signaled
                         waiting = false;
                         fStatus = true;
@@ -120,9 +126,13 @@ namespace Torrenix.CommBase
             {
                 lock (lockToken)
                 {
-                    // Pulse is sent only while a thread is waiting. Without a waiter the signal is
-                    // simply lost.
-                    if (waiting) Monitor.Pulse(lockToken);       // awake blocked thread
+                    // A reply counts only while one is expected; it clears waiting, so RxWait
+                    // sees it even when it comes before the wait begins.
+                    if (waiting)
+                    {
+                        waiting = false;
+                        Monitor.Pulse(lockToken);       // awake blocked thread
+                    }
                 }
             }
         }
@@ -583,11 +593,11 @@ namespace Torrenix.CommBase
             {
                 if (CommandIdx != 0)
                 {
+                    // This records which slot OnRxByte wakes when an ACK or NAK comes back.
+                    if (clsCommsInfo != null) clsCommsInfo.TxCommandIdx = CommandIdx;
+                    clsMessControl[CommandIdx].Expect();
                     if (TxMessage(TxPacket))
                     {
-                        // This records which slot OnRxByte wakes when an ACK or NAK comes back.
-                        if (clsCommsInfo != null) clsCommsInfo.TxCommandIdx = CommandIdx;
-
                         if (!clsMessControl[CommandIdx].RxWait(Timeout))
                         {
                             muTxCount.iTxTimeout++;
@@ -605,6 +615,7 @@ namespace Torrenix.CommBase
                     // The raw bytes go out without a marker or checksum, and incoming bytes go to
                     // the low-level handler.
                     RxState = RxStates.RxLowLevel;
+                    clsMessControl[CommandIdx].Expect();
                     Send(TxPacket);
                     Flush();
                     // A Timeout of 0 does not wait and reports success once the bytes are sent.

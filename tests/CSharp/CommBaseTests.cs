@@ -143,8 +143,6 @@ public class CommBaseTests
             Task<byte[]> device = Task.Run(() =>
             {
                 byte[] got = pty.Read(6);
-                // The reply must come once TxMessage waits for it.
-                Thread.Sleep(300);
                 pty.Write(0x0A, reply);
                 return got;
             });
@@ -152,6 +150,33 @@ public class CommBaseTests
             Assert.True(device.Wait(5000));
             Assert.Equal(Frame(packet, 0), device.Result);
             Assert.Equal(expected, port.Reply);
+            port.Close();
+        }
+    }
+
+    [Fact]
+    public void SendReceiveTakesAReplyThatComesWhileTheSendIsStillGoingOut()
+    {
+        using (PtyPair pty = new PtyPair())
+        {
+            MasterPort port = new MasterPort();
+            port.Port = pty.Port;
+            port.MessageSetup(new[] { new SendReceive.MessageStruct(0, 0, 0), new SendReceive.MessageStruct(1, 4, 3) });
+            Assert.True(port.Open());
+            // More than the ptys hold, so the send lasts until the device has read it all.
+            byte[] packet = new byte[300000];
+            foreach (int commandIdx in new[] { 1, 0 })
+            {
+                Task device = Task.Run(() =>
+                {
+                    pty.Read(1);
+                    pty.Write(0x0A, 0x06);
+                    Thread.Sleep(300);
+                    pty.Read(packet.Length + (commandIdx == 1 ? 1 : -1));
+                });
+                Assert.True(port.TxMessage(commandIdx, packet, 2000));
+                Assert.True(device.Wait(5000));
+            }
             port.Close();
         }
     }
