@@ -56,6 +56,8 @@ namespace CalleVik.ViewModels
             {
                 PropertyChanged(this, new PropertyChangedEventArgs(propertyName));
             }
+            // Each rounded value has a display string, which changes with it.
+            if (propertyName.EndsWith("Rounded")) OnPropertyChanged(propertyName + "Display");
         }
 
         public bool IsDerivedUnitMain

@@ -108,6 +108,7 @@ public class CalleVikTests
     {
         var tractor = new TractorDO { Make = "Fendt", Model = "716", EngineRatedSpeedRpm = 2100 };
         Assert.Equal("", tractor["EngineRatedSpeedRpm"]);
+        tractor.AcknowledgeChanges();
 
         tractor.BeginEdit();
         tractor.Model = "";
@@ -119,5 +120,20 @@ public class CalleVikTests
         Assert.Equal("716", tractor.Model);
         Assert.Equal(2100, tractor.EngineRatedSpeedRpm);
         Assert.Equal("", tractor["Model"]);
+        Assert.False(tractor.HasChanges);
+    }
+
+    [Fact]
+    public void TestDisplayAdapterAnnouncesTheDisplayStringsOfAChangedTestAndUnit()
+    {
+        var test = new TestDO();
+        var adapter = new TestDisplayAdapter(test, Units, false);
+        var changed = new System.Collections.Generic.List<string>();
+        adapter.PropertyChanged += (sender, e) => changed.Add(e.PropertyName);
+        test.MaxPowerkW = 70;
+        Assert.Contains("MaxPowerInDisplayUnitsRoundedDisplay", changed);
+        changed.Clear();
+        Units.Unit = clsUnit.Units.Imperial;
+        Assert.Contains("MaxPowerInDisplayUnitsRoundedDisplay", changed);
     }
 }
