@@ -106,7 +106,7 @@ public class MasterDataViewTests
         var viewModel = NewViewModel();
         viewModel.CurrentTractor = new TractorDO();
 
-        using (var form = new frmTractorModelView(viewModel))
+        using (var form = new frmTractorModelView(viewModel, false))
         {
             string focused = null;
             form.Shown += (sender, e) =>
@@ -118,6 +118,29 @@ public class MasterDataViewTests
             };
             Assert.Equal(DialogResult.Cancel, form.ShowDialog());
             Assert.Equal("txtEngineType", focused);
+        }
+    }
+
+    [Fact]
+    public void NewFromTheEngineModelListOpensAnEngineModel()
+    {
+        var viewModel = NewViewModel();
+        string title = null;
+
+        using (var form = new frmListView(frmListView.MasterDataType.Tractor, viewModel, ScreenPurpose.ListAll, false, true))
+        using (var answer = new Timer { Interval = 300 })
+        {
+            answer.Tick += (sender, e) =>
+            {
+                Form model = Application.OpenForms.OfType<frmTractorModelView>().FirstOrDefault(f => f.Visible);
+                if (model == null) return;
+                title = model.Text;
+                model.Controls.Find("btnCancel", true).OfType<Button>().Single().PerformClick();
+            };
+            form.Show();
+            answer.Start();
+            form.Controls.Find("btnNew", true).OfType<Button>().Single().PerformClick();
+            Assert.Equal("tEngineModelNew", title);
         }
     }
 }

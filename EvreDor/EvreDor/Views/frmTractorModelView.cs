@@ -30,7 +30,7 @@ namespace DynaTest.Views
         /// </summary>
         private readonly Control[] _validatedFields;
 
-        public frmTractorModelView(IMasterDataViewModel masterDataViewModel)
+        public frmTractorModelView(IMasterDataViewModel masterDataViewModel, bool isManufacturerMode)
         {
             // Designer controls must exist before the view model is stored and the screen is set
             // up from it.
@@ -42,6 +42,7 @@ namespace DynaTest.Views
                 field.Leave += (sender, e) => FieldValidation.ValidateField(field, base.ValidateChildren, ValidationConstraints.Selectable);
             }
             _masterDataViewModel = masterDataViewModel;
+            IsManufacturerMode = isManufacturerMode;
             _errorProvider = new ErrorProvider();
             DoSetupScreen();
             Load += frmTractorModelView_Load;

@@ -318,7 +318,7 @@ namespace DynaTest.Views.frmListViewConfiguration
             DialogResult dlr = DialogResult.Cancel;
             // The using block disposes the dialog after it closes. Cancel is the result if
             // ShowDialog never runs.
-            using (frmTractorModelView frmEquip = new frmTractorModelView(_masterDataViewModel))
+            using (frmTractorModelView frmEquip = new frmTractorModelView(_masterDataViewModel, IsManufacturerMode))
             {
                 dlr = frmEquip.ShowDialog();
             }
