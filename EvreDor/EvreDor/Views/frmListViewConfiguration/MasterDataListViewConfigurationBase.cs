@@ -409,9 +409,9 @@ namespace DynaTest.Views.frmListViewConfiguration
                 switch (ScreenPurpose)
                 {
                     case ScreenPurpose.Maintenance:
-                        return false;
-                    default:
                         return true;
+                    default:
+                        return false;
                 }
             }
         }
