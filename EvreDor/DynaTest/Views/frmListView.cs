@@ -479,6 +479,7 @@ namespace DynaTest.Views
 			{
 				components.Dispose();
 			}
+			if (disposing) _viewConfiguration.Dispose();
 			base.Dispose(disposing);
 		}
 

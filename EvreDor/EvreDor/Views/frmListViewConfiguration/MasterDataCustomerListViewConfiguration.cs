@@ -34,8 +34,8 @@ namespace DynaTest.Views.frmListViewConfiguration
             : base(screenPurpose, isEditable, isManufacturerMode, 
                   masterDataViewModel.StringResource, masterDataViewModel.IconResource)
         {
-            // The view model outlives this object and keeps this handler, so count events follow
-            // changes made to the customer list anywhere, not only through this grid.
+            // The view model outlives this object and keeps this handler until Dispose, so count
+            // events follow changes made to the customer list anywhere, not only through this grid.
             _masterDataViewModel = masterDataViewModel;
             // Source list changes move the total count; the view's own ListChanged, wired in
             // DataSource, covers filter changes that move only the visible count.
@@ -296,6 +296,11 @@ namespace DynaTest.Views.frmListViewConfiguration
             // must be set before this is called.
             _masterDataViewModel.SaveCurrentCustomer();
             return _masterDataViewModel.CurrentCustomer;
+        }
+
+        public override void Dispose()
+        {
+            _masterDataViewModel.Customers.ListChanged -= Customers_ListChanged;
         }
     }
 }

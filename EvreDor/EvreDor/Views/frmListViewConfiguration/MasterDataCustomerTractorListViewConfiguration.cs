@@ -397,5 +397,10 @@ namespace DynaTest.Views.frmListViewConfiguration
             _masterDataViewModel.SaveCurrentCustomerTractor();
             return _masterDataViewModel.CurrentCustomerTractor;
         }
+
+        public override void Dispose()
+        {
+            _masterDataViewModel.CustomerTractors.ListChanged -= CustomerTractors_ListChanged;
+        }
     }
 }

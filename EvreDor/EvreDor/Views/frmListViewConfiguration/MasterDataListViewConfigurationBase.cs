@@ -11,7 +11,7 @@ namespace DynaTest.Views.frmListViewConfiguration
     /// Base class for the configurtion class to configure the master data
     /// grid hosting form.
     /// </summary>
-    internal abstract class MasterDataListViewConfigurationBase<T> : IListViewConfiguration<T>, IDataItemCountChange
+    internal abstract class MasterDataListViewConfigurationBase<T> : IListViewConfiguration<T>, IDataItemCountChange, IDisposable
     {
         #region Abstract Members
 
@@ -90,6 +90,11 @@ namespace DynaTest.Views.frmListViewConfiguration
         /// Save the current item.
         /// </summary>
         public abstract T SaveCurrentItem();
+
+        /// <summary>
+        /// Detaches from the view model's list, which outlives this configuration.
+        /// </summary>
+        public abstract void Dispose();
 
         #endregion
 

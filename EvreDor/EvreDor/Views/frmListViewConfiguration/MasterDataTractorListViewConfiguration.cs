@@ -335,5 +335,10 @@ namespace DynaTest.Views.frmListViewConfiguration
             _masterDataViewModel.SaveCurrentTractor();
             return _masterDataViewModel.CurrentTractor;
         }
+
+        public override void Dispose()
+        {
+            _masterDataViewModel.Tractors.ListChanged -= Tractors_ListChanged;
+        }
     }
 }
