@@ -301,6 +301,7 @@ namespace DynaTest.Views.frmListViewConfiguration
         public override void Dispose()
         {
             _masterDataViewModel.Customers.ListChanged -= Customers_ListChanged;
+            if (_view != null) _view.ListChanged -= _view_ListChanged;
         }
     }
 }

@@ -401,6 +401,7 @@ namespace DynaTest.Views.frmListViewConfiguration
         public override void Dispose()
         {
             _masterDataViewModel.CustomerTractors.ListChanged -= CustomerTractors_ListChanged;
+            if (_view != null) _view.ListChanged -= _view_ListChanged;
         }
     }
 }

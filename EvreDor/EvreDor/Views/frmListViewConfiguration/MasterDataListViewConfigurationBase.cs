@@ -92,7 +92,8 @@ namespace DynaTest.Views.frmListViewConfiguration
         public abstract T SaveCurrentItem();
 
         /// <summary>
-        /// Detaches from the view model's list, which outlives this configuration.
+        /// Detaches from the view model's list, which outlives this configuration, and from the view
+        /// over it, so a closed list raises no more count events.
         /// </summary>
         public abstract void Dispose();
 

@@ -339,6 +339,7 @@ namespace DynaTest.Views.frmListViewConfiguration
         public override void Dispose()
         {
             _masterDataViewModel.Tractors.ListChanged -= Tractors_ListChanged;
+            if (_view != null) _view.ListChanged -= _view_ListChanged;
         }
     }
 }
