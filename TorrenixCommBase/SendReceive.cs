@@ -116,7 +116,6 @@ namespace Torrenix.CommBase
                 {
                     if (!waiting || Monitor.Wait(lockToken, iTimeout))
                     {       //  signaled
-                        waiting = false;
                         fStatus = true;
                     }
                 }
@@ -591,11 +590,11 @@ namespace Torrenix.CommBase
 
             try
             {
+                clsMessControl[CommandIdx].Expect();
                 if (CommandIdx != 0)
                 {
                     // This records which slot OnRxByte wakes when an ACK or NAK comes back.
                     if (clsCommsInfo != null) clsCommsInfo.TxCommandIdx = CommandIdx;
-                    clsMessControl[CommandIdx].Expect();
                     if (TxMessage(TxPacket))
                     {
                         if (!clsMessControl[CommandIdx].RxWait(Timeout))
@@ -615,7 +614,6 @@ namespace Torrenix.CommBase
                     // The raw bytes go out without a marker or checksum, and incoming bytes go to
                     // the low-level handler.
                     RxState = RxStates.RxLowLevel;
-                    clsMessControl[CommandIdx].Expect();
                     Send(TxPacket);
                     Flush();
                     // A Timeout of 0 does not wait and reports success once the bytes are sent.
