@@ -131,14 +131,20 @@ public class CommBaseTests
         }
     }
 
+    private static MasterPort OpenMaster(PtyPair pty)
+    {
+        MasterPort port = new MasterPort();
+        port.Port = pty.Port;
+        port.MessageSetup(new[] { new SendReceive.MessageStruct(0, 0, 0), new SendReceive.MessageStruct(1, 4, 3) });
+        Assert.True(port.Open());
+        return port;
+    }
+
     private static void SendAndReply(byte reply, SendReceive.RxTypes expected)
     {
         using (PtyPair pty = new PtyPair())
         {
-            MasterPort port = new MasterPort();
-            port.Port = pty.Port;
-            port.MessageSetup(new[] { new SendReceive.MessageStruct(0, 0, 0), new SendReceive.MessageStruct(1, 4, 3) });
-            Assert.True(port.Open());
+            MasterPort port = OpenMaster(pty);
             byte[] packet = { 0x15, 0x0A, 0x02 };
             Task<byte[]> device = Task.Run(() =>
             {
@@ -159,10 +165,7 @@ public class CommBaseTests
     {
         using (PtyPair pty = new PtyPair())
         {
-            MasterPort port = new MasterPort();
-            port.Port = pty.Port;
-            port.MessageSetup(new[] { new SendReceive.MessageStruct(0, 0, 0), new SendReceive.MessageStruct(1, 4, 3) });
-            Assert.True(port.Open());
+            MasterPort port = OpenMaster(pty);
             // More than the ptys hold, so the send lasts until the device has read it all.
             byte[] packet = new byte[300000];
             foreach (int commandIdx in new[] { 1, 0 })
