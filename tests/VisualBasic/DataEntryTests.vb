@@ -6,8 +6,10 @@ Imports Xunit
 
 ''' <summary>
 ''' The rules the main form's data entry rests on (range checks), and export then import of a test
-''' (clsInfoTest) on a database made from the shipped schema (DataLayerTests).
+''' (clsInfoTest) on a database made from the shipped schema (DataLayerTests). The range check
+''' reads a TextBox, so the class runs with the other WinForms tests, never beside them.
 ''' </summary>
+<Collection("WinForms")>
 Public Class DataEntryTests
 
     ''' <summary>

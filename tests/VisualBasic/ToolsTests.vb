@@ -134,6 +134,9 @@ Public Class ToolsTests
     ''' </summary>
     <Fact>
     Public Sub ExitWithAnUnsavedChangeAsksAndCancelKeepsTheChange()
+        ' Load opens the CommPort setting. COM1 is this machine's console (/dev/ttyS0), so the port
+        ' is one that isn't there, and the warning that follows the trial message is closed.
+        DataEntryFormTests.Settings()("CommPort") = "COM99"
         Using frmMain As DynaTestMain = DataEntryFormTests.NewMainForm()
             Dim sButtons As String = Nothing
             Answering(Sub() frmMain.Show(), Sub(msgTrial) msgTrial.Close())
